@@ -1,7 +1,7 @@
 Imports Word = interop_Office97_Word
 
 ''' <summary>
-''' Each public method opens a Word template through VELVOVOStampe and fills it, either field by
+''' Each public method opens a Word template through ISIStampe and fills it, either field by
 ''' field or through a mail-merge data file. Every exception is logged through ErrorLog and not
 ''' rethrown, so callers get no failure signal.
 ''' </summary>
@@ -23,7 +23,7 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim sSQL As String
-            Doc = VELVOVOStampe.ApriStampaConWord("LetteraIncaricoDocente.doc", Modo, ListaDoveStampare, DocModello, UserID)
+            Doc = ISIStampe.ApriStampaConWord("LetteraIncaricoDocente.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
             ' The protocol number is typed by the user and embedded as a string literal. Doubling
             ' each apostrophe keeps the SQL valid: dell'Ordine becomes 'dell''Ordine'. Times are
@@ -37,7 +37,7 @@ Public Module FormazioneWord
                         " Format([LezioneDocenti].[OrarioFine]\60, '00') & ':' & Format(([LezioneDocenti].[OrarioFine] mod 60),'00')  AS [OraFine], LezioneDocenti.Compenso/100 AS [Compenso], p_IndirizziPersonePredefiniti.Indirizzo, p_IndirizziPersonePredefiniti.Comune, p_IndirizziPersonePredefiniti.Prov, p_IndirizziPersonePredefiniti.CAP " &
                         "FROM  (Edizioni INNER JOIN EvForm ON Edizioni.IDEvForm = EvForm.IDEvForm) INNER JOIN (((LezioneDocenti INNER JOIN Lezioni ON LezioneDocenti.IDLezione = Lezioni.IDLezione) INNER JOIN Persone ON LezioneDocenti.IDPersona = Persone.IDPersona) LEFT JOIN p_IndirizziPersonePredefiniti ON Persone.IDPersona = p_IndirizziPersonePredefiniti.ID) ON Edizioni.IDEdizione = Lezioni.IDEdizione " &
                         "WHERE LezioneDocenti.IDLezioneDocente = " & IDLezioneDocente.ToString
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, sSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, sSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("AttestatoIscrizione", ex, False, "", True, True, False)
@@ -61,14 +61,14 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim sSQL As String
-            Doc = VELVOVOStampe.ApriStampaConWord("LetteraIncaricoDocenteMaster.doc", Modo, ListaDoveStampare, DocModello, UserID)
+            Doc = ISIStampe.ApriStampaConWord("LetteraIncaricoDocenteMaster.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
             sSQL = "SELECT '" & Replace(NomeProtocollo, "'", "''") & "' AS [NumProtocollo], Persone.Appellativo, Persone.TitoloOn, Persone.AppellativoEsteso, Persone.TitoloOnEsteso, Persone.Nome, Persone.Cognome, iif(Persone.Sesso='M','Sig','Sig.ra') AS [Sig], EvForm.CodEvForm, EvForm.TitoloEvForm, Format(Lezioni.DataLezione,'dd/mm/yyyy') AS [DataLezione], LezioneDocenti.TitoloLezioneDocente, Lezioni.LuogoLezione, " &
                         "Format([LezioneDocenti].[OrarioInizio]\60, '00') & ':' & Format(([LezioneDocenti].[OrarioInizio] mod 60),'00')  AS [OraInizio], " &
                         "Format([LezioneDocenti].[OrarioFine]\60, '00') & ':' & Format(([LezioneDocenti].[OrarioFine] mod 60),'00') AS [OraFine], LezioneDocenti.Compenso/100 AS [Compenso], p_IndirizziPersonePredefiniti.Indirizzo, p_IndirizziPersonePredefiniti.Comune, p_IndirizziPersonePredefiniti.Prov, p_IndirizziPersonePredefiniti.CAP " &
                         "FROM  (Edizioni INNER JOIN EvForm ON Edizioni.IDEvForm = EvForm.IDEvForm) INNER JOIN (((LezioneDocenti INNER JOIN Lezioni ON LezioneDocenti.IDLezione = Lezioni.IDLezione) INNER JOIN Persone ON LezioneDocenti.IDPersona = Persone.IDPersona) LEFT JOIN p_IndirizziPersonePredefiniti ON Persone.IDPersona = p_IndirizziPersonePredefiniti.ID) ON Edizioni.IDEdizione = Lezioni.IDEdizione " &
                         "WHERE LezioneDocenti.IDLezioneDocente = " & IDLezioneDocente.ToString
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, sSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, sSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("Lettera di incarico docente.", ex, False, "", True, True, False)
@@ -84,7 +84,7 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim Doc, DocModello As Word.Document
-            Doc = VELVOVOStampe.ApriStampaConWord("AttestatoIscrizione.doc", Modo, ListaDoveStampare, DocModello, NomeUtente)
+            Doc = ISIStampe.ApriStampaConWord("AttestatoIscrizione.doc", Modo, ListaDoveStampare, DocModello, NomeUtente)
             ' Stops when no document was opened. Nothing is queried in that case.
             If Doc Is Nothing Then Exit Sub
 
@@ -97,7 +97,7 @@ Public Module FormazioneWord
             sSQL &= "FROM Persone INNER JOIN ((Edizioni INNER JOIN EvForm ON Edizioni.IDEvForm = EvForm.IDEvForm) INNER JOIN EdizioneIscritti ON Edizioni.IDEdizione = EdizioneIscritti.IDEdizione) ON Persone.IDPersona = EdizioneIscritti.IDPersona "
             sSQL &= "WHERE Persone.IDPersona = " & IDPersona.ToString & " AND EdizioneIscritti.IDEdizione = " & IDEdizione.ToString
 
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, sSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, sSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("AttestatoIscrizione", ex, False, "", True, True, False)
@@ -118,10 +118,10 @@ Public Module FormazioneWord
 
                 Dim ListaDoveStampare As Collection
                 Dim Doc, DocModello As Word.Document
-                Doc = VELVOVOStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "DataLezione", "", ListaDoveStampare, True)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", "", ListaDoveStampare, True)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", "", ListaDoveStampare, True)
+                Doc = ISIStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
+                ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione", "", ListaDoveStampare, True)
+                ISIStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", "", ListaDoveStampare, True)
+                ISIStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", "", ListaDoveStampare, True)
             Else
 
                 ' Teachers of this lesson, in the order they were assigned (IDLezioneDocente). The
@@ -155,7 +155,7 @@ Public Module FormazioneWord
                 ' Apro il documento
                 Dim ListaDoveStampare As Collection
                 Dim Doc, DocModello As Word.Document
-                Doc = VELVOVOStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
+                Doc = ISIStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
                 Dim DT As New DataTable
                 ' Participants are everyone enrolled in the lesson's edition except the people who
@@ -173,21 +173,21 @@ Public Module FormazioneWord
                 DataUtils.LoadSchemaAndData(Conn, DT, strSQL, "", False, CommandType.Text, Nothing)
 
                 ' Inserisco le Form Field
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "Docenti", Docenti, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "Docenti", Docenti, ListaDoveStampare, False)
                 ' Header fields come from the first participant row, because date, edition and
                 ' credits are the same on every row. If the lesson has no participants besides its
                 ' teachers, Rows(0) throws and the catch logs it. Only the Docenti field is
                 ' filled, and the table is not built.
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "DataLezione", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "DataLezione1", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", DT.Rows(0).Item("TitoloEdizione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione1", DT.Rows(0).Item("TitoloEdizione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", DT.Rows(0).Item("NumCreditiLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "AnnoFormativo", DT.Rows(0).Item("AnnoFormativo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "CodEventoFormativo", DT.Rows(0).Item("CodEventoFormativo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "CodEventoFormativo1", DT.Rows(0).Item("CodEventoFormativo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "OraInizio", DT.Rows(0).Item("OraInizio").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "OraFine", DT.Rows(0).Item("OraFine").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione1", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", DT.Rows(0).Item("TitoloEdizione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione1", DT.Rows(0).Item("TitoloEdizione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", DT.Rows(0).Item("NumCreditiLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "AnnoFormativo", DT.Rows(0).Item("AnnoFormativo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "CodEventoFormativo", DT.Rows(0).Item("CodEventoFormativo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "CodEventoFormativo1", DT.Rows(0).Item("CodEventoFormativo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "OraInizio", DT.Rows(0).Item("OraInizio").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "OraFine", DT.Rows(0).Item("OraFine").ToString, ListaDoveStampare, False)
 
                 ' Devo inserire gl'iscritti alla lezione
                 Doc.Unprotect()
@@ -315,10 +315,10 @@ Public Module FormazioneWord
 
                 Dim ListaDoveStampare As Collection
                 Dim Doc, DocModello As Word.Document
-                Doc = VELVOVOStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "DataLezione", "", ListaDoveStampare, True)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", "", ListaDoveStampare, True)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", "", ListaDoveStampare, True)
+                Doc = ISIStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
+                ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione", "", ListaDoveStampare, True)
+                ISIStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", "", ListaDoveStampare, True)
+                ISIStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", "", ListaDoveStampare, True)
 
             Else
 
@@ -364,21 +364,21 @@ Public Module FormazioneWord
                 ' Apro il documento
                 Dim ListaDoveStampare As Collection
                 Dim Doc, DocModello As Word.Document
-                Doc = VELVOVOStampe.ApriStampaConWord("FoglioPresenzeLezioneMaster.doc", Modo, ListaDoveStampare, DocModello, UserID)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "AnnoFormativo", dtTestDatiEdMaster.Rows(0).Item("AnnoEdMaster").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "CodMaster", dtTestDatiEdMaster.Rows(0).Item("CodMaster").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "TitoloEdMaster", dtTestDatiEdMaster.Rows(0).Item("TitoloEdMaster").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "Modulo1", dtTestDatiEdMaster.Rows(0).Item("TitoloModulo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "Sottomodulo1", dtTestDatiEdMaster.Rows(0).Item("TitoloSottomodulo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "DataLezione", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "LuogoLezione", DT.Rows(0).Item("LuogoLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", DT.Rows(0).Item("NumCreditiLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "Docenti", Docenti, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "Modulo2", dtTestDatiEdMaster.Rows(0).Item("TitoloModulo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "Sottomodulo2", dtTestDatiEdMaster.Rows(0).Item("TitoloSottomodulo").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "DataLezione1", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "OraInizio", DT.Rows(0).Item("OraInizio").ToString, ListaDoveStampare, False)
-                VELVOVOStampe.InserisciFormField(Doc, DocModello, "OraFine", DT.Rows(0).Item("OraFine").ToString, ListaDoveStampare, False)
+                Doc = ISIStampe.ApriStampaConWord("FoglioPresenzeLezioneMaster.doc", Modo, ListaDoveStampare, DocModello, UserID)
+                ISIStampe.InserisciFormField(Doc, DocModello, "AnnoFormativo", dtTestDatiEdMaster.Rows(0).Item("AnnoEdMaster").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "CodMaster", dtTestDatiEdMaster.Rows(0).Item("CodMaster").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "TitoloEdMaster", dtTestDatiEdMaster.Rows(0).Item("TitoloEdMaster").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "Modulo1", dtTestDatiEdMaster.Rows(0).Item("TitoloModulo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "Sottomodulo1", dtTestDatiEdMaster.Rows(0).Item("TitoloSottomodulo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "LuogoLezione", DT.Rows(0).Item("LuogoLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", DT.Rows(0).Item("NumCreditiLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "Docenti", Docenti, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "Modulo2", dtTestDatiEdMaster.Rows(0).Item("TitoloModulo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "Sottomodulo2", dtTestDatiEdMaster.Rows(0).Item("TitoloSottomodulo").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione1", DT.Rows(0).Item("DataLezione").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "OraInizio", DT.Rows(0).Item("OraInizio").ToString, ListaDoveStampare, False)
+                ISIStampe.InserisciFormField(Doc, DocModello, "OraFine", DT.Rows(0).Item("OraFine").ToString, ListaDoveStampare, False)
 
                 ' Devo inserire gl'iscritti alla lezione
                 Doc.Unprotect()
@@ -464,7 +464,7 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim Doc, DocModello As Word.Document
-            Doc = VELVOVOStampe.ApriStampaConWord("CreditoFormativoDocente.doc", Modo, ListaDoveStampare, DocModello, UserID)
+            Doc = ISIStampe.ApriStampaConWord("CreditoFormativoDocente.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
             Dim strSQL As String
             ' Credits are stored in tenths, so 25 prints as 2.5. In Jet, + propagates Null, so
@@ -475,7 +475,7 @@ Public Module FormazioneWord
             strSQL &= "FROM ((Persone INNER JOIN Q_CodStatoPersona ON Persone.IDPersona = Q_CodStatoPersona.IDPersona) INNER JOIN ((Accrediti INNER JOIN Edizioni ON Accrediti.IDEdizione = Edizioni.IDEdizione) INNER JOIN EvForm ON Edizioni.IDEvForm = EvForm.IDEvForm) ON Persone.IDPersona = Accrediti.IDPersona) INNER JOIN L_EvFormParticolari ON Accrediti.IDEvFormParticolare = L_EvFormParticolari.IDEvFormParticolare "
             strSQL &= "WHERE Persone.IDPersona = " & IDPersona.ToString & " AND Accrediti.IDAccredito=" & IDAccredito.ToString
 
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("CreditoFormativoDocente", ex, False, "", True, True, False)
@@ -486,7 +486,7 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim Doc, DocModello As Word.Document
-            Doc = VELVOVOStampe.ApriStampaConWord("CreditoFormativoNonDocente.doc", Modo, ListaDoveStampare, DocModello, UserID)
+            Doc = ISIStampe.ApriStampaConWord("CreditoFormativoNonDocente.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
             Dim strSQL As String
             ' Same fields as the teacher version without L_EvFormParticolari, so the credit prints
@@ -495,7 +495,7 @@ Public Module FormazioneWord
             strSQL &= "FROM (Persone INNER JOIN Q_CodStatoPersona ON Persone.IDPersona = Q_CodStatoPersona.IDPersona) INNER JOIN ((Accrediti INNER JOIN Edizioni ON Accrediti.IDEdizione = Edizioni.IDEdizione) INNER JOIN EvForm ON Edizioni.IDEvForm = EvForm.IDEvForm) ON Persone.IDPersona = Accrediti.IDPersona "
             strSQL &= "WHERE Persone.IDPersona = " & IDPersona.ToString & " AND Accrediti.IDAccredito=" & IDAccredito.ToString
 
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("CreditoFormativoDocente", ex, False, "", True, True, False)
@@ -506,7 +506,7 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim Doc, DocModello As Word.Document
-            Doc = VELVOVOStampe.ApriStampaConWord("CreditoFormativoPersonale.doc", Modo, ListaDoveStampare, DocModello, UserID)
+            Doc = ISIStampe.ApriStampaConWord("CreditoFormativoPersonale.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
             Dim strSQL As String
             ' No edition is joined. Title and credits come from Accrediti itself, still in tenths.
@@ -514,7 +514,7 @@ Public Module FormazioneWord
             strSQL &= "FROM ((Persone INNER JOIN Q_CodStatoPersona ON Persone.IDPersona = Q_CodStatoPersona.IDPersona) INNER JOIN Accrediti ON Persone.IDPersona = Accrediti.IDPersona) INNER JOIN L_EvFormParticolari ON Accrediti.IDEvFormParticolare = L_EvFormParticolari.IDEvFormParticolare "
             strSQL &= "WHERE Persone.IDPersona = " & IDPersona.ToString & " AND Accrediti.IDAccredito=" & IDAccredito.ToString
 
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("CreditoFormativoDocente", ex, False, "", True, True, False)
@@ -525,7 +525,7 @@ Public Module FormazioneWord
         Try
             Dim ListaDoveStampare As Collection
             Dim Doc, DocModello As Word.Document
-            Doc = VELVOVOStampe.ApriStampaConWord("CreditoFormativoEsterno.doc", Modo, ListaDoveStampare, DocModello, UserID)
+            Doc = ISIStampe.ApriStampaConWord("CreditoFormativoEsterno.doc", Modo, ListaDoveStampare, DocModello, UserID)
 
             Dim strSQL As String
             ' Like the personal credit, everything except the person data comes from Accrediti.
@@ -534,7 +534,7 @@ Public Module FormazioneWord
             strSQL &= "FROM ((Persone INNER JOIN Q_CodStatoPersona ON Persone.IDPersona = Q_CodStatoPersona.IDPersona) INNER JOIN Accrediti ON Persone.IDPersona = Accrediti.IDPersona) INNER JOIN L_EvFormParticolari ON Accrediti.IDEvFormParticolare = L_EvFormParticolari.IDEvFormParticolare "
             strSQL &= "WHERE Persone.IDPersona = " & IDPersona.ToString & " AND Accrediti.IDAccredito=" & IDAccredito.ToString
 
-            VELVOVOStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
+            ISIStampe.InserisciFormFieldDaSQL(Conn, strSQL, Doc, DocModello, ListaDoveStampare, 1, Modo)
 
         Catch ex As Exception
             ErrorLog.Log("CreditoFormativoDocente", ex, False, "", True, True, False)
@@ -645,8 +645,8 @@ Public Module FormazioneWord
             strSQL &= " ORDER BY Persone.Cognome, Persone.Nome"
             ' The mail merge is opened only when the data file was written. Every certificate
             ' print uses the same Attestato.too file name.
-            If VELVOVOStampe.CreaFileStampaUnioneDaSQL(pConn, strSQL, g.docPath & "Attestato.too", pModo) Then
-                VELVOVOStampe.ApriStampaWordMailMerge(NomeFileStampa, "Attestato.too", pModo, pUserID)
+            If ISIStampe.CreaFileStampaUnioneDaSQL(pConn, strSQL, g.docPath & "Attestato.too", pModo) Then
+                ISIStampe.ApriStampaWordMailMerge(NomeFileStampa, "Attestato.too", pModo, pUserID)
             End If
 
         Catch ex As Exception
@@ -678,8 +678,8 @@ Public Module FormazioneWord
             If Modo = TipoAperturaStampa.ModificaStampa Then strSQL &= " AND 1=0 "
 
             strSQL &= " ORDER BY Persone.Cognome"
-            If VELVOVOStampe.CreaFileStampaUnioneDaSQL(Conn, strSQL, g.docPath & "Attestato.too", Modo) Then
-                VELVOVOStampe.ApriStampaWordMailMerge(NomeFileStampa, "Attestato.too", Modo, UserID)
+            If ISIStampe.CreaFileStampaUnioneDaSQL(Conn, strSQL, g.docPath & "Attestato.too", Modo) Then
+                ISIStampe.ApriStampaWordMailMerge(NomeFileStampa, "Attestato.too", Modo, UserID)
             End If
 
         Catch ex As Exception

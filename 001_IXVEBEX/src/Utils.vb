@@ -135,6 +135,19 @@ Public Class Utils
 
   End Function
 
+  '*********************************************************************************************
+  ' Controlla Variabile Null e torna il Null come zeroValue (0 se omesso)
+  '*********************************************************************************************
+  Public Shared Function NullToDouble(ByVal obj As Object, Optional ByVal zeroValue As Double = 0) As Double
+    If IsNothing(obj) OrElse IsDBNull(obj) Then Return zeroValue
+    Return CDbl(obj)
+  End Function
+
+  Public Shared Function NullToDecimal(ByVal obj As Object, Optional ByVal zeroValue As Decimal = 0) As Decimal
+    If IsNothing(obj) OrElse IsDBNull(obj) Then Return zeroValue
+    Return CDec(obj)
+  End Function
+
 
   '*********************************************************************************************
   ' Controlla Variabile Null e torna il Null come NullValue o come 0
@@ -463,6 +476,15 @@ Public Class Utils
     DistilWhiteSpace
     DistilCustomCharArray
 
+    'nessun filtro
+    AllAllowed
+
+    'altri nomi
+    Numerico = DistilDigit
+    Numbers = DistilDigit
+    MantieniNumeri = DistilDigit
+    MantieniLettere = DistilLetter
+
   End Enum
   '********************************************************************
   'StringFilter
@@ -530,6 +552,8 @@ Public Class Utils
           ' Every character listed in ArrayOfCharToRemove is dropped: "12/05-x" with "/-" gives
           ' "1205x".
           If ArrayOfCharToRemove.IndexOf(st.Chars(i)) = -1 Then rValue.Append(st.Chars(i))
+        Case FilterType.AllAllowed
+          rValue.Append(st.Chars(i))
 
         End Select
       Next
@@ -1193,4 +1217,17 @@ Public Class Utils
   End Function
 
 
+End Class
+
+''' <summary>Utils sotto gli altri nomi con cui lo chiamano i file (membri condivisi ed enum ereditati).</summary>
+Public Class ISIVarie
+  Inherits Utils
+End Class
+
+Public Class VELVOVOVarie
+  Inherits Utils
+End Class
+
+Public Class JalnoTra
+  Inherits Utils
 End Class

@@ -119,7 +119,7 @@ Public MustInherit Class clsPlannedTasks
 
         ' @@IDENTITY is read on the same connection right after the insert. A null result becomes
         ' -1.
-        Return NullToInteger(ExecSqlScalar("SELECT @@IDENTITY", Me.internalConn, -1, Nothing, False, True), -1)
+        Return NullToInteger(SQLUtils.ExecSqlScalar("SELECT @@IDENTITY", Me.internalConn, -1, Nothing, False, True), -1)
 
     End Function
     Public Overridable Sub LogTaskExecution(ByVal parInfoToLog As String)

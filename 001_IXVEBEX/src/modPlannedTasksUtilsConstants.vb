@@ -7,7 +7,7 @@ Public Module modPlannedTasksUtilsConstants
         NoAction = 0
         AdmBLISIAggiornaFPCeDBeSitoPoiEsci = 1
         AdmBLISIAggiornaDbEsitoPoiEsci = 2
-        AdmBLISIAggiornaDBeSitoPoiEsciAncheInVELVOVO = 3
+        AdmBLISIAggiornaDBeSitoPoiEsciAncheInISI = 3
         ScaricaAccreditiViaWebApi_CNDCEC = 4
         ScaricaEImportaAccreditiViaWebApi_CNDCEC = 5
         ScaricaAccreditiAttPartViaWebApi_CNDCEC = 6

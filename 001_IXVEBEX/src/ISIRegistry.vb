@@ -3,7 +3,7 @@ Imports System.Security.Permissions
 
 Imports Microsoft.Win32
 
-Public Module VELVOVORegistry
+Public Module ISIRegistry
 	Private PrefissoChiave As String = "SOFTWARE\VELVOVO Sviluppo Informatico\"
 
 	Public Function GetLocalMachineKey() As RegistryKey
@@ -33,12 +33,20 @@ Public Module VELVOVORegistry
 		AlboDbFileTitle
 		PresenzeDbPath
 		PresenzeDbFileTitle
+		chiave_utente
+		AlboDatabasePath = AlboDbPath
+		AlboDatabaseFileTitle = AlboDbFileTitle
+		PresenzeDatabasePath = PresenzeDbPath
+		PresenzeDatabaseFileTitle = PresenzeDbFileTitle
 	End Enum
 	Public Enum Chiavi
 		Formazione
 		RilevazionePresenze
+		Utente
+		Cartelle = RilevazionePresenze
+		Rilevazione_Presenze = RilevazionePresenze
 	End Enum
-	Public Function GetVELVOVOKey(Chiave As Chiavi, Tipo As vociReg) As String
+	Public Function GetISIKey(Chiave As Chiavi, Tipo As vociReg) As String
 		Dim Subkey As String
 		Dim RKey As RegistryKey
 		Dim vreg As String
@@ -48,6 +56,8 @@ Public Module VELVOVORegistry
 				Subkey = "Formazione"
 			Case Chiavi.RilevazionePresenze
 				Subkey = "RilevazionePresenze"
+			Case Chiavi.Utente
+				Subkey = "Utente"
 		End Select
 		RKey = GetLocalMachineKey.OpenSubKey(PrefissoChiave & Subkey, True)
 		If RKey Is Nothing Then
@@ -56,7 +66,7 @@ Public Module VELVOVORegistry
 				RKey.Close()
 				RKey = GetLocalMachineKey.OpenSubKey(PrefissoChiave & Subkey, True)
 			Catch ex As Exception
-				ErrorLog.Log("SetVELVOVOKey", ex, False, "", True, True, False)
+				ErrorLog.Log("SetISIKey", ex, False, "", True, True, False)
 				Return ""
 			End Try
 		End If
@@ -71,6 +81,7 @@ Public Module VELVOVORegistry
 			Case vociReg.AlboDbFileTitle : vreg = "AlboDbFileTitle"
 			Case vociReg.PresenzeDbFileTitle : vreg = "PresenzeDbFileTitle"
 			Case vociReg.PresenzeDbPath : vreg = "PresenzeDbPath"
+			Case vociReg.chiave_utente : vreg = "chiave_utente"
 		End Select
 
 		Val = RKey.GetValue(vreg)
@@ -83,12 +94,13 @@ Public Module VELVOVORegistry
 		Return Val.ToString
 	End Function
 
-	Public Function SetVELVOVOKey(Chiave As Chiavi, Tipo As vociReg, Valore As String) As Boolean
+	Public Function SetISIKey(Chiave As Chiavi, Tipo As vociReg, Valore As String) As Boolean
 		Dim Subkey As String
 		Dim RKey As RegistryKey
 		Select Case Chiave
 			Case Chiavi.Formazione : Subkey = "Formazione"
 			Case Chiavi.RilevazionePresenze : Subkey = "RilevazionePresenze"
+			Case Chiavi.Utente : Subkey = "Utente"
 		End Select
 		RKey = GetLocalMachineKey.OpenSubKey(PrefissoChiave & Subkey, True)
 		If IsNothing(RKey) Then
@@ -97,7 +109,7 @@ Public Module VELVOVORegistry
 				RKey.Close()
 				RKey = GetLocalMachineKey.OpenSubKey(PrefissoChiave & Subkey, True)
 			Catch ex As Exception
-				ErrorLog.Log("SetVELVOVOKey", ex, False, "", True, True, False)
+				ErrorLog.Log("SetISIKey", ex, False, "", True, True, False)
 				Return False
 			End Try
 		End If
@@ -111,6 +123,7 @@ Public Module VELVOVORegistry
 			Case vociReg.AlboDbFileTitle : RKey.SetValue("AlboDbFileTitle", Valore)
 			Case vociReg.PresenzeDbFileTitle : RKey.SetValue("PresenzeDbFileTitle", Valore)
 			Case vociReg.PresenzeDbPath : RKey.SetValue("PresenzeDbPath", Valore)
+			Case vociReg.chiave_utente : RKey.SetValue("chiave_utente", Valore)
 		End Select
 		RKey.Close()
 
