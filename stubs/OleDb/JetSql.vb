@@ -1,0 +1,464 @@
+' Part of the System.Data.OleDb stand-in: Jet SQL rewritten for SQLite (outside string literals), and the Jet functions
+' that the SQL calls, registered as SQLite functions. Dates are kept as 'yyyy-MM-dd HH:mm:ss' text (DATETIME columns
+' read back as DateTime) and Yes/No values as -1 and 0 (YESNO columns read back as Boolean), as Jet does.
+Imports System.Globalization
+Imports System.Text
+
+Namespace System.Data.OleDb
+
+    Friend Module JetSql
+        Friend Const DateFormat As String = "yyyy-MM-dd HH:mm:ss"
+
+        Private Enum Kind
+            Space
+            Word
+            Number
+            Text
+            Bracket
+            JetDate
+            Symbol
+        End Enum
+
+        Private Class Token
+            Public Kind As Kind
+            Public Text As String
+            Public Sub New(ByVal kind As Kind, ByVal text As String)
+                Me.Kind = kind
+                Me.Text = text
+            End Sub
+            Public Function [Is](ByVal word As String) As Boolean
+                Return Kind = Kind.Word AndAlso String.Equals(Text, word, StringComparison.OrdinalIgnoreCase)
+            End Function
+        End Class
+
+        Private Function Tokenize(ByVal sql As String) As List(Of Token)
+            Dim tokens As New List(Of Token)
+            Dim i As Integer = 0
+            While i < sql.Length
+                Dim c As Char = sql(i)
+                Dim start As Integer = i
+                If Char.IsWhiteSpace(c) Then
+                    While i < sql.Length AndAlso Char.IsWhiteSpace(sql(i)) : i += 1 : End While
+                    tokens.Add(New Token(Kind.Space, sql.Substring(start, i - start)))
+                ElseIf c = "'"c OrElse c = """"c Then
+                    i += 1
+                    While i < sql.Length AndAlso Not (sql(i) = c AndAlso Not (i + 1 < sql.Length AndAlso sql(i + 1) = c))
+                        i += If(sql(i) = c, 2, 1)
+                    End While
+                    i += 1
+                    Dim body As String = sql.Substring(start + 1, Math.Max(0, Math.Min(i, sql.Length) - start - 2)).Replace(c & c, c)
+                    tokens.Add(New Token(Kind.Text, "'" & body.Replace("'", "''") & "'"))
+                ElseIf c = "["c Then
+                    Dim depth As Integer = 0
+                    Do
+                        If sql(i) = "["c Then depth += 1 Else If sql(i) = "]"c Then depth -= 1
+                        i += 1
+                    Loop While i < sql.Length AndAlso depth > 0
+                    tokens.Add(New Token(Kind.Bracket, sql.Substring(start, i - start)))
+                ElseIf c = "#"c AndAlso sql.IndexOf("#"c, i + 1) > i Then
+                    i = sql.IndexOf("#"c, i + 1) + 1
+                    tokens.Add(New Token(Kind.JetDate, sql.Substring(start + 1, i - start - 2)))
+                ElseIf Char.IsLetter(c) OrElse c = "_"c Then
+                    While i < sql.Length AndAlso (Char.IsLetterOrDigit(sql(i)) OrElse sql(i) = "_"c) : i += 1 : End While
+                    tokens.Add(New Token(Kind.Word, sql.Substring(start, i - start)))
+                ElseIf Char.IsDigit(c) Then
+                    While i < sql.Length AndAlso (Char.IsDigit(sql(i)) OrElse sql(i) = "."c) : i += 1 : End While
+                    tokens.Add(New Token(Kind.Number, sql.Substring(start, i - start)))
+                Else
+                    tokens.Add(New Token(Kind.Symbol, c.ToString()))
+                    i += 1
+                End If
+            End While
+            Return tokens
+        End Function
+
+        ''' <summary>Index of the next token that is not white space, or -1.</summary>
+        Private Function NextToken(ByVal tokens As List(Of Token), ByVal i As Integer) As Integer
+            For j As Integer = i + 1 To tokens.Count - 1
+                If tokens(j).Kind <> Kind.Space Then Return j
+            Next
+            Return -1
+        End Function
+
+        ''' <summary>Index of the parenthesis closing the one at index open.</summary>
+        Private Function Closing(ByVal tokens As List(Of Token), ByVal open As Integer) As Integer
+            Dim depth As Integer = 0
+            For j As Integer = open To tokens.Count - 1
+                If tokens(j).Text = "(" Then depth += 1
+                If tokens(j).Text = ")" Then depth -= 1
+                If depth = 0 Then Return j
+            Next
+            Return tokens.Count - 1
+        End Function
+
+        ''' <summary>Jet SQL to SQLite SQL. connection attaches the other databases that the SQL names.</summary>
+        Friend Function Rewrite(ByVal sql As String, ByVal connection As OleDbConnection) As String
+            Dim tokens = Tokenize(sql)
+            Dim words = tokens.Where(Function(t) t.Kind = Kind.Word).Select(Function(t) t.Text.ToUpperInvariant()).ToList()
+            Dim first As String = If(words.Count > 0, words(0), "")
+            Dim isDdl As Boolean = (first = "CREATE" OrElse first = "ALTER") AndAlso words.Count > 1 AndAlso words(1) = "TABLE"
+            Dim limit As String = Nothing
+            Dim depth As Integer = 0
+
+            For i As Integer = 0 To tokens.Count - 1
+                Dim t = tokens(i)
+                Dim n As Integer = NextToken(tokens, i)
+                Select Case t.Kind
+                    Case Kind.JetDate
+                        t.Kind = Kind.Text
+                        t.Text = "'" & DateTime.Parse(t.Text.Trim(), CultureInfo.InvariantCulture).ToString(DateFormat, CultureInfo.InvariantCulture) & "'"
+                    Case Kind.Bracket
+                        Dim inner As String = t.Text.Substring(1, t.Text.Length - 2)
+                        If inner.TrimStart().StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) AndAlso n >= 0 AndAlso tokens(n).Text = "." Then
+                            t.Text = "(" & Rewrite(inner, connection) & ")"       ' Jet's derived table [SELECT ...]. AS x
+                            tokens(n).Text = ""
+                        ElseIf inner.StartsWith("MS Access;", StringComparison.OrdinalIgnoreCase) Then
+                            Dim path = inner.Split(";"c).First(Function(p) p.StartsWith("DATABASE=", StringComparison.OrdinalIgnoreCase)).Substring(9)
+                            t.Text = connection.AttachAlias(path)
+                        End If
+                    Case Kind.Symbol
+                        If t.Text = "(" Then depth += 1
+                        If t.Text = ")" Then depth -= 1
+                        If t.Text = "&" Then t.Text = "||"
+                        If t.Text = "\" Then t.Text = "/"
+                        If t.Text = "@" AndAlso n = i + 1 AndAlso tokens(n).Text = "@" Then
+                            t.Text = "last_insert_rowid()"
+                            tokens(n).Text = ""
+                            tokens(n + 1).Text = ""
+                        ElseIf t.Text = "@" AndAlso n = i + 1 AndAlso tokens(n).Kind = Kind.Word Then
+                            t.Text = "?"                                       ' OLE DB binds parameters by position
+                            tokens(n).Text = ""
+                        End If
+                    Case Kind.Word
+                        Dim upper As String = t.Text.ToUpperInvariant()
+                        Dim afterDot As Boolean = i > 0 AndAlso tokens(i - 1).Text = "."
+                        If afterDot Then Continue For
+                        Select Case upper
+                            Case "TRUE" : t.Text = "-1"
+                            Case "FALSE" : t.Text = "0"
+                            Case "MOD" : t.Text = "%"
+                            Case "DISTINCTROW" : t.Text = "DISTINCT"
+                            Case "PROCEDURE" : If first = "CREATE" OrElse first = "DROP" Then t.Text = "VIEW"
+                            Case "ISNULL"
+                                If n >= 0 AndAlso tokens(n).Text = "(" Then
+                                    t.Text = "("
+                                    tokens(Closing(tokens, n)).Text = ") IS NULL)"
+                                End If
+                            Case "DELETE"
+                                If n >= 0 AndAlso tokens(n).Text = "*" Then tokens(n).Text = ""
+                            Case "TOP"
+                                Dim count As Integer = NextToken(tokens, i)
+                                If depth = 0 AndAlso count >= 0 AndAlso tokens(count).Kind = Kind.Number Then
+                                    limit = tokens(count).Text
+                                    t.Text = ""
+                                    tokens(count).Text = ""
+                                End If
+                            Case "INTO"
+                                If depth = 0 AndAlso first = "SELECT" Then              ' SELECT ... INTO t FROM ...
+                                    tokens(0).Text = "CREATE TABLE " & tokens(n).Text & " AS " & tokens(0).Text
+                                    t.Text = ""
+                                    tokens(n).Text = ""
+                                End If
+                        End Select
+                        If (upper = "LEFT" OrElse upper = "RIGHT") AndAlso n = i + 1 AndAlso tokens(n).Text = "(" Then t.Text = "Jet" & upper
+                        If isDdl Then RewriteType(tokens, i)
+                End Select
+            Next
+            If isDdl Then MoveCounterPrimaryKey(tokens)
+
+            Dim result As New StringBuilder()
+            For Each t In tokens
+                result.Append(t.Text)
+            Next
+            If limit IsNot Nothing Then result.Append(" LIMIT ").Append(limit)
+            Return result.ToString()
+        End Function
+
+        ''' <summary>Jet's column types in CREATE and ALTER TABLE, so that values read back with Jet's .NET types.</summary>
+        Private Sub RewriteType(ByVal tokens As List(Of Token), ByVal i As Integer)
+            Dim t = tokens(i)
+            Select Case t.Text.ToUpperInvariant()
+                Case "COUNTER", "AUTOINCREMENT"
+                    t.Text = "INTEGER"
+                    t.Kind = Kind.JetDate                                    ' marks the counter for MoveCounterPrimaryKey
+                Case "INTEGER", "LONG"
+                    t.Text = "INT"
+                Case "YESNO", "BIT"
+                    t.Text = "YESNO NOT NULL DEFAULT 0"
+                Case "SINGLE"
+                    t.Text = "REAL"
+                Case "TEXT", "MEMO", "CHAR", "VARCHAR", "LONGTEXT"
+                    Dim n = NextToken(tokens, i)
+                    Dim last = If(n >= 0 AndAlso tokens(n).Text = "(", Closing(tokens, n), i)
+                    tokens(last).Text &= " COLLATE NOCASE"                    ' Jet compares text without case
+            End Select
+        End Sub
+
+        ''' <summary>
+        ''' A COUNTER is an auto-incremented key, as the schema reports it, only as INTEGER PRIMARY KEY AUTOINCREMENT:
+        ''' the table's PRIMARY KEY constraint on that column moves onto it; without one the counter becomes the key.
+        ''' </summary>
+        Private Sub MoveCounterPrimaryKey(ByVal tokens As List(Of Token))
+            Dim counter = tokens.FindIndex(Function(x) x.Kind = Kind.JetDate)
+            If counter < 0 Then Return
+            tokens(counter).Kind = Kind.Word
+            Dim column As String = tokens(tokens.FindLastIndex(counter - 1, Function(x) x.Kind <> Kind.Space)).Text.Trim("["c, "]"c)
+            Dim primary = tokens.FindIndex(Function(x) x.Is("PRIMARY"))
+            If primary >= 0 Then
+                Dim open = NextToken(tokens, NextToken(tokens, primary))
+                If open < 0 OrElse tokens(open).Text <> "(" Then Return              ' PRIMARY KEY on a column of its own
+                Dim close = Closing(tokens, open)
+                Dim keyColumns = String.Concat(tokens.Skip(open + 1).Take(close - open - 1).Select(Function(x) x.Text)).Trim().Trim("["c, "]"c)
+                If Not String.Equals(keyColumns, column, StringComparison.OrdinalIgnoreCase) Then Return
+                Dim start = tokens.FindLastIndex(primary, Function(x) x.Is("CONSTRAINT"))
+                start = tokens.FindLastIndex(If(start >= 0, start, primary), Function(x) x.Text = ",")
+                For k As Integer = start To close
+                    tokens(k).Text = ""
+                Next
+            End If
+            tokens(counter).Text = "INTEGER PRIMARY KEY AUTOINCREMENT"
+        End Sub
+
+        ''' <summary>A parameter value as SQLite keeps it.</summary>
+        Friend Function ToSqlite(ByVal value As Object, ByVal type As OleDbType) As Object
+            If value Is Nothing OrElse TypeOf value Is DBNull Then Return DBNull.Value
+            If TypeOf value Is String AndAlso (type = OleDbType.Date OrElse type = OleDbType.DBDate OrElse type = OleDbType.DBTimeStamp) Then value = CDate(value)
+            If TypeOf value Is String AndAlso type = OleDbType.Boolean Then value = CBool(value)
+            If TypeOf value Is Boolean Then Return If(CBool(value), -1L, 0L)
+            If TypeOf value Is DateTime Then Return CDate(value).ToString(DateFormat, CultureInfo.InvariantCulture)
+            If TypeOf value Is Decimal Then Return CDbl(value)
+            If TypeOf value Is [Enum] Then Return Convert.ToInt64(value)
+            If TypeOf value Is Char Then Return value.ToString()
+            Return value
+        End Function
+
+        Private registered As Boolean
+
+        Friend Sub RegisterFunctions()
+            If registered Then Return
+            For Each type In GetType(JetFunction).Assembly.GetTypes().Where(Function(x) x.IsSubclassOf(GetType(JetFunction)))
+                SqliteFunction.RegisterFunction(type)
+            Next
+            registered = True
+        End Sub
+    End Module
+
+    ''' <summary>Base of the Jet functions: conversions of SQLite's values the way Jet reads them.</summary>
+    Friend MustInherit Class JetFunction
+        Inherits SqliteFunction
+
+        Protected Shared Function IsNull(ByVal value As Object) As Boolean
+            Return value Is Nothing OrElse TypeOf value Is DBNull
+        End Function
+
+        Protected Shared Function AsDate(ByVal value As Object) As DateTime
+            If TypeOf value Is DateTime Then Return CDate(value)
+            If TypeOf value Is String Then
+                Dim d As DateTime
+                If DateTime.TryParseExact(CStr(value), {JetSql.DateFormat, "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss.FFFFFFF"}, CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return d
+                Return DateTime.Parse(CStr(value), CultureInfo.CurrentCulture)
+            End If
+            Return DateTime.FromOADate(Convert.ToDouble(value, CultureInfo.InvariantCulture))
+        End Function
+
+        Protected Shared Function DateText(ByVal value As DateTime) As String
+            Return value.ToString(JetSql.DateFormat, CultureInfo.InvariantCulture)
+        End Function
+
+        Protected Shared Function IsTrue(ByVal value As Object) As Boolean
+            If IsNull(value) Then Return False
+            If TypeOf value Is String Then Return CBool(value)
+            Return Convert.ToDouble(value, CultureInfo.InvariantCulture) <> 0
+        End Function
+
+        ''' <summary>VB6/Jet date format (dd/mm/yyyy hh:nn:ss, mm after h = minutes) as a .NET format.</summary>
+        Protected Shared Function DateFormatOf(ByVal jetFormat As String) As String
+            Dim f As String = Text.RegularExpressions.Regex.Replace(jetFormat, "(h+)(\W*)mm", "$1$2§§")
+            f = f.Replace("m", "M").Replace("n", "m").Replace("h", "H").Replace("§§", "mm")
+            Return f
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Now", Arguments:=0, FuncType:=FunctionType.Scalar)>
+    Friend Class JetNow
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return DateText(DateTime.Now)
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Date", Arguments:=0, FuncType:=FunctionType.Scalar)>
+    Friend Class JetDate
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return DateText(DateTime.Today)
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="DateValue", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetDateValue
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(DateText(AsDate(args(0)).Date)))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="CDate", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetCDate
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(DateText(AsDate(args(0)))))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Year", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetYear
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(AsDate(args(0)).Year))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Month", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetMonth
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(AsDate(args(0)).Month))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Day", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetDay
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(AsDate(args(0)).Day))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="DateDiff", Arguments:=3, FuncType:=FunctionType.Scalar)>
+    Friend Class JetDateDiff
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            If IsNull(args(1)) OrElse IsNull(args(2)) Then Return DBNull.Value
+            Return DateAndTime.DateDiff(CStr(args(0)), AsDate(args(1)), AsDate(args(2)))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Format", Arguments:=2, FuncType:=FunctionType.Scalar)>
+    Friend Class JetFormat
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            If IsNull(args(0)) Then Return DBNull.Value
+            Dim format As String = CStr(args(1))
+            If format.IndexOfAny("dmyhns".ToCharArray()) >= 0 Then Return AsDate(args(0)).ToString(DateFormatOf(format), CultureInfo.CurrentCulture)
+            Return Convert.ToDouble(args(0), CultureInfo.InvariantCulture).ToString(format, CultureInfo.CurrentCulture)
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="CBool", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetCBool
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(If(IsTrue(args(0)), -1L, 0L)))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="CInt", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetCInt
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(CLng(Convert.ToDouble(args(0), CultureInfo.InvariantCulture))))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="CLng", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetCLng
+        Inherits JetCInt
+    End Class
+
+    <SqliteFunction(Name:="CStr", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetCStr
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(Convert.ToString(args(0), CultureInfo.CurrentCulture)))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Nz", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetNz
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(Not IsNull(args(0)), args(0), If(args.Length > 1, args(1), ""))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Switch", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetSwitch
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            For i As Integer = 0 To args.Length - 2 Step 2
+                If IsTrue(args(i)) Then Return args(i + 1)
+            Next
+            Return DBNull.Value
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="InStr", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetInStr
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            If args.Any(Function(a) IsNull(a)) Then Return DBNull.Value
+            If args.Length = 2 Then Return Strings.InStr(CStr(args(0)), CStr(args(1)), CompareMethod.Text)
+            Return Strings.InStr(CInt(args(0)), CStr(args(1)), CStr(args(2)), CompareMethod.Text)
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="JetLeft", Arguments:=2, FuncType:=FunctionType.Scalar)>
+    Friend Class JetLeft
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(Strings.Left(CStr(args(0)), CInt(args(1)))))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="JetRight", Arguments:=2, FuncType:=FunctionType.Scalar)>
+    Friend Class JetRight
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(Strings.Right(CStr(args(0)), CInt(args(1)))))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Mid", Arguments:=-1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetMid
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            If IsNull(args(0)) Then Return DBNull.Value
+            Return If(args.Length > 2, Strings.Mid(CStr(args(0)), CInt(args(1)), CInt(args(2))), Strings.Mid(CStr(args(0)), CInt(args(1))))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Len", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetLen
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(CStr(args(0)).Length))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="UCase", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetUCase
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return If(IsNull(args(0)), DBNull.Value, CObj(CStr(args(0)).ToUpper()))
+        End Function
+    End Class
+
+    <SqliteFunction(Name:="Chr", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend Class JetChr
+        Inherits JetFunction
+        Public Overrides Function Invoke(ByVal args() As Object) As Object
+            Return Strings.ChrW(CInt(args(0))).ToString()
+        End Function
+    End Class
+End Namespace

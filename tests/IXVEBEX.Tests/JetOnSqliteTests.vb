@@ -1,0 +1,180 @@
+Imports System.Data.OleDb
+
+''' <summary>The Jet stand-in through the library's own data calls, on database files the tests create.</summary>
+Public Class JetOnSqliteTests
+    Implements IDisposable
+
+    Private ReadOnly dbFile As String = Path.Combine(Path.GetTempPath(), "jet-" & Guid.NewGuid.ToString("N") & ".mdb")
+    Private ReadOnly conn As OleDbConnection
+
+    ''' <summary>Principale's statement that creates the identification log.</summary>
+    Private Const CreateEdizionePresenzeExtra As String = " CREATE TABLE EdizionePresenzeExtra  ([IDEdizionePresenze] COUNTER,  [IDPersona] Integer,  [IDLezione] Integer,  [Ora] Integer,  [Data] DATETIME,  [flgIn] YESNO,  [flgOut] YESNO,  CONSTRAINT [Indice1] PRIMARY KEY ([IDEdizionePresenze])) "
+
+    Public Sub New()
+        ErrorLog.ShowDialogs = False
+        File.WriteAllBytes(dbFile, New Byte() {})
+        conn = DataUtils.CreateNewOleDbConnectionMDB(dbFile, "x")
+        SQLUtils.ExecSqlCommand(CreateEdizionePresenzeExtra, conn)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DataUtils.CloseAndDisposeOleDbConnection(conn)
+        File.Delete(dbFile)
+    End Sub
+
+    Private Function Scalar(ByVal sql As String) As Object
+        Return SQLUtils.ExecSqlScalar(sql, conn, Nothing)
+    End Function
+
+    Private Sub Insert(ByVal idPersona As Integer, ByVal ora As Integer, ByVal data As Date, ByVal flgIn As Boolean)
+        SQLUtils.ExecSqlCommand("INSERT INTO EdizionePresenzeExtra (IDPersona, IDLezione, Ora, Data, flgIn) VALUES (?, ?, ?, ?, ?)", conn, -100, Nothing, False, True,
+                                New List(Of OleDbParameter) From {New OleDbParameter("IDPersona", idPersona), New OleDbParameter("IDLezione", 7), New OleDbParameter("Ora", ora), New OleDbParameter("Data", data), New OleDbParameter("flgIn", flgIn)})
+    End Sub
+
+    <Fact>
+    Public Sub CreatedTable_RowsReadBackWithJetTypesAndCounterIds()
+        Insert(10, 540, New Date(2026, 3, 5), True)
+        Insert(11, 600, New Date(2026, 3, 5, 10, 0, 0), False)
+        Dim dt As DataTable = DataUtils.LoadDataTable(conn, "SELECT * FROM EdizionePresenzeExtra ORDER BY IDEdizionePresenze")
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(GetType(Date), dt.Columns("Data").DataType)
+        Assert.Equal(GetType(Boolean), dt.Columns("flgIn").DataType)
+        Assert.Equal(New Date(2026, 3, 5), dt.Rows(0)("Data"))
+        Assert.True(CBool(dt.Rows(0)("flgIn")))
+        Assert.False(CBool(dt.Rows(1)("flgOut")))          ' YESNO without a value is No, as in Jet
+        Assert.Equal(2, CInt(Scalar("SELECT @@IDENTITY")))
+        Assert.Equal(1, CInt(dt.Rows(0)("IDEdizionePresenze")))
+    End Sub
+
+    <Fact>
+    Public Sub CommandBuilder_UpdatesInsertsAndDeletesAChangedTable()
+        Insert(10, 540, Today, True)
+        Insert(11, 600, Today, True)
+        Dim da As OleDbDataAdapter = Nothing
+        Dim ds As New DataSet
+        Dim dt As DataTable = DataUtils.LoadSchemaAndData(conn, ds, "Extra", da, "SELECT * FROM EdizionePresenzeExtra", "", True)
+        DataUtils.SetUpStandardCommandBuilder(da)
+        dt.Select("IDPersona = 10")(0)("Ora") = 555
+        dt.Select("IDPersona = 11")(0).Delete()
+        Dim added = dt.NewRow()
+        added("IDPersona") = 12
+        added("flgIn") = False
+        added("flgOut") = False
+        dt.Rows.Add(added)
+        da.Update(dt)
+        Assert.Equal(555, CInt(Scalar("SELECT Ora FROM EdizionePresenzeExtra WHERE IDPersona = 10")))
+        Assert.Equal(0, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra WHERE IDPersona = 11")))
+        Assert.Equal(1, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra WHERE IDPersona = 12 AND flgIn = False")))
+    End Sub
+
+    <Fact>
+    Public Sub JetDateLiteralsAndConcatenationInWhere()
+        Insert(10, 540, New Date(2026, 3, 5), True)
+        Insert(11, 600, New Date(2026, 4, 1), True)
+        Assert.Equal(10, CInt(Scalar("SELECT IDPersona FROM EdizionePresenzeExtra WHERE Data < #4/1/2026# AND 'P' & IDPersona = 'P10'")))
+        Assert.Equal("10-540", Scalar("SELECT IDPersona & '-' & Ora FROM EdizionePresenzeExtra WHERE Data = #03/05/2026#"))
+    End Sub
+
+    <Fact>
+    Public Sub JetExpressionsAndFunctions()
+        Insert(10, 545, New Date(2026, 3, 5), True)
+        Dim row As DataRow = DataUtils.LoadDataTable(conn,
+            "SELECT Ora \ 60 AS H, Ora Mod 60 AS M, Format(Ora \ 60,'00') & ':' & Format((Ora Mod 60),'00') AS Hm, " &
+            "IIf(flgIn = True, 'in', 'out') AS Verso, IsNull(flgOut) AS NoOut, Nz(Null, 'x') AS Def, Year(Data) AS Y, " &
+            "Format(Data, 'dd/mm/yyyy') AS D, DateDiff('d', Data, #3/15/2026#) AS Giorni, CBool(flgIn) AS B, UCase(Left('abc', 2)) AS L, " &
+            "Mid('abcdef', 2, 3) AS Mi, InStr('abcdef', 'cd') AS Pos, Len('abcd') AS N FROM EdizionePresenzeExtra").Rows(0)
+        Assert.Equal(9, CInt(row("H")))
+        Assert.Equal(5, CInt(row("M")))
+        Assert.Equal("09:05", row("Hm"))
+        Assert.Equal("in", row("Verso"))
+        Assert.Equal(0, CInt(row("NoOut")))
+        Assert.Equal("x", row("Def"))
+        Assert.Equal(2026, CInt(row("Y")))
+        Assert.Equal("05/03/2026", row("D"))
+        Assert.Equal(10, CInt(row("Giorni")))
+        Assert.Equal(-1, CInt(row("B")))                    ' Jet's True is -1
+        Assert.Equal("AB", row("L"))
+        Assert.Equal("bcd", row("Mi"))
+        Assert.Equal(3, CInt(row("Pos")))
+        Assert.Equal(4, CInt(row("N")))
+    End Sub
+
+    <Fact>
+    Public Sub JetStatementForms()
+        Insert(10, 540, Today, True)
+        Insert(11, 600, Today, False)
+        Insert(12, 660, Today, True)
+        Assert.Equal(12, CInt(Scalar("SELECT TOP 1 IDPersona FROM EdizionePresenzeExtra ORDER BY Ora DESC")))
+        Assert.Equal(2, CInt(Scalar("SELECT Count(*) FROM [SELECT IDPersona FROM EdizionePresenzeExtra WHERE flgIn = True]. AS X")))
+        SQLUtils.ExecSqlCommand("SELECT IDPersona, Ora INTO Copia FROM EdizionePresenzeExtra WHERE Ora > 550", conn)
+        Assert.Equal(2, CInt(Scalar("SELECT Count(*) FROM Copia")))
+        SQLUtils.ExecSqlCommand("CREATE PROCEDURE p_MaxOra AS SELECT Max(Ora) AS MaxOra FROM EdizionePresenzeExtra", conn)
+        Assert.Equal(660, CInt(Scalar("SELECT MaxOra FROM p_MaxOra")))
+        SQLUtils.ExecSqlCommand("DROP PROCEDURE p_MaxOra", conn)
+        Assert.Equal(3, CInt(Scalar("SELECT Count(*) FROM (SELECT IDPersona FROM Copia UNION SELECT IDPersona FROM EdizionePresenzeExtra)")))
+        SQLUtils.ExecSqlCommand("DELETE * FROM EdizionePresenzeExtra WHERE IDPersona = 10", conn)
+        Assert.Equal(2, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra")))
+        Assert.Equal(1, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra WHERE flgIn")))
+        Assert.Contains("Copia", DataUtils.DataTable2ArrayList(conn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing), "TABLE_NAME").Cast(Of String))
+    End Sub
+
+    <Fact>
+    Public Sub TablesOfAnotherDatabase_AreReadThroughItsPath()
+        Dim other As String = Path.Combine(Path.GetTempPath(), "jet-" & Guid.NewGuid.ToString("N") & ".mdb")
+        File.WriteAllBytes(other, New Byte() {})
+        Using otherConn = DataUtils.CreateNewOleDbConnectionMDB(other)
+            SQLUtils.ExecSqlCommand(CreateEdizionePresenzeExtra, otherConn)
+            SQLUtils.ExecSqlCommand("INSERT INTO EdizionePresenzeExtra (IDPersona, Ora) VALUES (99, 1)", otherConn)
+        End Using
+        Insert(10, 540, Today, True)
+        Dim tran As OleDbTransaction = conn.BeginTransaction()
+        SQLUtils.ExecSqlCommand("INSERT INTO EdizionePresenzeExtra (IDPersona, Ora) SELECT IDPersona, Ora FROM [MS Access;DATABASE=" & other & ";PWD=x].EdizionePresenzeExtra", conn, -100, tran)
+        tran.Commit()
+        Assert.Equal(2, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra")))
+        File.Delete(other)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelConnection_WritesARealWorkbookThatReadsBack()
+        Dim xls As String = Path.Combine(Path.GetTempPath(), "jet-" & Guid.NewGuid.ToString("N") & ".xls")
+        Using excel As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & xls & ";Extended Properties=""Excel 8.0;HDR=YES""")
+            excel.Open()
+            SQLUtils.ExecSqlCommand("CREATE TABLE [Presenze]  (  [Nome]  Char(255) ,  [Ora]  Integer  ) ", excel)
+            SQLUtils.ExecSqlCommand("INSERT INTO [Presenze] ([Nome], [Ora]) VALUES ('Rossi', 540)", excel)
+            SQLUtils.ExecSqlCommand("INSERT INTO [Presenze] ([Nome], [Ora]) VALUES ('Bianchi', 600)", excel)
+        End Using
+        Using stream As New FileStream(xls, FileMode.Open, FileAccess.Read)
+            Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(stream).GetSheet("Presenze")
+            Assert.Equal("Bianchi", sheet.GetRow(2).GetCell(0).StringCellValue)
+        End Using
+        Assert.Equal({"Presenze$"}, DataUtils.LoadExcelWorksheetList(xls).ToArray())
+        Dim dt As DataTable = DataUtils.LoadDatatableFromExcel(xls)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(600, CInt(dt.Rows(1)("Ora")))
+        File.Delete(xls)
+    End Sub
+
+    <Fact>
+    Public Sub MissingDatabaseFile_IsReportedAsJetDoes()
+        Assert.Throws(Of FileNotFoundException)(Sub() Call New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/tmp/none-" & Guid.NewGuid.ToString("N") & ".mdb").Open())
+    End Sub
+    <Fact>
+    Public Sub AdoUtils_RunsJetSqlThroughAdo()
+        Insert(10, 540, Today, True)
+        Insert(11, 600, Today, False)
+        Dim ado As New ADODB.Connection
+        ado.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dbFile)
+        Assert.Equal(1, AdoUtils.ExecSqlCommand("UPDATE EdizionePresenzeExtra SET Ora = 601 WHERE flgIn = False", ado))
+        Assert.Equal(601, CInt(AdoUtils.ExecSqlScalar("SELECT Max(Ora) FROM EdizionePresenzeExtra", ado)))
+        Dim rs As ADODB.Recordset = ado.Execute("SELECT * FROM EdizionePresenzeExtra")
+        Assert.True(AdoUtils.RsRowExist(rs, "IDPersona = 11", False))
+        Assert.False(AdoUtils.RsRowExist(rs, "IDPersona = 12", False))
+        Assert.True(AdoUtils.RsGetRowForEdit(rs, "IDPersona = 12", True, False))
+        Assert.Equal(ADODB.EditModeEnum.adEditAdd, rs.EditMode)
+        rs.CancelUpdate()
+        Dim dt As DataTable = AdoUtils.RsToDataTable(rs, False)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal("IDEdizionePresenze", dt.PrimaryKey.Single().ColumnName)
+        AdoUtils.CloseAndDisposeAdoConnection(ado)
+    End Sub
+End Class
