@@ -31,7 +31,7 @@ Public Class ErrorLog
     End Sub
 
     ''' <summary>Registra un errore con titolo; ex può essere Nothing. ShowStackInDialog aggiunge lo stack al messaggio a video.</summary>
-    Public Shared Sub Log(ByVal Title As String, ByVal ex As Exception, Optional ByVal TerminateApplication As Boolean = False, Optional ByVal ErrorDescription As String = "", Optional ByVal LogAllStack As Boolean = True, Optional ByVal ShowDialogMessageOnScreen As Boolean = True, Optional ByVal ShowStackInDialog As Boolean = False)
+    Public Shared Sub Log(ByVal Title As String, Optional ByVal ex As Exception = Nothing, Optional ByVal TerminateApplication As Boolean = False, Optional ByVal ErrorDescription As String = "", Optional ByVal LogAllStack As Boolean = True, Optional ByVal ShowDialogMessageOnScreen As Boolean = True, Optional ByVal ShowStackInDialog As Boolean = False)
         Dim text As New Text.StringBuilder(Title)
         If ErrorDescription <> "" Then text.Append(" | ").Append(ErrorDescription)
         If ex IsNot Nothing Then
