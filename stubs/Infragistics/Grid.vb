@@ -1,0 +1,653 @@
+' Stand-in for Infragistics.Win.UltraWinGrid's controls: UltraGrid shows the bound rows in a DataGridView,
+' UltraCombo is a ComboBox over them, UltraDropDown gives a grid column its list of values.
+Imports System.ComponentModel
+
+Namespace Global.Infragistics.Win.UltraWinGrid
+
+    Public Enum UltraComboAction
+        Dropdown = 1
+    End Enum
+    Public Enum UltraComboStyle
+        DropDown
+        DropDownList
+    End Enum
+    Public Enum UltraGridAction
+        ExitEditMode
+    End Enum
+
+    Public Class InitializeLayoutEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property Layout As UltraGridLayout
+
+        Friend Sub New(layout As UltraGridLayout)
+            Me.Layout = layout
+        End Sub
+    End Class
+
+    Public Class InitializeRowEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property Row As UltraGridRow
+
+        Friend Sub New(row As UltraGridRow)
+            Me.Row = row
+        End Sub
+    End Class
+
+    Public Class AfterSelectChangeEventArgs
+        Inherits EventArgs
+    End Class
+    Public Class RowScrollRegionEventArgs
+        Inherits EventArgs
+    End Class
+    Public Class ColScrollRegionEventArgs
+        Inherits EventArgs
+    End Class
+
+    Public Delegate Sub InitializeLayoutEventHandler(sender As Object, e As InitializeLayoutEventArgs)
+    Public Delegate Sub InitializeRowEventHandler(sender As Object, e As InitializeRowEventArgs)
+    Public Delegate Sub AfterSelectChangeEventHandler(sender As Object, e As AfterSelectChangeEventArgs)
+    Public Delegate Sub RowScrollRegionEventHandler(sender As Object, e As RowScrollRegionEventArgs)
+    Public Delegate Sub ColScrollRegionEventHandler(sender As Object, e As ColScrollRegionEventArgs)
+
+    ''' <summary>The grid's texts that can be replaced (see ResourceCustomizer).</summary>
+    Public Class Resources
+        Public Shared ReadOnly Property Customizer As New [Shared].ResourceCustomizer
+    End Class
+
+    ''' <summary>Binding to a DataTable, DataView, DataSet (with member) or list of values, and the rows over it.</summary>
+    Public Class UltraGridBase
+        Inherits Control
+        Implements ISupportInitialize
+        Public ReadOnly Property DisplayLayout As UltraGridLayout
+        Public ReadOnly Property Rows As RowsCollection
+        Friend Data As DataView
+        Private m_source As Object
+        Private m_member As String = ""
+        Friend m_suspend As Integer
+        Friend m_init As Boolean
+        Friend m_batch As Integer
+
+        Public Sub New()
+            DisplayLayout = New UltraGridLayout(Me, True)
+            Rows = New RowsCollection(Me)
+        End Sub
+
+        Public Property DataSource As Object
+            Get
+                Return m_source
+            End Get
+            Set(value As Object)
+                SetSource(value, m_member)
+            End Set
+        End Property
+
+        Friend Sub SetSource(source As Object, member As String)
+            m_source = source : m_member = If(member, "")
+            Bind()
+        End Sub
+
+        Private Function ResolveView() As DataView
+            Dim src As Object = m_source
+            If TypeOf src Is DataSet Then
+                Dim ds = DirectCast(src, DataSet)
+                src = If(m_member <> "", ds.Tables(m_member), If(ds.Tables.Count > 0, ds.Tables(0), Nothing))
+            End If
+            If TypeOf src Is DataView Then Return DirectCast(src, DataView)
+            If TypeOf src Is DataTable Then Return DirectCast(src, DataTable).DefaultView
+            If TypeOf src Is IEnumerable AndAlso Not TypeOf src Is String Then
+                Dim t As New DataTable
+                t.Columns.Add("Value", If(TypeOf src Is Array, src.GetType.GetElementType, GetType(Object)))
+                For Each v In DirectCast(src, IEnumerable)
+                    t.Rows.Add(v)
+                Next
+                Return t.DefaultView
+            End If
+            Return Nothing
+        End Function
+
+        ''' <summary>Columns from the bound table, InitializeLayout, the rows with InitializeRow, then shows it all.</summary>
+        Friend Sub Bind()
+            If m_init Then Return
+            If Data IsNot Nothing Then RemoveHandler Data.ListChanged, AddressOf DataListChanged
+            Data = ResolveView()
+            Dim cols = DisplayLayout.Bands(0).Columns
+            cols.Clear()
+            If Data IsNot Nothing Then
+                For Each c As DataColumn In Data.Table.Columns
+                    cols.AddColumn(c.ColumnName, c.DataType)
+                Next
+            End If
+            If BindingContext Is Nothing Then BindingContext = New BindingContext
+            m_batch += 1
+            Try
+                ShowList()
+                OnLayoutReady()
+                Rows.Sync(False)
+            Finally
+                m_batch -= 1
+            End Try
+            ColumnsChanged() : RowStatesChanged() : LookChanged()
+            If Data IsNot Nothing Then AddHandler Data.ListChanged, AddressOf DataListChanged
+        End Sub
+
+        Private Sub DataListChanged(sender As Object, e As ListChangedEventArgs)
+            If m_suspend > 0 Then Return
+            Rows.Sync(False)
+            If e.ListChangedType = ListChangedType.ItemChanged AndAlso e.NewIndex >= 0 AndAlso e.NewIndex < Rows.Count Then OnInitializeRow(Rows(e.NewIndex))
+            RowStatesChanged()
+        End Sub
+
+        ''' <summary>Sorts the bound list by the columns whose SortIndicator is Ascending.</summary>
+        Friend Sub ApplySort()
+            Dim band = DisplayLayout.Bands(0)
+            If Data Is Nothing OrElse band.SortedColumns.Count = 0 Then Return
+            Data.Sort = String.Join(", ", band.SortedColumns.Select(Function(c) "[" & c.Key & "] ASC"))
+        End Sub
+
+        Friend Overridable Sub ShowList()
+        End Sub
+
+        Friend Overridable Sub OnLayoutReady()
+        End Sub
+
+        Friend Overridable Sub OnInitializeRow(row As UltraGridRow)
+        End Sub
+
+        Friend Overridable Sub ColumnsChanged()
+        End Sub
+
+        Friend Overridable Sub RowStatesChanged()
+        End Sub
+
+        Friend Overridable Sub LookChanged()
+        End Sub
+
+        Friend Overridable ReadOnly Property RowSelectorWidth As Integer
+            Get
+                Return 0
+            End Get
+        End Property
+
+        Friend Overridable Function IsRowSelected(row As UltraGridRow) As Boolean
+            Return False
+        End Function
+
+        Friend Overridable Sub SelectRow(row As UltraGridRow, selected As Boolean)
+        End Sub
+
+        ''' <summary>The text being typed in the cell, or Nothing when it is not being edited.</summary>
+        Friend Overridable Function EditText(cell As UltraGridCell) As String
+            Return Nothing
+        End Function
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            m_init = True
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            m_init = False
+            If m_source IsNot Nothing Then Bind() Else LookChanged()
+        End Sub
+    End Class
+
+    ''' <summary>The rows shown in a DataGridView, with an optional caption (Text) above.</summary>
+    Public Class UltraGrid
+        Inherits UltraGridBase
+        Public Event InitializeLayout As InitializeLayoutEventHandler
+        Public Event InitializeRow As InitializeRowEventHandler
+        Public Event AfterSelectChange As AfterSelectChangeEventHandler
+        Public Event AfterRowActivate As EventHandler
+        Public Event AfterRowRegionScroll As RowScrollRegionEventHandler
+        Public Event AfterColRegionScroll As ColScrollRegionEventHandler
+        Public Property AlphaBlendMode As AlphaBlendMode
+        Public Property UseFlatMode As DefaultableBoolean
+        Public Property UseOsThemes As DefaultableBoolean
+        Friend WithEvents Dgv As New DataGridView
+        Private ReadOnly m_caption As New Label With {.Dock = DockStyle.Top, .Visible = False, .Height = 24, .TextAlign = ContentAlignment.MiddleLeft}
+        Private m_lastRow As Integer = -2
+
+        Public Sub New()
+            Dgv.Dock = DockStyle.Fill
+            Dgv.AllowUserToAddRows = False
+            Dgv.AllowUserToDeleteRows = False
+            Dgv.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+            Dgv.EnableHeadersVisualStyles = False
+            Dgv.RowHeadersWidth = 24
+            Controls.Add(Dgv)
+            Controls.Add(m_caption)
+        End Sub
+
+        Public Sub SetDataBinding(dataSource As Object, dataMember As String)
+            SetSource(dataSource, dataMember)
+        End Sub
+
+        Friend Overrides Sub ShowList()
+            Dgv.DataSource = Data
+        End Sub
+
+        Friend Overrides Sub OnLayoutReady()
+            RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs(DisplayLayout))
+        End Sub
+
+        Friend Overrides Sub OnInitializeRow(row As UltraGridRow)
+            RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(row))
+        End Sub
+
+        Private Function Col(key As String) As DataGridViewColumn
+            For Each c As DataGridViewColumn In Dgv.Columns
+                If String.Equals(c.Name, key, StringComparison.OrdinalIgnoreCase) Then Return c
+            Next
+            Return Nothing
+        End Function
+
+        Private Function ModelColumn(dgvColumnIndex As Integer) As UltraGridColumn
+            Dim cols = DisplayLayout.Bands(0).Columns
+            Dim i As Integer = cols.IndexOf(Dgv.Columns(dgvColumnIndex).Name)
+            Return If(i < 0, Nothing, cols(i))
+        End Function
+
+        ''' <summary>Shows the columns' captions, order, widths, hiding, editing, formats and lists.</summary>
+        Friend Overrides Sub ColumnsChanged()
+            If m_init OrElse m_batch > 0 OrElse Data Is Nothing Then Return
+            Dim band = DisplayLayout.Bands(0)
+            Dim sortable As Boolean = band.Override.HeaderClickAction <> HeaderClickAction.Default
+            For Each c As UltraGridColumn In band.Columns
+                Dim dc As DataGridViewColumn = Col(c.Key)
+                If dc Is Nothing Then Continue For
+                If c.ValueList IsNot Nothing Then
+                    Dim cc = TryCast(dc, DataGridViewComboBoxColumn)
+                    If cc Is Nothing Then
+                        cc = New DataGridViewComboBoxColumn With {.Name = dc.Name, .DataPropertyName = dc.DataPropertyName, .DisplayMember = "DisplayText",
+                                                                  .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat, .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}
+                        Dim at As Integer = dc.Index
+                        Dgv.Columns.RemoveAt(at) : Dgv.Columns.Insert(at, cc)
+                        dc = cc
+                    End If
+                    cc.DataSource = c.ValueList.GetListItems().ToList()
+                End If
+                dc.HeaderText = c.Header.Caption
+                dc.Visible = Not c.Hidden
+                dc.Width = Math.Max(c.Width, dc.MinimumWidth)
+                dc.ReadOnly = c.CellActivation <> Activation.AllowEdit
+                dc.SortMode = If(sortable, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
+                dc.DefaultCellStyle.Format = If(c.Format, "")
+                dc.DefaultCellStyle.WrapMode = If(c.CellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
+            Next
+            For i As Integer = 0 To band.Columns.InOrder.Count - 1
+                Dim dc = Col(band.Columns.InOrder(i).Key)
+                If dc IsNot Nothing Then dc.DisplayIndex = Math.Min(i, Dgv.Columns.Count - 1)
+            Next
+        End Sub
+
+        ''' <summary>Hides the rows that are hidden or filtered out; gives cells with their own list a drop-down.</summary>
+        Friend Overrides Sub RowStatesChanged()
+            If m_init OrElse m_batch > 0 OrElse Data Is Nothing Then Return
+            For i As Integer = 0 To Math.Min(Rows.Count, Dgv.Rows.Count) - 1
+                Dim r As UltraGridRow = Rows(i), dr As DataGridViewRow = Dgv.Rows(i)
+                Dim show As Boolean = Not r.HiddenResolved
+                If dr.Visible <> show Then
+                    If Not show AndAlso dr.Index = If(Dgv.CurrentCell?.RowIndex, -1) Then Dgv.CurrentCell = Nothing
+                    Try
+                        dr.Visible = show
+                    Catch ex As InvalidOperationException
+                        Dim cm = DirectCast(BindingContext(Data), CurrencyManager)
+                        cm.SuspendBinding() : dr.Visible = show : cm.ResumeBinding()
+                    End Try
+                End If
+                For Each cell In r.MadeCells
+                    If Not cell.HasOwnList Then Continue For
+                    Dim dc = Col(cell.Column.Key)
+                    If dc Is Nothing OrElse TypeOf dr.Cells(dc.Index) Is DataGridViewComboBoxCell Then Continue For
+                    dr.Cells(dc.Index) = New DataGridViewComboBoxCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
+                                                                          .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
+                Next
+            Next
+        End Sub
+
+        ''' <summary>Shows the layout's look: header, rows, selection, alternate rows, row selectors, sizes, caption.</summary>
+        Friend Overrides Sub LookChanged()
+            If m_init OrElse m_batch > 0 Then Return
+            Dim L = DisplayLayout, o = L.Override, f As Font = Font
+            If Not L.Appearance.BackColor.IsEmpty Then Dgv.BackgroundColor = L.Appearance.BackColor
+            Dgv.BorderStyle = If(L.BorderStyle = UIElementBorderStyle.None, BorderStyle.None, BorderStyle.FixedSingle)
+            Dim hs As New DataGridViewCellStyle With {.BackColor = SystemColors.Control, .ForeColor = SystemColors.ControlText, .Font = f,
+                .Alignment = DataGridViewContentAlignment.MiddleLeft, .WrapMode = If(o.WrapHeaderText = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.False)}
+            o.Peek("Header")?.ApplyTo(hs, f)
+            Dgv.ColumnHeadersDefaultCellStyle = hs
+            Dgv.ColumnHeadersVisible = L.Bands(0).ColHeadersVisible
+            Dgv.RowHeadersVisible = o.RowSelectors <> DefaultableBoolean.False
+            Dim rs As New DataGridViewCellStyle With {.BackColor = SystemColors.Control, .Font = f}
+            o.Peek("RowSelector")?.ApplyTo(rs, f)
+            Dgv.RowHeadersDefaultCellStyle = rs
+            Dim cs As New DataGridViewCellStyle With {.BackColor = SystemColors.Window, .ForeColor = SystemColors.ControlText, .Font = f,
+                .SelectionBackColor = SystemColors.Highlight, .SelectionForeColor = SystemColors.HighlightText}
+            o.Peek("Row")?.ApplyTo(cs, f)
+            o.Peek("Cell")?.ApplyTo(cs, f)
+            Dim sel = o.Peek("SelectedRow")
+            If sel IsNot Nothing AndAlso Not sel.BackColor.IsEmpty Then cs.SelectionBackColor = sel.BackColor
+            If sel IsNot Nothing AndAlso Not sel.ForeColor.IsEmpty Then cs.SelectionForeColor = sel.ForeColor
+            Dgv.DefaultCellStyle = cs
+            Dim alt As New DataGridViewCellStyle
+            o.Peek("RowAlternate")?.ApplyTo(alt, f)
+            Dgv.AlternatingRowsDefaultCellStyle = alt
+            Dgv.AllowUserToResizeRows = o.RowSizing <> RowSizing.Fixed
+            Dgv.MultiSelect = o.SelectTypeRow <> SelectType.Single
+            Dgv.AllowUserToDeleteRows = o.AllowDelete = DefaultableBoolean.True
+            If o.MinRowHeight > 0 Then
+                Dgv.RowTemplate.Height = o.MinRowHeight
+                For Each r As DataGridViewRow In Dgv.Rows
+                    r.Height = o.MinRowHeight
+                Next
+            End If
+            m_caption.Text = Text
+            m_caption.Visible = Text <> ""
+            m_caption.BackColor = SystemColors.ActiveCaption : m_caption.ForeColor = SystemColors.ActiveCaptionText : m_caption.Font = f
+            L.CaptionAppearance.ApplyTo(m_caption)
+            Dgv.Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            MyBase.OnTextChanged(e)
+            m_caption.Text = Text
+            m_caption.Visible = Text <> ""
+        End Sub
+
+        Friend Overrides ReadOnly Property RowSelectorWidth As Integer
+            Get
+                Return If(Dgv.RowHeadersVisible, Dgv.RowHeadersWidth, 0)
+            End Get
+        End Property
+
+        Friend Overrides Function IsRowSelected(row As UltraGridRow) As Boolean
+            Return row.Index < Dgv.Rows.Count AndAlso Dgv.Rows(row.Index).Selected
+        End Function
+
+        Friend Overrides Sub SelectRow(row As UltraGridRow, selected As Boolean)
+            If row.Index < Dgv.Rows.Count Then Dgv.Rows(row.Index).Selected = selected
+        End Sub
+
+        Friend Overrides Function EditText(cell As UltraGridCell) As String
+            Dim cc = Dgv.CurrentCell
+            If cc Is Nothing OrElse Not Dgv.IsCurrentCellInEditMode OrElse cc.RowIndex <> cell.Row.Index Then Return Nothing
+            If Not String.Equals(Dgv.Columns(cc.ColumnIndex).Name, cell.Column.Key, StringComparison.OrdinalIgnoreCase) Then Return Nothing
+            Return If(Dgv.EditingControl?.Text, "")
+        End Function
+
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Dim r = Dgv.CurrentRow
+                Return If(r Is Nothing OrElse r.Index >= Rows.Count, Nothing, Rows(r.Index))
+            End Get
+            Set(value As UltraGridRow)
+                If value Is Nothing Then
+                    Dgv.CurrentCell = Nothing
+                Else
+                    Dim c = Dgv.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+                    If c IsNot Nothing AndAlso Dgv.Rows(value.Index).Visible Then Dgv.CurrentCell = Dgv.Rows(value.Index).Cells(c.Index)
+                End If
+            End Set
+        End Property
+
+        Public ReadOnly Property ActiveCell As UltraGridCell
+            Get
+                Dim cc = Dgv.CurrentCell
+                If cc Is Nothing OrElse cc.RowIndex >= Rows.Count Then Return Nothing
+                Dim mc = ModelColumn(cc.ColumnIndex)
+                Return If(mc Is Nothing, Nothing, Rows(cc.RowIndex).CellOf(mc))
+            End Get
+        End Property
+
+        Public Sub BeginUpdate()
+            Dgv.SuspendLayout()
+        End Sub
+
+        Public Sub EndUpdate()
+            Dgv.ResumeLayout()
+            Dgv.Invalidate()
+        End Sub
+
+        Public Sub SuspendRowSynchronization()
+            m_suspend += 1
+        End Sub
+
+        Public Sub ResumeRowSynchronization()
+            m_suspend = Math.Max(0, m_suspend - 1)
+            If m_suspend = 0 Then Rows.Sync(False) : RowStatesChanged()
+        End Sub
+
+        Public Sub PerformAction(action As UltraGridAction)
+            If action = UltraGridAction.ExitEditMode Then Dgv.EndEdit()
+        End Sub
+
+        ''' <summary>Commits the cell being edited and the current row to the bound data.</summary>
+        Public Sub UpdateData()
+            Dgv.EndEdit()
+            If Data IsNot Nothing AndAlso BindingContext IsNot Nothing Then BindingContext(Data).EndCurrentEdit()
+        End Sub
+
+        Private Sub Dgv_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles Dgv.CellFormatting
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.RowIndex >= Rows.Count Then Return
+            Dim c = ModelColumn(e.ColumnIndex)
+            If c Is Nothing Then Return
+            Dim r = Rows(e.RowIndex)
+            If Not TypeOf Dgv.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell AndAlso (c.EditorIfAny?.DataFilter IsNot Nothing OrElse c.EditorComponent IsNot Nothing) Then
+                e.Value = UltraGridCell.DisplayText(c, e.Value, Nothing) : e.FormattingApplied = True
+            End If
+            c.CellAppearanceIfAny?.ApplyTo(e.CellStyle, Font)
+            r.AppearanceIfAny?.ApplyTo(e.CellStyle, Font)
+            If c.CellActivation = Activation.Disabled Then e.CellStyle.ForeColor = SystemColors.GrayText
+        End Sub
+
+        Private Sub Dgv_CellParsing(sender As Object, e As DataGridViewCellParsingEventArgs) Handles Dgv.CellParsing
+            Dim c = ModelColumn(e.ColumnIndex)
+            If c?.EditorIfAny?.DataFilter Is Nothing Then Return
+            e.Value = c.EditorIfAny.ParseText(CStr(e.Value)) : e.ParsingApplied = True
+        End Sub
+
+        Private Sub Dgv_CurrentCellChanged(sender As Object, e As EventArgs) Handles Dgv.CurrentCellChanged
+            Dim i As Integer = If(Dgv.CurrentRow Is Nothing, -1, Dgv.CurrentRow.Index)
+            If i = m_lastRow Then Return
+            m_lastRow = i
+            RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+        End Sub
+
+        Private Sub Dgv_SelectionChanged(sender As Object, e As EventArgs) Handles Dgv.SelectionChanged
+            RaiseEvent AfterSelectChange(Me, New AfterSelectChangeEventArgs)
+        End Sub
+
+        Private Sub Dgv_Scroll(sender As Object, e As ScrollEventArgs) Handles Dgv.Scroll
+            If e.ScrollOrientation = ScrollOrientation.VerticalScroll Then
+                RaiseEvent AfterRowRegionScroll(Me, New RowScrollRegionEventArgs)
+            Else
+                RaiseEvent AfterColRegionScroll(Me, New ColScrollRegionEventArgs)
+            End If
+        End Sub
+
+        ''' <summary>A value typed that the data refuses is told to the user with the grid's (customizable) texts.</summary>
+        Private Sub Dgv_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles Dgv.DataError
+            e.ThrowException = False
+            If (e.Context And (DataGridViewDataErrorContexts.Commit Or DataGridViewDataErrorContexts.Parsing)) = 0 Then Return
+            Dim r = Resources.Customizer
+            MessageBox.Show(String.Format(r.GetString("DataErrorCellUpdateUnableToUpdateValue", "Unable to update the data value: {0}"), e.Exception?.Message),
+                            r.GetString("DataErrorMessageTitle", "Data Error"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Sub
+    End Class
+
+    ''' <summary>A control that offers the bound rows as a list of values (DisplayMember shown, ValueMember kept).</summary>
+    Public Class UltraDropDownBase
+        Inherits UltraGridBase
+        Implements IValueList
+        Private m_display As String = ""
+        Private m_value As String = ""
+        Public Property MinDropDownItems As Integer
+
+        Public Overridable Property DisplayMember As String
+            Get
+                Return m_display
+            End Get
+            Set(value As String)
+                m_display = If(value, "")
+            End Set
+        End Property
+
+        Public Overridable Property ValueMember As String
+            Get
+                Return m_value
+            End Get
+            Set(value As String)
+                m_value = If(value, "")
+            End Set
+        End Property
+
+        Public Overridable Property MaxDropDownItems As Integer = 8
+
+        Friend Function MemberOrFirst(member As String) As String
+            If member <> "" OrElse DisplayLayout.Bands(0).Columns.Count = 0 Then Return member
+            Return DisplayLayout.Bands(0).Columns(0).Key
+        End Function
+
+        Public Function GetListItems() As IList(Of ValueListItem) Implements IValueList.GetListItems
+            Dim vm = MemberOrFirst(ValueMember), dm = MemberOrFirst(DisplayMember)
+            Dim items As New List(Of ValueListItem)
+            For Each r As UltraGridRow In Rows
+                items.Add(New ValueListItem With {.DataValue = r.Cells(vm).Value, .DisplayText = r.Cells(dm).Text})
+            Next
+            Return items
+        End Function
+    End Class
+
+    ''' <summary>A list of values for grid columns; not shown itself.</summary>
+    Public Class UltraDropDown
+        Inherits UltraDropDownBase
+
+        Public Sub New()
+            Visible = False
+        End Sub
+    End Class
+
+    ''' <summary>A ComboBox over the bound rows: shows DisplayMember, Value is the chosen row's ValueMember.</summary>
+    Public Class UltraCombo
+        Inherits UltraDropDownBase
+        Public Event ValueChanged As EventHandler
+        Friend WithEvents Box As New ComboBox With {.Dock = DockStyle.Fill, .DropDownStyle = ComboBoxStyle.DropDown}
+        Public Property CharacterCasing As CharacterCasing
+        Public Property UseFlatMode As DefaultableBoolean
+        Private m_lastIndex As Integer = -1
+
+        Public Sub New()
+            Controls.Add(Box)
+            Height = Box.Height
+        End Sub
+
+        Public Overrides Property DisplayMember As String
+            Get
+                Return MyBase.DisplayMember
+            End Get
+            Set(value As String)
+                MyBase.DisplayMember = value
+                If Data IsNot Nothing Then ShowList()
+            End Set
+        End Property
+
+        Public Overrides Property ValueMember As String
+            Get
+                Return MyBase.ValueMember
+            End Get
+            Set(value As String)
+                MyBase.ValueMember = value
+                If Data IsNot Nothing Then ShowList()
+            End Set
+        End Property
+
+        Public Overrides Property MaxDropDownItems As Integer
+            Get
+                Return Box.MaxDropDownItems
+            End Get
+            Set(value As Integer)
+                Box.MaxDropDownItems = Math.Max(1, Math.Min(100, value))
+            End Set
+        End Property
+
+        Public Property DropDownStyle As UltraComboStyle
+            Get
+                Return If(Box.DropDownStyle = ComboBoxStyle.DropDownList, UltraComboStyle.DropDownList, UltraComboStyle.DropDown)
+            End Get
+            Set(value As UltraComboStyle)
+                Box.DropDownStyle = If(value = UltraComboStyle.DropDownList, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+            End Set
+        End Property
+
+        Friend Overrides Sub ShowList()
+            Box.DataSource = Nothing
+            Box.DisplayMember = MemberOrFirst(DisplayMember)
+            Box.ValueMember = MemberOrFirst(ValueMember)
+            Box.DataSource = Data
+            Box.SelectedIndex = -1
+            m_lastIndex = -1
+        End Sub
+
+        ''' <summary>The drop-down is as wide as the shown columns.</summary>
+        Friend Overrides Sub ColumnsChanged()
+            Dim w As Integer = DisplayLayout.Bands(0).Columns.InOrder.Where(Function(c) Not c.Hidden).Sum(Function(c) c.Width)
+            Box.DropDownWidth = Math.Max(Math.Max(Width, 1), w)
+        End Sub
+
+        Friend Overrides Sub LookChanged()
+            Dim ra = DisplayLayout.Override.Peek("Row")
+            If ra IsNot Nothing AndAlso Not ra.BackColor.IsEmpty Then Box.BackColor = ra.BackColor
+        End Sub
+
+        Public ReadOnly Property SelectedRow As UltraGridRow
+            Get
+                Return If(Box.SelectedIndex >= 0 AndAlso Box.SelectedIndex < Rows.Count, Rows(Box.SelectedIndex), Nothing)
+            End Get
+        End Property
+
+        Friend Overrides Function IsRowSelected(row As UltraGridRow) As Boolean
+            Return SelectedRow Is row
+        End Function
+
+        Friend Overrides Sub SelectRow(row As UltraGridRow, selected As Boolean)
+            If selected Then Box.SelectedIndex = row.Index Else If SelectedRow Is row Then Box.SelectedIndex = -1
+        End Sub
+
+        ''' <summary>The chosen row's ValueMember value (the typed text when no row is chosen); setting it chooses the row with that value.</summary>
+        Public Property Value As Object
+            Get
+                Dim r = SelectedRow
+                If r Is Nothing Then Return If(Box.Text = "", Nothing, Box.Text)
+                Return r.Cells(MemberOrFirst(ValueMember)).Value
+            End Get
+            Set(value As Object)
+                Dim vm = MemberOrFirst(ValueMember), found As Integer = -1
+                If value IsNot Nothing AndAlso Not IsDBNull(value) AndAlso vm <> "" Then
+                    For i As Integer = 0 To Rows.Count - 1
+                        Dim v = Rows(i).Cells(vm).Value
+                        If Object.Equals(v, value) OrElse (Not IsDBNull(v) AndAlso v.ToString = value.ToString) Then found = i : Exit For
+                    Next
+                End If
+                Box.SelectedIndex = found
+            End Set
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return Box.Text
+            End Get
+            Set(value As String)
+                Box.Text = value
+            End Set
+        End Property
+
+        Public Sub PerformAction(action As UltraComboAction)
+            If action = UltraComboAction.Dropdown Then Box.DroppedDown = Not Box.DroppedDown
+        End Sub
+
+        Private Sub Box_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Box.SelectedIndexChanged
+            If Box.SelectedIndex = m_lastIndex Then Return
+            m_lastIndex = Box.SelectedIndex
+            RaiseEvent ValueChanged(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+End Namespace
