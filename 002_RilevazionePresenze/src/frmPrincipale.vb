@@ -40,13 +40,13 @@ Public Class frmPrincipale
     '/////////////////////////////////////////////////////////////////////////////////////
     Private Sub init()
         Try
-            Call ISIADOLibs.VELVOVOConn.CloseOpenDbConnectionFORCED(0)
+            Call ISIADOLibs.ISIConn.CloseOpenDbConnectionFORCED(0)
             ulb31.Groups("Utilità").Items.Remove(ulb31.Groups("Utilità").Items("Teleassistenza"))
 
             If System.IO.File.Exists(g.PresenzeDbFileName) Then
                 ' The lock screen is only enabled if the presence database file exists and the
                 ' option is set. The default is "false".
-                useLockScreen = CBool(ISIADOLibs.VELVOVOOpzioni.GetValoreOpzioni(Principale.PresenzeDbVELVOVOConn, "RilevazionePresenze", "useAutoLockScreen", "false", False))
+                useLockScreen = CBool(ISIADOLibs.ISIOpzioni.GetValoreOpzioni(Principale.PresenzeDbISIConn, "RilevazionePresenze", "useAutoLockScreen", "false", False))
             End If
 
             If g.DebugCompile = False Then
@@ -62,7 +62,7 @@ Public Class frmPrincipale
             End If
 
 
-            Call ISIADOLibs.VELVOVOConn.CloseOpenDbConnectionFORCED(0)
+            Call ISIADOLibs.ISIConn.CloseOpenDbConnectionFORCED(0)
         Catch ex As Exception
             ErrorLog.Log("Errore INIT frmPrincipale", ex, False, "", True, True, False)
         End Try
@@ -82,7 +82,7 @@ Public Class frmPrincipale
             Me.ulb31.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             If "DEBUGTEST" = e.Item.Tag.ToString Then
-                Dim frmSceltaLezText As New frmSceltaLezione(Principale.PresenzeDbVELVOVOConn.getConnection)
+                Dim frmSceltaLezText As New frmSceltaLezione(Principale.PresenzeDbISIConn.getConnection)
                 frmSceltaLezText.Show()
                 ' This form is not kept in oFrmAttiva, so its close never reaches
                 ' oFrmAttiva_Closed.
@@ -105,13 +105,13 @@ Public Class frmPrincipale
                 Me.oFrmAttiva.Dispose()
             End If
             tagFrmAttiva = e.Item.Tag.ToString
-            ISIADOLibs.VELVOVOConn.CloseOpenDbConnectionFORCED(0)
+            ISIADOLibs.ISIConn.CloseOpenDbConnectionFORCED(0)
             Select Case e.Item.Tag.ToString
                 Case "DEBUGTEST"
 
                 Case "ImportazioneDati"
 
-                    Me.oFrmAttiva = New frmImportazione(Principale.PresenzeDbVELVOVOConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+                    Me.oFrmAttiva = New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
 
                 Case "Rilevazione"
                     Me.oFrmAttiva = New Rilevazione.frmPreparaRilevazioneSemplice
@@ -120,11 +120,11 @@ Public Class frmPrincipale
 
 
                 Case "PresenzeRilevate"
-                    Me.oFrmAttiva = New frmMostraPresenze2(Principale.PresenzeDbVELVOVOConn.getConnection, -1, -1, True)
+                    Me.oFrmAttiva = New frmMostraPresenze2(Principale.PresenzeDbISIConn.getConnection, -1, -1, True)
 
 
                 Case "Esportazione"
-                    Me.oFrmAttiva = New frmEsportazione(Principale.PresenzeDbVELVOVOConn.getConnection)
+                    Me.oFrmAttiva = New frmEsportazione(Principale.PresenzeDbISIConn.getConnection)
 
 
                 Case "Blocca Programma"
@@ -146,7 +146,7 @@ Public Class frmPrincipale
                 Case "Config Debug"
                     Me.oFrmAttiva = New frmOpzioniAvanzate
                 Case "TrasferisciPresenzeExtra"
-                    Me.oFrmAttiva = New frmTrasferisciPresenzeExtra(Principale.PresenzeDbVELVOVOConn.getConnection)
+                    Me.oFrmAttiva = New frmTrasferisciPresenzeExtra(Principale.PresenzeDbISIConn.getConnection)
 
                 Case "InfoVersione"
                     ' The splash is modal and untracked. The tag is cleared so choosing it again
@@ -158,7 +158,7 @@ Public Class frmPrincipale
                 Case "TestSeriali"
                     Me.oFrmAttiva = New RilevazionePresenze.fmrSerialPortTester
                 Case "NascondiLezioni"
-                    Me.oFrmAttiva = New RilevazionePresenze.frmNascondiLezione(Principale.PresenzeDbVELVOVOConn.getConnection)
+                    Me.oFrmAttiva = New RilevazionePresenze.frmNascondiLezione(Principale.PresenzeDbISIConn.getConnection)
                 Case "Esci"
                     Me.Close()
                     Exit Sub
@@ -316,7 +316,7 @@ Public Class frmPrincipale
             ' Closes caused by switching panels in code are ignored here; only a close by the
             ' panel itself (or by the main form closing) is handled.
             If Me.eventsFrmAttivaEnabled = False Then Exit Sub
-            ISIADOLibs.VELVOVOConn.CloseOpenDbConnectionFORCED(0)
+            ISIADOLibs.ISIConn.CloseOpenDbConnectionFORCED(0)
             Me.tagFrmAttiva = ""
             Me.oFrmAttiva = Nothing
             Me.ulb31.Enabled = True
