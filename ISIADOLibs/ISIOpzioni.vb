@@ -3,7 +3,7 @@
 ''' for long values): read with a default when missing, written as an update or, the first time, an insert.
 ''' </summary>
 Public Class ISIOpzioni
-    Public Shared Function GetValoreOpzioni(ByVal conn As ISIConn, ByVal Sezione As String, ByVal Nome As String, ByVal Predefinito As Object, ByVal Memo As Boolean) As Object
+    Public Shared Function GetValoreOpzioni(ByVal conn As ISIConn, ByVal Sezione As String, ByVal Nome As String, ByVal Predefinito As Object, Optional ByVal Memo As Boolean = False) As Object
         Using cmd As New OleDbCommand("SELECT " & If(Memo, "ValoreMemo", "Valore") & " FROM Z_Opzioni WHERE Gruppo = ? AND Nome = ?", conn.getConnection)
             cmd.Parameters.AddWithValue("Gruppo", Sezione)
             cmd.Parameters.AddWithValue("Nome", Nome)
@@ -12,12 +12,13 @@ Public Class ISIOpzioni
         End Using
     End Function
 
-    Public Shared Sub SetValoreOpzioni(ByVal conn As ISIConn, ByVal Sezione As String, ByVal Nome As String, ByVal Valore As String, ByVal Descrizione As String, ByVal ValoreMemo As String, ByVal Memo As Boolean)
+    Public Shared Function SetValoreOpzioni(ByVal conn As ISIConn, ByVal Sezione As String, ByVal Nome As String, ByVal Valore As String, Optional ByVal Descrizione As String = "", Optional ByVal ValoreMemo As String = "", Optional ByVal Memo As Boolean = False) As Boolean
         Dim values As Object() = {Descrizione, If(Memo, Nothing, Valore), If(Memo, Valore, ValoreMemo), Sezione, Nome}
         If Execute(conn, "UPDATE Z_Opzioni SET Descrizione = ?, Valore = ?, ValoreMemo = ? WHERE Gruppo = ? AND Nome = ?", values) = 0 Then
-            Execute(conn, "INSERT INTO Z_Opzioni (Descrizione, Valore, ValoreMemo, Gruppo, Nome) VALUES (?, ?, ?, ?, ?)", values)
+            Return Execute(conn, "INSERT INTO Z_Opzioni (Descrizione, Valore, ValoreMemo, Gruppo, Nome) VALUES (?, ?, ?, ?, ?)", values) = 1
         End If
-    End Sub
+        Return True
+    End Function
 
     Private Shared Function Execute(ByVal conn As ISIConn, ByVal sql As String, ByVal values As Object()) As Integer
         Using cmd As New OleDbCommand(sql, conn.getConnection)

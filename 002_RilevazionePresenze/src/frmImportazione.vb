@@ -515,6 +515,16 @@ Public Class frmImportazione
     End Sub
 
 
+    ''' <summary>True when the DAO database has a table (or saved query) of that name.</summary>
+    Private Function ExistDaoTable(ByVal pTableName As String, ByVal pDaoDb As DAO.Database) As Boolean
+        Try
+            pDaoDb.OpenRecordset("SELECT * FROM [" & pTableName & "] WHERE 1=0", DAO.RecordsetTypeEnum.dbOpenSnapshot).Close()
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
     ''' <summary>
     ''' A pIdEdizione above 0 limits the delete and the copy to that edition. A value of 0 or less
     ''' replaces the whole table. The steps run in order: delete rows, optionally drop the table,

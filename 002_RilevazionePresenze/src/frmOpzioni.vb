@@ -109,7 +109,7 @@ Public Class frmOpzioni
 
 
             ' ************************************* ATTIVO IL TIMER ************************************************
-            Presenze.Rilevazione.GetAndCheckAutoLockTimer()
+            g.GetAndCheckAutoLockTimer()
 
             MsgBox("Configurazione salvata!", MsgBoxStyle.Information)
 

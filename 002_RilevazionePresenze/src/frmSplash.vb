@@ -34,7 +34,7 @@ Public Class frmSplash
         System.Diagnostics.Process.Start(e.Link.LinkData.ToString)
     End Sub
     Private Sub ApplyNuovoLogo()
-        uLblBanner.Appearance.Image = My.Resources.BannerLoginFPC_noLogo_788
+        uLblBanner.Appearance.Image = My.Resources.BannerLoginDRAVOLIX_noLogo_788
         UltraPictureBox1.Image = My.Resources.LogoIxvebex5_224
     End Sub
 End Class

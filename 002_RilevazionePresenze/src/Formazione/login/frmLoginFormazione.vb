@@ -322,7 +322,7 @@ Public Class frmLoginFormazione
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub ApplyNuovoLogo()
-        UltraPictureBox1.Image = My.Resources.BannerLoginFPC_LogoAlto_788
+        UltraPictureBox1.Image = My.Resources.BannerLoginDRAVOLIX_LogoAlto_788
     End Sub
 End Class
 End Namespace

@@ -86,7 +86,7 @@ Partial Public Class frmRichiestaPassword
             ' txtPassword is read-only, so the on-screen keyboard is the only way to enter text.
             Tastiera.BindedTextBox = txtPassword
 
-            AutoCloseFormCountDownTimer = New AutoCloseFormTimer(Me, globalVariables.FormTimeOut, True)
+            AutoCloseFormCountDownTimer = New AutoCloseFormTimer(Me, g.FormTimeOut, True)
 
         Catch ex As Exception
             ErrorLog.Log("Errore Init", ex, False, "", True, True, False)

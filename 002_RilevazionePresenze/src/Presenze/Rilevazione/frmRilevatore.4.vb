@@ -249,8 +249,8 @@ Namespace Presenze.Rilevazione
                 ' The shared connection is used under its own lock. The command and adapter are
                 ' disposed inside the lock, after Fill has copied the rows into
                 ' TableEdizionePresenze.
-                SyncLock PresenzeDbVELVOVOConn.getConnection
-                    EdizPresenzeDbCmd.Connection = PresenzeDbVELVOVOConn.getConnection
+                SyncLock PresenzeDbISIConn.getConnection
+                    EdizPresenzeDbCmd.Connection = PresenzeDbISIConn.getConnection
                     EdizPresenzeDbCmd.CommandType = CommandType.Text
                     ' Only swipes on lessons open right now are read. Sorting by Ora DESC and then
                     ' IDEdizionePresenze DESC puts this person's most recent swipe in row 0, and

@@ -107,9 +107,9 @@ Partial Public Class frmRilevatore
             ' plain concatenation, so it must end with a directory separator. An empty name tests
             ' the folder itself, which File.Exists does not report as a file, so the next choice
             ' is tried.
-            If Io.File.Exists(RilevazionePresenze.CurrApp.FotoProfessionistiPath & NomeFotoCdMatr) Then
+            If Io.File.Exists(g.FotoProfessionistiPath & NomeFotoCdMatr) Then
                 RetNomeImmagine = NomeFotoCdMatr
-            ElseIf Io.File.Exists(RilevazionePresenze.CurrApp.FotoProfessionistiPath & NomeFotoIDPersona) Then
+            ElseIf Io.File.Exists(g.FotoProfessionistiPath & NomeFotoIDPersona) Then
                 RetNomeImmagine = NomeFotoIDPersona
             Else
                 RetNomeImmagine = ""
@@ -209,9 +209,9 @@ Partial Public Class frmRilevatore
             Else
                 NomeFotoCdMatr = ""
             End If
-            If Io.File.Exists(RilevazionePresenze.CurrApp.FotoProfessionistiPath & NomeFotoCdMatr) Then
+            If Io.File.Exists(g.FotoProfessionistiPath & NomeFotoCdMatr) Then
                 RetNomeImmagine = NomeFotoCdMatr
-            ElseIf Io.File.Exists(RilevazionePresenze.CurrApp.FotoProfessionistiPath & NomeFotoIDPersona) Then
+            ElseIf Io.File.Exists(g.FotoProfessionistiPath & NomeFotoIDPersona) Then
                 RetNomeImmagine = NomeFotoIDPersona
             Else
                 RetNomeImmagine = ""
