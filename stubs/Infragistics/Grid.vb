@@ -213,6 +213,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             Dgv.SelectionMode = DataGridViewSelectionMode.FullRowSelect
             Dgv.EnableHeadersVisualStyles = False
             Dgv.RowHeadersWidth = 24
+            Dgv.AutoGenerateColumns = False
             Controls.Add(Dgv)
             Controls.Add(m_caption)
         End Sub
@@ -222,7 +223,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         End Sub
 
         Friend Overrides Sub ShowList()
-            Dgv.DataSource = Data
+            BuildColumns()
         End Sub
 
         Friend Overrides Sub OnLayoutReady()
@@ -246,25 +247,43 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             Return If(i < 0, Nothing, cols(i))
         End Function
 
+        ''' <summary>Makes the DataGridView's columns, in the shown order, and binds it to the rows again.</summary>
+        Private Sub BuildColumns()
+            Dim cur As Integer = If(Dgv.CurrentRow Is Nothing, -1, Dgv.CurrentRow.Index)
+            Dgv.DataSource = Nothing
+            Dgv.Columns.Clear()
+            If Data Is Nothing Then Return
+            For Each c As UltraGridColumn In DisplayLayout.Bands(0).Columns.InOrder
+                Dim dc As DataGridViewColumn
+                If c.ValueList IsNot Nothing Then
+                    dc = New DataGridViewComboBoxColumn With {.DisplayMember = "DisplayText", .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat,
+                                                              .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, .DataSource = c.ValueList.GetListItems().ToList()}
+                ElseIf c.DataType Is GetType(Boolean) Then
+                    dc = New DataGridViewCheckBoxColumn
+                Else
+                    dc = New DataGridViewTextBoxColumn
+                End If
+                dc.Name = c.Key : dc.DataPropertyName = c.Key
+                Dgv.Columns.Add(dc)
+            Next
+            Dgv.DataSource = Data
+            If cur >= 0 AndAlso cur < Rows.Count Then ActiveRow = Rows(cur)
+        End Sub
+
         ''' <summary>Shows the columns' captions, order, widths, hiding, editing, formats and lists.</summary>
         Friend Overrides Sub ColumnsChanged()
             If m_init OrElse m_batch > 0 OrElse Data Is Nothing Then Return
-            Dim band = DisplayLayout.Bands(0)
+            Dim band = DisplayLayout.Bands(0), order = band.Columns.InOrder
+            Dim same As Boolean = Dgv.Columns.Count = order.Count
+            For i As Integer = 0 To order.Count - 1
+                If Not same Then Exit For
+                same = Dgv.Columns(i).Name = order(i).Key AndAlso (order(i).ValueList IsNot Nothing) = (TypeOf Dgv.Columns(i) Is DataGridViewComboBoxColumn)
+            Next
+            If Not same Then BuildColumns() : RowStatesChanged()
             Dim sortable As Boolean = band.Override.HeaderClickAction <> HeaderClickAction.Default
-            For Each c As UltraGridColumn In band.Columns
-                Dim dc As DataGridViewColumn = Col(c.Key)
-                If dc Is Nothing Then Continue For
-                If c.ValueList IsNot Nothing Then
-                    Dim cc = TryCast(dc, DataGridViewComboBoxColumn)
-                    If cc Is Nothing Then
-                        cc = New DataGridViewComboBoxColumn With {.Name = dc.Name, .DataPropertyName = dc.DataPropertyName, .DisplayMember = "DisplayText",
-                                                                  .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat, .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}
-                        Dim at As Integer = dc.Index
-                        Dgv.Columns.RemoveAt(at) : Dgv.Columns.Insert(at, cc)
-                        dc = cc
-                    End If
-                    cc.DataSource = c.ValueList.GetListItems().ToList()
-                End If
+            For i As Integer = 0 To Math.Min(order.Count, Dgv.Columns.Count) - 1
+                Dim c = order(i), dc = Dgv.Columns(i)
+                If c.ValueList IsNot Nothing Then DirectCast(dc, DataGridViewComboBoxColumn).DataSource = c.ValueList.GetListItems().ToList()
                 dc.HeaderText = c.Header.Caption
                 dc.Visible = Not c.Hidden
                 dc.Width = Math.Max(c.Width, dc.MinimumWidth)
@@ -273,33 +292,33 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                 dc.DefaultCellStyle.Format = If(c.Format, "")
                 dc.DefaultCellStyle.WrapMode = If(c.CellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
             Next
-            For i As Integer = 0 To band.Columns.InOrder.Count - 1
-                Dim dc = Col(band.Columns.InOrder(i).Key)
-                If dc IsNot Nothing Then dc.DisplayIndex = Math.Min(i, Dgv.Columns.Count - 1)
-            Next
         End Sub
 
         ''' <summary>Hides the rows that are hidden or filtered out; gives cells with their own list a drop-down.</summary>
         Friend Overrides Sub RowStatesChanged()
             If m_init OrElse m_batch > 0 OrElse Data Is Nothing Then Return
-            For i As Integer = 0 To Math.Min(Rows.Count, Dgv.Rows.Count) - 1
-                Dim r As UltraGridRow = Rows(i), dr As DataGridViewRow = Dgv.Rows(i)
-                Dim show As Boolean = Not r.HiddenResolved
-                If dr.Visible <> show Then
-                    If Not show AndAlso dr.Index = If(Dgv.CurrentCell?.RowIndex, -1) Then Dgv.CurrentCell = Nothing
-                    Try
-                        dr.Visible = show
-                    Catch ex As InvalidOperationException
-                        Dim cm = DirectCast(BindingContext(Data), CurrencyManager)
-                        cm.SuspendBinding() : dr.Visible = show : cm.ResumeBinding()
-                    End Try
-                End If
-                For Each cell In r.MadeCells
+            Dim show As Boolean() = Enumerable.Range(0, Rows.Count).Select(Function(i) Not Rows(i).HiddenResolved).ToArray()
+            Dim first As Integer = Array.IndexOf(show, True)
+            ' The DataGridView cannot hide the row at the list's position: with no row to show it is unbound.
+            If first < 0 Then
+                Dgv.DataSource = Nothing
+                Return
+            End If
+            If Dgv.DataSource Is Nothing Then Dgv.DataSource = Data
+            Dim n As Integer = Math.Min(show.Length, Dgv.Rows.Count)
+            For i As Integer = 0 To n - 1
+                If show(i) AndAlso Not Dgv.Rows(i).Visible Then Dgv.Rows(i).Visible = True
+            Next
+            Dim cm = TryCast(Dgv.BindingContext?(Data), CurrencyManager)
+            If cm IsNot Nothing AndAlso cm.Position >= 0 AndAlso cm.Position < show.Length AndAlso Not show(cm.Position) Then cm.Position = first
+            For i As Integer = 0 To n - 1
+                If Not show(i) AndAlso Dgv.Rows(i).Visible Then Dgv.Rows(i).Visible = False
+                For Each cell In Rows(i).MadeCells
                     If Not cell.HasOwnList Then Continue For
                     Dim dc = Col(cell.Column.Key)
-                    If dc Is Nothing OrElse TypeOf dr.Cells(dc.Index) Is DataGridViewComboBoxCell Then Continue For
-                    dr.Cells(dc.Index) = New DataGridViewComboBoxCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
-                                                                          .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
+                    If dc Is Nothing OrElse TypeOf Dgv.Rows(i).Cells(dc.Index) Is DataGridViewComboBoxCell Then Continue For
+                    Dgv.Rows(i).Cells(dc.Index) = New DataGridViewComboBoxCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
+                                                                                   .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
                 Next
             Next
         End Sub
@@ -348,6 +367,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             MyBase.OnTextChanged(e)
+            If m_caption Is Nothing Then Return
             m_caption.Text = Text
             m_caption.Visible = Text <> ""
         End Sub
@@ -382,8 +402,8 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                 If value Is Nothing Then
                     Dgv.CurrentCell = Nothing
                 Else
-                    Dim c = Dgv.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
-                    If c IsNot Nothing AndAlso Dgv.Rows(value.Index).Visible Then Dgv.CurrentCell = Dgv.Rows(value.Index).Cells(c.Index)
+                    Dim c = Dgv.Columns.Cast(Of DataGridViewColumn).Where(Function(x) x.Visible).OrderBy(Function(x) x.DisplayIndex).FirstOrDefault()
+                    If c IsNot Nothing AndAlso value.Index < Dgv.Rows.Count AndAlso Dgv.Rows(value.Index).Visible Then Dgv.CurrentCell = Dgv.Rows(value.Index).Cells(c.Index)
                 End If
             End Set
         End Property
@@ -499,7 +519,16 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        Public Overridable Property MaxDropDownItems As Integer = 8
+        Private m_max As Integer = 8
+
+        Public Overridable Property MaxDropDownItems As Integer
+            Get
+                Return m_max
+            End Get
+            Set(value As Integer)
+                m_max = value
+            End Set
+        End Property
 
         Friend Function MemberOrFirst(member As String) As String
             If member <> "" OrElse DisplayLayout.Bands(0).Columns.Count = 0 Then Return member
@@ -632,10 +661,10 @@ Namespace Global.Infragistics.Win.UltraWinGrid
 
         Public Overrides Property Text As String
             Get
-                Return Box.Text
+                Return If(Box Is Nothing, MyBase.Text, Box.Text)
             End Get
             Set(value As String)
-                Box.Text = value
+                If Box Is Nothing Then MyBase.Text = value Else Box.Text = value
             End Set
         End Property
 
