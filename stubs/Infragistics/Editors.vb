@@ -363,6 +363,7 @@ Namespace Global.Infragistics.Win.UltraWinEditors
         Private m_index As Integer = -1
         Private m_origin As Point
         Private m_spaceV As Integer = 2, m_spaceH As Integer = 8
+        Private m_init As Boolean
         Public Property UseFlatMode As DefaultableBoolean
         Public Property UseOsThemes As DefaultableBoolean
         Public Property ItemAppearance As Appearance
@@ -438,7 +439,7 @@ Namespace Global.Infragistics.Win.UltraWinEditors
                 For i As Integer = 0 To Controls.Count - 1
                     DirectCast(Controls(i), RadioButton).Checked = (i = value)
                 Next
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                If Not m_init Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -482,9 +483,11 @@ Namespace Global.Infragistics.Win.UltraWinEditors
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            m_init = True
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            m_init = False
             Rebuild()
         End Sub
     End Class

@@ -28,9 +28,14 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                 Next
             End If
             m_list = list : m_byData = byData
-            For Each r In If(fireAll, list, fresh)
-                m_grid.OnInitializeRow(r)
-            Next
+            m_grid.m_batch += 1
+            Try
+                For Each r In If(fireAll, list, fresh)
+                    m_grid.OnInitializeRow(r)
+                Next
+            Finally
+                m_grid.m_batch -= 1
+            End Try
         End Sub
 
         Public ReadOnly Property Count As Integer
@@ -114,7 +119,10 @@ Namespace Global.Infragistics.Win.UltraWinGrid
 
         Public ReadOnly Property Appearance As Appearance
             Get
-                If m_app Is Nothing Then m_app = Grid.DisplayLayout.Watch(New Appearance)
+                If m_app Is Nothing Then
+                    m_app = New Appearance
+                    AddHandler m_app.Changed, Sub(s, e) Grid.Invalidate(True)
+                End If
                 Return m_app
             End Get
         End Property
