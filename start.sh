@@ -1,0 +1,37 @@
+#!/usr/bin/env bash
+# Starts RilevazionePresenze under Mono. On first use it creates the two databases (the local attendance database from
+# the program's schema, and the training database's stand-in with its sample data) in $RP_DATA (default
+# ~/RilevazionePresenze), points the registry entries that the program reads at them, and builds the program.
+set -euo pipefail
+cd "$(dirname "$0")"
+root=$(pwd)
+
+need=""
+command -v mono >/dev/null 2>&1 || need="$need mono-complete"
+command -v sqlite3 >/dev/null 2>&1 || need="$need sqlite3"
+command -v xvfb-run >/dev/null 2>&1 || need="$need xvfb xauth"
+if [ -n "$need" ]; then apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need; fi
+
+data="${RP_DATA:-$HOME/RilevazionePresenze}"
+mkdir -p "$data/FotoProfessionisti"
+[ -s "$data/PresenzeDb.mdb" ] || sqlite3 "$data/PresenzeDb.mdb" < 002_RilevazionePresenze/src/Database/PresenzeDb.sql
+[ -s "$data/AlboDb.mdb" ] || sqlite3 "$data/AlboDb.mdb" < stubs/AlboDb/AlboDb.sql
+
+# Mono keeps the registry as files; HKLM\SOFTWARE\VELVOVO Sviluppo Informatico\RilevazionePresenze holds the paths.
+key="/etc/mono/registry/LocalMachine/software/velvovo sviluppo informatico/rilevazionepresenze"
+if ! grep -q 'name="PresenzeDbPath"[^>]*>[^<]' "$key/values.xml" 2>/dev/null; then
+  mkdir -p "$key"
+  cat > "$key/values.xml" <<XML
+<values>
+<value name="AlboDbPath" type="string">$data/</value>
+<value name="AlboDbFileTitle" type="string">AlboDb.mdb</value>
+<value name="PresenzeDbPath" type="string">$data/</value>
+<value name="PresenzeDbFileTitle" type="string">PresenzeDb.mdb</value>
+</values>
+XML
+fi
+
+dotnet build 002_RilevazionePresenze/src/RilevazionePresenze.vbproj -c Release -nologo -v q -clp:ErrorsOnly
+export MONO_IOMAP=all
+cd 002_RilevazionePresenze/src/bin/Release/net48
+if [ -n "${DISPLAY:-}" ]; then exec mono RilevazionePresenze.exe; else exec xvfb-run -a mono RilevazionePresenze.exe; fi
