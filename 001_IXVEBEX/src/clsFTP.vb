@@ -129,7 +129,7 @@ Public Class clsFTP
             ' it): the size column of the file's listing stands in, "-rw-r--r-- 1 own grp SIZE ..."
             ' on Unix servers, "date time SIZE name" on Windows ones.
             Dim f() As String = Send(WebRequestMethods.Ftp.ListDirectoryDetails, uri).Split(New Char() {" "c, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-            Return CLng(If(f(0).Length = 10 AndAlso f.Length > 4, f(4), f(2)))
+            Return CLng(If(f(0).StartsWith("-"), f(4), f(2)))
         End Try
     End Function
 
