@@ -91,9 +91,85 @@ Namespace System.Data.OleDb
             Return tokens.Count - 1
         End Function
 
+        Private ReadOnly Keywords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+            "SELECT", "FROM", "WHERE", "AND", "OR", "NOT", "AS", "ON", "WHEN", "THEN", "ELSE", "CASE", "END", "LIKE", "IS",
+            "BETWEEN", "IN", "BY", "HAVING", "DISTINCT", "DISTINCTROW", "TOP", "SET", "VALUES", "JOIN", "UNION", "ORDER", "GROUP"}
+        Private ReadOnly Arithmetic As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"+", "-", "*", "/", "\", "^", "Mod"}
+
+        Private Function IsOperand(ByVal t As Token) As Boolean
+            Return t.Kind = Kind.Text OrElse t.Kind = Kind.Number OrElse t.Kind = Kind.Bracket OrElse t.Kind = Kind.JetDate OrElse
+                   (t.Kind = Kind.Word AndAlso Not Keywords.Contains(t.Text) AndAlso Not Arithmetic.Contains(t.Text))
+        End Function
+
+        ''' <summary>First token of the operand that ends at index i (an & binds looser than arithmetic).</summary>
+        Private Function OperandStart(ByVal tokens As List(Of Token), ByVal i As Integer) As Integer
+            Do
+                While i > 0 AndAlso tokens(i).Kind = Kind.Space : i -= 1 : End While
+                If tokens(i).Text = ")" Then
+                    Dim depth As Integer = 0
+                    Do
+                        If tokens(i).Text = ")" Then depth += 1
+                        If tokens(i).Text = "(" Then depth -= 1
+                        If depth = 0 Then Exit Do
+                        i -= 1
+                    Loop
+                    If i > 0 AndAlso tokens(i - 1).Kind = Kind.Word AndAlso Not Keywords.Contains(tokens(i - 1).Text) Then i -= 1
+                ElseIf Not IsOperand(tokens(i)) Then
+                    Return i + 1
+                End If
+                While i > 1 AndAlso tokens(i - 1).Text = "." : i -= 2 : End While          ' [Table].[Column]
+                Dim p = i - 1
+                While p > 0 AndAlso tokens(p).Kind = Kind.Space : p -= 1 : End While
+                If p < 1 OrElse Not Arithmetic.Contains(tokens(p).Text) Then Return i
+                i = p - 1
+            Loop
+        End Function
+
+        ''' <summary>Last token of the operand that starts at index i.</summary>
+        Private Function OperandEnd(ByVal tokens As List(Of Token), ByVal i As Integer) As Integer
+            Do
+                While i < tokens.Count - 1 AndAlso tokens(i).Kind = Kind.Space : i += 1 : End While
+                If tokens(i).Text = "+" OrElse tokens(i).Text = "-" Then i = NextToken(tokens, i)
+                If tokens(i).Text = "(" Then
+                    i = Closing(tokens, i)
+                ElseIf IsOperand(tokens(i)) Then
+                    Dim n = NextToken(tokens, i)
+                    If n > 0 AndAlso tokens(n).Text = "(" AndAlso tokens(i).Kind = Kind.Word Then i = Closing(tokens, n)
+                Else
+                    Return i - 1
+                End If
+                While i + 2 < tokens.Count AndAlso tokens(i + 1).Text = "." : i += 2 : End While
+                Dim op = NextToken(tokens, i)
+                If op < 0 OrElse Not Arithmetic.Contains(tokens(op).Text) Then Return i
+                i = op + 1
+            Loop
+        End Function
+
+        ''' <summary>Jet's & takes Null as empty text, SQLite's || gives Null: each operand is wrapped in ifnull(x, '').</summary>
+        Private Sub WrapConcatenations(ByVal tokens As List(Of Token))
+            Dim i As Integer = 0
+            While i < tokens.Count
+                If tokens(i).Text = "&" Then
+                    Dim previous = i - 1
+                    While previous > 0 AndAlso tokens(previous).Kind = Kind.Space : previous -= 1 : End While
+                    If tokens(previous).Text <> ",'')" Then                                ' not already the right side of an &
+                        Dim firstLeft = OperandStart(tokens, previous)
+                        tokens.Insert(previous + 1, New Token(Kind.Symbol, ",'')"))
+                        tokens.Insert(firstLeft, New Token(Kind.Symbol, "ifnull("))
+                        i += 2
+                    End If
+                    tokens.Insert(OperandEnd(tokens, i + 1) + 1, New Token(Kind.Symbol, ",'')"))
+                    tokens.Insert(i + 1, New Token(Kind.Symbol, "ifnull("))
+                    i += 1
+                End If
+                i += 1
+            End While
+        End Sub
+
         ''' <summary>Jet SQL to SQLite SQL. connection attaches the other databases that the SQL names.</summary>
         Friend Function Rewrite(ByVal sql As String, ByVal connection As OleDbConnection) As String
             Dim tokens = Tokenize(sql)
+            WrapConcatenations(tokens)
             Dim words = tokens.Where(Function(t) t.Kind = Kind.Word).Select(Function(t) t.Text.ToUpperInvariant()).ToList()
             Dim first As String = If(words.Count > 0, words(0), "")
             Dim isDdl As Boolean = (first = "CREATE" OrElse first = "ALTER") AndAlso words.Count > 1 AndAlso words(1) = "TABLE"
@@ -143,6 +219,23 @@ Namespace System.Data.OleDb
                                 If n >= 0 AndAlso tokens(n).Text = "(" Then
                                     t.Text = "("
                                     tokens(Closing(tokens, n)).Text = ") IS NULL)"
+                                End If
+                            Case "NOW", "DATE"
+                                If Not isDdl AndAlso (n < 0 OrElse tokens(n).Text <> "(") Then t.Text &= "()"   ' Jet calls them without ()
+                            Case "DFIRST"
+                                If n >= 0 AndAlso tokens(n).Text = "(" Then                   ' DFirst('field', 'table', 'criteria' & ...)
+                                    Dim close = Closing(tokens, n)
+                                    Dim args As New List(Of String) From {""}
+                                    For k As Integer = n + 1 To close - 1
+                                        Dim a = tokens(k)
+                                        If a.Text = "ifnull(" OrElse a.Text = ",'')" Then a.Text = "" : Continue For
+                                        If a.Text = "," AndAlso args.Count < 3 Then args.Add("") : Continue For
+                                        args(args.Count - 1) &= If(a.Kind = Kind.Text, a.Text.Substring(1, a.Text.Length - 2).Replace("''", "'"), If(a.Text = "&", "", a.Text))
+                                        a.Text = ""
+                                    Next
+                                    t.Text = "(" & Rewrite("SELECT " & args(0) & " FROM " & args(1) & If(args.Count > 2, " WHERE " & args(2), "") & " LIMIT 1", connection) & ")"
+                                    tokens(n).Text = ""
+                                    tokens(close).Text = ""
                                 End If
                             Case "DELETE"
                                 If n >= 0 AndAlso tokens(n).Text = "*" Then tokens(n).Text = ""

@@ -344,8 +344,12 @@ Namespace System.Data.OleDb
             End Using
         End Function
 
+        Public Shadows Function ExecuteReader(Optional ByVal behavior As CommandBehavior = CommandBehavior.Default) As OleDbDataReader
+            Return New OleDbDataReader(Build().ExecuteReader(behavior))
+        End Function
+
         Protected Overrides Function ExecuteDbDataReader(ByVal behavior As CommandBehavior) As DbDataReader
-            Return Build().ExecuteReader(behavior)
+            Return ExecuteReader(behavior)
         End Function
     End Class
 
