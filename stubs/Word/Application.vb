@@ -3,8 +3,12 @@
 
 Imports System.IO
 
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("IXVEBEX.Tests")>
+
 Public Class Application
     Friend ReadOnly Open As New List(Of Document)
+    ''' <summary>The document opened or added last by any instance: what the user would be looking at (for tests).</summary>
+    Friend Shared Latest As Document
     Public Property Visible As Boolean
     Public Property WindowState As WdWindowState
 
@@ -47,6 +51,7 @@ Public Class Documents
         Dim d As New Document(App)
         If TypeOf Template Is String AndAlso CStr(Template) <> "" Then d.Load(File.ReadAllText(CStr(Template)))
         App.Open.Add(d)
+        Application.Latest = d
         Return d
     End Function
 
@@ -63,6 +68,7 @@ Public Class Documents
         d.FullName = Path.GetFullPath(name)
         d.IsReadOnly = Document.Given([ReadOnly]) AndAlso CBool([ReadOnly])
         App.Open.Add(d)
+        Application.Latest = d
         Return d
     End Function
 End Class
