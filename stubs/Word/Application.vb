@@ -163,6 +163,7 @@ Public Class Find
         Dim body = Doc.Body.Text
         Dim part = body.Substring(Sel.Start, Sel.End - Sel.Start)
         Dim found As Boolean = part.Contains(f)
+        If all Then Doc.CheckEditable()
         For Each c In part
             Dim t = Doc.TableOf(c)
             If t Is Nothing Then Continue For
@@ -172,7 +173,6 @@ Public Class Find
             Next
         Next
         If all AndAlso part.Contains(f) Then
-            Doc.CheckEditable()
             part = part.Replace(f, w)
             Doc.Body.Text = body.Substring(0, Sel.Start) & part & body.Substring(Sel.End)
             Sel.End = Sel.Start + part.Length
