@@ -14,8 +14,12 @@ if [ -n "$need" ]; then apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt
 
 data="${RP_DATA:-$HOME/RilevazionePresenze}"
 mkdir -p "$data/FotoProfessionisti"
-[ -s "$data/PresenzeDb.mdb" ] || sqlite3 "$data/PresenzeDb.mdb" < 002_RilevazionePresenze/src/Database/PresenzeDb.sql
 [ -s "$data/AlboDb.mdb" ] || sqlite3 "$data/AlboDb.mdb" < stubs/AlboDb/AlboDb.sql
+if [ ! -s "$data/PresenzeDb.mdb" ]; then
+  # a local database is installed for one order: it gets the order's row from the training database
+  sqlite3 "$data/PresenzeDb.mdb" < 002_RilevazionePresenze/src/Database/PresenzeDb.sql
+  sqlite3 "$data/PresenzeDb.mdb" "ATTACH '$data/AlboDb.mdb' AS albo; INSERT INTO Z_Ordini SELECT * FROM albo.Z_Ordini;"
+fi
 
 # Mono keeps the registry as files; HKLM\SOFTWARE\VELVOVO Sviluppo Informatico\RilevazionePresenze holds the paths.
 key="/etc/mono/registry/LocalMachine/software/velvovo sviluppo informatico/rilevazionepresenze"

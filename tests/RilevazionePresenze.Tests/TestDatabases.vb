@@ -1,0 +1,46 @@
+Imports Mono.Data.Sqlite
+Imports RilevazionePresenze
+
+''' <summary>
+''' A fresh PresenzeDb (the shipped schema, with the order row as start.sh seeds it) and AlboDb (the stand-in with its
+''' sample data) in a folder of their own, and the program pointed at them as Principale.Main does after g.Refresh.
+''' </summary>
+Public Class TestDatabases
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "rp-" & Guid.NewGuid.ToString("N")) & "/"
+
+    Public Sub New()
+        IXVEBEX.ErrorLog.ShowDialogs = False
+        Directory.CreateDirectory(Folder & "FotoProfessionisti")
+        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        RunScript(Folder & "AlboDb.mdb", File.ReadAllText(Path.Combine(root, "stubs/AlboDb/AlboDb.sql")))
+        RunScript(Folder & "PresenzeDb.mdb", File.ReadAllText(Path.Combine(root, "002_RilevazionePresenze/src/Database/PresenzeDb.sql")) &
+                  "; ATTACH '" & Folder & "AlboDb.mdb' AS albo; INSERT INTO Z_Ordini SELECT * FROM albo.Z_Ordini;")
+        g.AlboDbPath = Folder : g.AlboDbFileTitle = "AlboDb.mdb" : g.AlboDbFileName = Folder & "AlboDb.mdb"
+        g.PresenzeDbPath = Folder : g.PresenzeDbFileTitle = "PresenzeDb.mdb" : g.PresenzeDbFileName = Folder & "PresenzeDb.mdb"
+        g.FotoProfessionistiPath = Folder & "FotoProfessionisti/"
+        Principale.AlboDbISIConn = NewConnection(g.enDbTypes.AlboDb)
+        Principale.PresenzeDbISIConn = NewConnection(g.enDbTypes.PresenzeDb)
+    End Sub
+
+    Private Shared Function NewConnection(ByVal type As g.enDbTypes) As ISIADOLibs.ISIConn
+        Return New ISIADOLibs.ISIConn(ISIADOLibs.ISIConn.enConnectionType.OLEDb, ISIADOLibs.ISIConn.enConnectionPolicy.EntireApplication,
+                                      Principale.GetDbConnectionString(type), ISIADOLibs.ISIConn.enUpdatePolicy.immediate, 10)
+    End Function
+
+    ''' <summary>Runs an SQLite script on a database file (what `sqlite3 FILE &lt; script` does in start.sh).</summary>
+    Public Shared Sub RunScript(ByVal file As String, ByVal script As String)
+        Using conn As New SqliteConnection("Data Source=" & file)
+            conn.Open()
+            Using cmd As New SqliteCommand(script, conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ISIADOLibs.ISIConn.CloseOpenDbConnectionFORCED(0)
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
