@@ -23,7 +23,10 @@ Namespace System.Data.OleDb
 
         ''' <summary>Jet names a sheet Name$ (or 'Name$'); the table is Name.</summary>
         Friend Function Prepare(ByVal sql As String) As String
-            Return JetSql.Rewrite(Regex.Replace(sql, "\[\'?([^\]]*?)\$\'?\]", "[$1]"), Nothing)
+            sql = Regex.Replace(sql, "\[\'?([^\]]*?)\$\'?\]", "[$1]")
+            ' a Date column keeps the text it is given (the driver reads it as a date when the workbook is written)
+            If sql.TrimStart().StartsWith("CREATE", StringComparison.OrdinalIgnoreCase) Then sql = Regex.Replace(sql, "(\]\s+)(Date|DateTime)\b", "$1ExcelDate", RegexOptions.IgnoreCase)
+            Return JetSql.Rewrite(sql, Nothing)
         End Function
 
         Private Sub Execute(ByVal sql As String, ParamArray values() As Object)
@@ -105,6 +108,9 @@ Namespace System.Data.OleDb
                                 Dim value = reader.GetValue(c)
                                 If TypeOf value Is DBNull Then Continue For
                                 Dim cell = row.CreateCell(c)
+                                Dim d As DateTime
+                                If TypeOf value Is String AndAlso DateTime.TryParseExact(CStr(value), {JetSql.DateFormat, "dd-MM-yyyy", "dd/MM/yyyy", "yyyy-MM-dd"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) AndAlso
+                                   (reader.GetDataTypeName(c).ToUpperInvariant() = "EXCELDATE" OrElse CStr(value).Length = JetSql.DateFormat.Length) Then value = d
                                 If TypeOf value Is DateTime Then
                                     cell.SetCellValue(CDate(value))
                                     cell.CellStyle = dateStyle

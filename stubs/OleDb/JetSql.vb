@@ -227,11 +227,11 @@ Namespace System.Data.OleDb
                                     Dim close = Closing(tokens, n)
                                     Dim args As New List(Of String) From {""}
                                     For k As Integer = n + 1 To close - 1
-                                        Dim a = tokens(k)
-                                        If a.Text = "ifnull(" OrElse a.Text = ",'')" Then a.Text = "" : Continue For
-                                        If a.Text = "," AndAlso args.Count < 3 Then args.Add("") : Continue For
-                                        args(args.Count - 1) &= If(a.Kind = Kind.Text, a.Text.Substring(1, a.Text.Length - 2).Replace("''", "'"), If(a.Text = "&", "", a.Text))
-                                        a.Text = ""
+                                        Dim a = tokens(k).Text
+                                        tokens(k).Text = ""
+                                        If a = "ifnull(" OrElse a = ",'')" OrElse a = "&" Then Continue For
+                                        If a = "," AndAlso args.Count < 3 Then args.Add("") : Continue For
+                                        args(args.Count - 1) &= If(tokens(k).Kind = Kind.Text, a.Substring(1, a.Length - 2).Replace("''", "'"), a)
                                     Next
                                     t.Text = "(" & Rewrite("SELECT " & args(0) & " FROM " & args(1) & If(args.Count > 2, " WHERE " & args(2), "") & " LIMIT 1", connection) & ")"
                                     tokens(n).Text = ""

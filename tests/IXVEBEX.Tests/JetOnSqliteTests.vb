@@ -119,6 +119,26 @@ Public Class JetOnSqliteTests
     End Sub
 
     <Fact>
+    Public Sub JetNullsComputedColumnsAndDomainFunctions()
+        Insert(10, 540, Today, True)
+        Insert(11, 600, Today, False)
+        SQLUtils.ExecSqlCommand("INSERT INTO EdizionePresenzeExtra (IDPersona, Ora, Data) VALUES (12, 660, now)", conn)
+        Assert.Equal(Today, CDate(Scalar("SELECT DateValue(Data) FROM EdizionePresenzeExtra WHERE IDPersona = 12")))
+        Dim dt As DataTable = DataUtils.LoadDataTable(conn,
+            "SELECT E.IDPersona, 'P' & Null & E.Ora AS Testo, IIf(E.flgIn, E.Ora, '') AS Misto, " &
+            "DFirst('Ora', 'EdizionePresenzeExtra', 'IDPersona = ' & E.IDPersona) AS Prima " &
+            "FROM EdizionePresenzeExtra AS E RIGHT JOIN EdizionePresenzeExtra AS F ON E.IDEdizionePresenze = F.IDEdizionePresenze ORDER BY E.IDPersona")
+        Assert.Equal("P540", dt.Rows(0)("Testo"))                  ' & takes Null as empty text
+        Assert.Equal(540, CInt(dt.Rows(0)("Misto")))                ' a computed column takes numbers and text alike
+        Assert.Equal("", dt.Rows(1)("Misto"))
+        Assert.Equal(600, CInt(dt.Rows(1)("Prima")))
+        dt = DataUtils.LoadDataTable(conn, "SELECT G.IDPersona, E.IDPersona Is Null AS Solo FROM EdizionePresenzeExtra AS E RIGHT JOIN " &
+            "(EdizionePresenzeExtra AS F INNER JOIN (EdizionePresenzeExtra AS G INNER JOIN EdizionePresenzeExtra AS H ON G.IDPersona = H.IDPersona) " &
+            "ON F.IDPersona = G.IDPersona) ON E.Ora = F.IDPersona")
+        Assert.Equal("IDPersona", dt.Columns(0).ColumnName)          ' SQLite names it "IDPersona:1" here
+    End Sub
+
+    <Fact>
     Public Sub TablesOfAnotherDatabase_AreReadThroughItsPath()
         Dim other As String = Path.Combine(Path.GetTempPath(), "jet-" & Guid.NewGuid.ToString("N") & ".mdb")
         File.WriteAllBytes(other, New Byte() {})
@@ -135,22 +155,25 @@ Public Class JetOnSqliteTests
     End Sub
 
     <Fact>
-    Public Sub ExcelConnection_WritesARealWorkbookThatReadsBack()
+    Public Sub ExcelExporter_WritesARealWorkbookThatDataUtilsReadsBack()
         Dim xls As String = Path.Combine(Path.GetTempPath(), "jet-" & Guid.NewGuid.ToString("N") & ".xls")
-        Using excel As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & xls & ";Extended Properties=""Excel 8.0;HDR=YES""")
-            excel.Open()
-            SQLUtils.ExecSqlCommand("CREATE TABLE [Presenze]  (  [Nome]  Char(255) ,  [Ora]  Integer  ) ", excel)
-            SQLUtils.ExecSqlCommand("INSERT INTO [Presenze] ([Nome], [Ora]) VALUES ('Rossi', 540)", excel)
-            SQLUtils.ExecSqlCommand("INSERT INTO [Presenze] ([Nome], [Ora]) VALUES ('Bianchi', 600)", excel)
-        End Using
+        Dim dt As New DataTable
+        dt.Columns.Add("Nome", GetType(String))
+        dt.Columns.Add("Ora", GetType(Integer))
+        dt.Columns.Add("Data", GetType(Date))
+        dt.Rows.Add("Rossi", 540, New Date(2026, 3, 5))
+        dt.Rows.Add("Bianchi", 600, New Date(2026, 3, 6))
+        Dim exporter As New ExcelExporter(dt, "", "Nome", "Presenze", False, False, True, False, fileName:=xls)
+        Assert.True(exporter.ExportToExcel())
         Using stream As New FileStream(xls, FileMode.Open, FileAccess.Read)
             Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(stream).GetSheet("Presenze")
-            Assert.Equal("Bianchi", sheet.GetRow(2).GetCell(0).StringCellValue)
+            Assert.Equal("Bianchi", sheet.GetRow(1).GetCell(0).StringCellValue)
+            Assert.Equal(New Date(2026, 3, 6), CDate(sheet.GetRow(1).GetCell(2).DateCellValue))
         End Using
         Assert.Equal({"Presenze$"}, DataUtils.LoadExcelWorksheetList(xls).ToArray())
-        Dim dt As DataTable = DataUtils.LoadDatatableFromExcel(xls)
-        Assert.Equal(2, dt.Rows.Count)
-        Assert.Equal(600, CInt(dt.Rows(1)("Ora")))
+        Dim back As DataTable = DataUtils.LoadDatatableFromExcel(xls)
+        Assert.Equal(2, back.Rows.Count)
+        Assert.Equal(540, CInt(back.Rows(1)("Ora")))
         File.Delete(xls)
     End Sub
 
