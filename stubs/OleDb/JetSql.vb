@@ -196,7 +196,13 @@ Namespace System.Data.OleDb
                         If t.Text = "(" Then depth += 1
                         If t.Text = ")" Then depth -= 1
                         If t.Text = "&" Then t.Text = "||"
+                        If t.Text = "/" Then t.Text = "*1.0/"                   ' Jet's / divides integers too as floating point
                         If t.Text = "\" Then t.Text = "/"
+                        Dim p As Integer = i - 1
+                        While p > 0 AndAlso tokens(p).Kind = Kind.Space : p -= 1 : End While
+                        If t.Text = "+" AndAlso ((p >= 0 AndAlso tokens(p).Kind = Kind.Text) OrElse (n >= 0 AndAlso tokens(n).Kind = Kind.Text)) Then
+                            t.Text = "||"                                      ' Jet's + next to text joins it, Null stays Null
+                        End If
                         If t.Text = "@" AndAlso n = i + 1 AndAlso tokens(n).Text = "@" Then
                             t.Text = "last_insert_rowid()"
                             tokens(n).Text = ""

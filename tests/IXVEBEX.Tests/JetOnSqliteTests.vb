@@ -100,6 +100,18 @@ Public Class JetOnSqliteTests
     End Sub
 
     <Fact>
+    Public Sub JetArithmetic_SlashDividesAsFloatingPointAndPlusNextToTextJoins()
+        Insert(10, 545, New Date(2026, 3, 5), True)
+        Dim row As DataRow = DataUtils.LoadDataTable(conn,
+            "SELECT Ora / 10 AS Decimi, Ora \ 10 AS Intero, Ora + 5 AS Somma, 'P' + CStr(IDPersona) + '-' AS Testo, Null + ' di ' + 'x' AS Nullo FROM EdizionePresenzeExtra").Rows(0)
+        Assert.Equal(54.5, CDbl(row("Decimi")))
+        Assert.Equal(54, CInt(row("Intero")))
+        Assert.Equal(550, CInt(row("Somma")))
+        Assert.Equal("P10-", row("Testo"))
+        Assert.True(IsDBNull(row("Nullo")))                ' unlike &, + keeps Null
+    End Sub
+
+    <Fact>
     Public Sub JetStatementForms()
         Insert(10, 540, Today, True)
         Insert(11, 600, Today, False)
