@@ -22,6 +22,8 @@
 --   Edition 2 (seminar, free, started 3 days ago: listed under "Tutti"): lessons 5 three days ago 09:00-12:00,
 --     6 today 00:00-23:59. Enrolled: Rossi (so a swipe today fits two lessons), Russo.
 --   Edition 3 (FAD, streaming only, in 5 days): hidden from the import list; its lesson is not imported.
+--   Teachers' fees (Compenso) in hundredths of euro. Letters and certificates: titles, Ferrari's address, credits
+--   approved in edition 1 for Rossi (12) and Bianchi (8.5) and for the teacher Ferrari, Verdi's not yet approved.
 --   Option Formazione/ReadTesserinoSanitario = True: the import copies it, so health-card reads are on.
 
 CREATE TABLE Persone (
@@ -34,7 +36,11 @@ CREATE TABLE Persone (
     ComuneNascita TEXT(50) COLLATE NOCASE,
     ProvNascita TEXT(2) COLLATE NOCASE,
     cd_matr INT,
-    CodiceTessera TEXT(20) COLLATE NOCASE
+    CodiceTessera TEXT(20) COLLATE NOCASE,
+    TitoloOn TEXT(20) COLLATE NOCASE,
+    TitoloOnEsteso TEXT(50) COLLATE NOCASE,
+    Appellativo TEXT(20) COLLATE NOCASE,
+    AppellativoEsteso TEXT(50) COLLATE NOCASE
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -71,7 +77,9 @@ CREATE TABLE LezioneDocenti (
     IDLezione INT,
     IDPersona INT,
     TitoloLezioneDocente TEXT(255) COLLATE NOCASE,
-    Compenso CURRENCY
+    Compenso CURRENCY,
+    OrarioInizio INT,
+    OrarioFine INT
 );
 
 CREATE TABLE tb_clienti (
@@ -109,7 +117,11 @@ CREATE TABLE Edizioni (
     flgSoloPagatiOccupanoPosto YESNO NOT NULL DEFAULT 0,
     flgGestioneListaAttesa YESNO NOT NULL DEFAULT 0,
     flgUsaPortale YESNO NOT NULL DEFAULT 0,
-    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0
+    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0,
+    CodEdizioneRag TEXT(20) COLLATE NOCASE,
+    Dove TEXT(255) COLLATE NOCASE,
+    Quando TEXT(255) COLLATE NOCASE,
+    IDModuloMaster INT
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30). TipoRilevazione and Tolleranza are set by
@@ -158,7 +170,8 @@ CREATE TABLE EdizioneIscritti (
     PortaleIDIscrizione INT,
     flgCoordinatore YESNO NOT NULL DEFAULT 0,
     flgDaXML YESNO NOT NULL DEFAULT 0,
-    flgDaRilevPres YESNO NOT NULL DEFAULT 0
+    flgDaRilevPres YESNO NOT NULL DEFAULT 0,
+    flgEliminatoDalPortale YESNO NOT NULL DEFAULT 0
 );
 
 -- Attendances per lesson, written by the export (OraEntrata/OraUscita in minutes from midnight). A person has one
@@ -185,6 +198,37 @@ CREATE TABLE Z_Opzioni (
     Valore TEXT(255) COLLATE NOCASE,
     ValoreMemo MEMO COLLATE NOCASE,
     PRIMARY KEY (Gruppo, Nome)
+);
+
+-- Read by the library's letters and certificates (FormazioneWord): default addresses (a saved query in AlboDb),
+-- approved credits (NumCrediti in tenths), the persons picked for printing on each machine, master modules.
+CREATE TABLE p_IndirizziPersonePredefiniti (
+    ID INT NOT NULL PRIMARY KEY,
+    Tabella TEXT(20) COLLATE NOCASE,
+    Indirizzo TEXT(255) COLLATE NOCASE,
+    CAP TEXT(5) COLLATE NOCASE,
+    Comune TEXT(50) COLLATE NOCASE,
+    Prov TEXT(2) COLLATE NOCASE
+);
+
+CREATE TABLE Accrediti (
+    IDAccredito INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPersona INT,
+    IDEdizione INT,
+    NumCrediti INT,
+    DataApprovazione DATETIME,
+    flgDocente YESNO NOT NULL DEFAULT 0,
+    StampatoAttestato YESNO NOT NULL DEFAULT 0
+);
+
+CREATE TABLE W_tmp_Stampe (
+    ID INT,
+    NomeMacchina TEXT(50) COLLATE NOCASE
+);
+
+CREATE TABLE MasterModuli (
+    IDModulo INTEGER PRIMARY KEY AUTOINCREMENT,
+    NomeModulo TEXT(255) COLLATE NOCASE
 );
 
 -- An edition's first lesson day (the import lists the editions by it).
@@ -255,9 +299,9 @@ INSERT INTO Lezioni (IDLezione, IDEdizione, DataLezione, OrarioInizio, OrarioFin
     (7, 3, date('now', 'localtime', '+5 days') || ' 00:00:00', 600, 720, 'Piattaforma FAD', 'DEO', 2, 'STREAM', 0, NULL, NULL);
 
 INSERT INTO LezioneDocenti (IDLezioneDocente, IDLezione, IDPersona, TitoloLezioneDocente, Compenso) VALUES
-    (1, 1, 6, 'Il coordinatore per la sicurezza in fase di esecuzione', 300),
-    (2, 2, 6, 'Il piano di sicurezza e coordinamento', 300),
-    (3, 3, 6, 'Casi pratici e giurisprudenza', 300),
+    (1, 1, 6, 'Il coordinatore per la sicurezza in fase di esecuzione', 30000),
+    (2, 2, 6, 'Il piano di sicurezza e coordinamento', 30000),
+    (3, 3, 6, 'Casi pratici e giurisprudenza', 30000),
     (4, 5, 6, 'Il BIM nel codice dei contratti pubblici', 0),
     (5, 6, 6, 'Modelli informativi e capitolati', 0);
 
@@ -269,3 +313,19 @@ INSERT INTO EdizioneIscritti (IDEdizione, IDPersona, NumIscrizione, DataIscrizio
     (1, 6, 4, datetime('now', 'localtime', 'start of day', '-30 days', '+10 hours'), 0, 0, -1, 0, NULL, 0, NULL, 0),
     (2, 1, 1, datetime('now', 'localtime', 'start of day', '-12 days', '+9 hours'), 0, 0, 0, 0, NULL, 0, NULL, 0),
     (2, 4, 2, datetime('now', 'localtime', 'start of day', '-10 days', '+18 hours'), 0, 0, 0, 0, NULL, 0, NULL, 0);
+
+UPDATE Persone SET TitoloOn = 'Ing.', TitoloOnEsteso = 'Ingegnere', Appellativo = 'Egr.', AppellativoEsteso = 'Egregio' WHERE IDPersona IN (1, 3, 5);
+UPDATE Persone SET TitoloOn = 'Ing.', TitoloOnEsteso = 'Ingegnere', Appellativo = 'Gent.ma', AppellativoEsteso = 'Gentilissima' WHERE IDPersona IN (2, 4);
+UPDATE Persone SET TitoloOn = 'Arch.', TitoloOnEsteso = 'Architetto', Appellativo = 'Gent.ma', AppellativoEsteso = 'Gentilissima' WHERE IDPersona = 6;
+UPDATE LezioneDocenti SET OrarioInizio = (SELECT L.OrarioInizio FROM Lezioni AS L WHERE L.IDLezione = LezioneDocenti.IDLezione),
+    OrarioFine = (SELECT L.OrarioFine FROM Lezioni AS L WHERE L.IDLezione = LezioneDocenti.IDLezione);
+UPDATE Edizioni SET CodEdizioneRag = 'RAG-' || IDEdizione, Dove = 'Bergamo', Quando = 'anno ' || NumAnno;
+
+INSERT INTO p_IndirizziPersonePredefiniti (ID, Tabella, Indirizzo, CAP, Comune, Prov) VALUES
+    (6, 'Persone', 'Corso Francia 20', '10138', 'Torino', 'TO');
+
+INSERT INTO Accrediti (IDAccredito, IDPersona, IDEdizione, NumCrediti, DataApprovazione, flgDocente, StampatoAttestato) VALUES
+    (1, 1, 1, 120, datetime('now', 'localtime', 'start of day', '-1 days'), 0, 0),
+    (2, 2, 1, 85, datetime('now', 'localtime', 'start of day', '-1 days'), 0, 0),
+    (3, 3, 1, 40, NULL, 0, 0),
+    (4, 6, 1, 60, datetime('now', 'localtime', 'start of day', '-1 days'), -1, 0);

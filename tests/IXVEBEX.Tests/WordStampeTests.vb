@@ -4,7 +4,7 @@ Imports interop_Office97_Word
 ''' form fields filled from a row, fields created while editing, mail merge of a data file, data file to table.</summary>
 Public Class WordStampeTests
 
-    Private Shared Function Folder() As String
+    Friend Shared Function Folder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "ixvebex-stampe-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(dir & "pers")
         For Each f In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Stampe"))
@@ -25,7 +25,7 @@ Public Class WordStampeTests
         Return dt
     End Function
 
-    Private Shared Function Saved(doc As Document, file As String) As String
+    Friend Shared Function Saved(doc As Document, file As String) As String
         doc.SaveAs(file)
         Return IO.File.ReadAllText(file)
     End Function
@@ -103,15 +103,119 @@ Public Class WordStampeTests
     End Sub
 End Class
 
-''' <summary>FormazioneWord's jobs that need no database.</summary>
+''' <summary>FormazioneWord's letters, sheets and certificates on AlboDb's sample training data: edition 1 (SIC-AGG),
+''' lesson 1 taught by Ferrari, enrolled Rossi, Bianchi and Verdi (booked); credits approved for Rossi, Bianchi, Ferrari.</summary>
 Public Class FormazioneWordTests
+    Implements IDisposable
+
+    Private ReadOnly Db As New AlboDbFile
+    Private ReadOnly Dir As String = WordStampeTests.Folder()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Db.Dispose()
+    End Sub
+
+    Private Function Printed() As String
+        Return WordStampeTests.Saved(Application.Latest, Dir & "printed.txt")
+    End Function
+
+    <Fact>
+    Public Sub AttestatoIscrizione_TheCertificateHoldsThePersonAndTheEdition()
+        FormazioneWord.AttestatoIscrizione(1, 1, TipoAperturaStampa.Stampa, Db.Connection, "utente")
+        Dim text = Printed()
+        Assert.Contains("Si attesta che Ing. Mario Rossi (M)", text)
+        Assert.Contains("codice fiscale RSSMRA80E12F205L", text)
+        Assert.Contains("all'evento formativo SIC-AGG ""Aggiornamento coordinatori per la sicurezza nei cantieri""", text)
+        Assert.Contains("edizione 1 (Corso), crediti 12.", text)
+        Assert.Contains("euro 120 - codice ragioneria RAG-1", text)
+        Assert.Contains("00000100000001", text)                ' barcode: edition then person, zero-padded
+        ' a person not enrolled in the edition: the certificate keeps its fields empty and the failure is logged
+        ErrorLog.AddLogFile(Dir & "errors.log")
+        FormazioneWord.AttestatoIscrizione(5, 1, TipoAperturaStampa.Stampa, Db.Connection, "utente")
+        Assert.Contains("Si attesta che    (),", Printed())
+        Assert.Contains("InserisciFormFieldDaDataTable", File.ReadAllText(Dir & "errors.log"))
+    End Sub
+
+    ''' <summary>Runs job; the protocol number dialog it shows is answered with numero, or cancelled when numero is Nothing.</summary>
+    Private Shared Sub Protocollo(numero As String, job As Action)
+        Using t As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   Dim f = System.Windows.Forms.Application.OpenForms.OfType(Of frmNumProtocollo).FirstOrDefault()
+                                   If f Is Nothing Then Return
+                                   t.Stop()
+                                   f.tbNumeroDiProtocollo.Text = numero
+                                   f.DialogResult = If(numero Is Nothing, System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.OK)
+                               End Sub
+            t.Start()
+            job()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LetteraIncaricoDocente_TheLetterHoldsTheTeacherTheLessonAndTheProtocolNumber()
+        Protocollo("12/A dell'Ordine", Sub() FormazioneWord.LetteraIncaricoDocente(2, TipoAperturaStampa.Stampa, Db.Connection, "utente"))
+        Dim text = Printed()
+        Assert.Contains("Prot. n. 12/A dell'Ordine", text)
+        Assert.Contains("Gent.ma Arch. Anna Ferrari" & vbCrLf & "Corso Francia 20" & vbCrLf & "10138 Torino (TO)", text)
+        Assert.Contains("Gentilissima Architetto, Sig.ra", text)
+        Assert.Contains("docenza ""Il piano di sicurezza e coordinamento"" nell'evento formativo SIC-AGG", text)
+        Assert.Contains("il giorno " & Today.AddDays(2).ToString("dd/MM/yyyy") & " dalle 09:00 alle 13:00, presso Sede dell'Ordine", text)
+        Assert.Contains("Compenso lordo: euro 300.", text)       ' the fee is kept in hundredths
+        ' cancelling the dialog opens no letter
+        Dim shown = Application.Latest
+        Protocollo(Nothing, Sub() FormazioneWord.LetteraIncaricoDocente(2, TipoAperturaStampa.Stampa, Db.Connection, "utente"))
+        Assert.Same(shown, Application.Latest)
+    End Sub
+
+    <Fact>
+    Public Sub FoglioPresenzeLezione_ListsTheParticipantsThenTheTeachersThenEmptyRows()
+        FormazioneWord.FoglioPresenzeLezione(1, TipoAperturaStampa.Stampa, Db.Connection, "utente", 2)
+        Dim doc = Application.Latest
+        Assert.Equal(WdProtectionType.wdAllowOnlyFormFields, doc.ProtectionType)
+        Assert.Equal("Anna Ferrari    ""Il coordinatore per la sicurezza in fase di esecuzione""", doc.FormFields.Item("Docenti").Result)
+        Assert.Contains("Evento SIC-AGG ""Aggiornamento coordinatori per la sicurezza nei cantieri""", Printed())
+        Assert.Contains("Lezione del " & Today.ToString("dd/MM/yyyy") & " dalle 00:00 alle 23:59 - crediti 4", Printed())
+        Dim rows = doc.Tables.Item(1).Rows
+        Dim first = Function(r As Integer) rows.Item(r).Cells.Item(1).Range.Text
+        ' enrolled before booked, by surname; the teacher, enrolled too, only among the teachers after a blank row
+        Assert.Equal(vbCr & "1." & vbTab & "Bianchi Laura" & vbCr & vbTab & "BNCLRA75S43A794N" & vbCr & vbTab & " (ISCRITTO)" & vbCr & vbCr & ChrW(7), first(3))
+        Assert.StartsWith(vbCr & "2." & vbTab & "Rossi Mario", first(4))
+        Assert.Contains(vbTab & " (PRENOTATO)", first(5))
+        Assert.Equal(vbCr & vbCr & vbCr & ChrW(7), first(6))
+        Assert.Contains("4." & vbTab & "Ferrari Anna" & vbCr & vbTab & "FRRNNA72D55L219X" & vbCr & vbTab & "(DOCENTE)", first(7))
+        ' the empty rows' numbers count the blank row too
+        Assert.StartsWith("6. ", first(8))
+        Assert.StartsWith("7. ", first(9))
+        Assert.Equal(9, rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CertificatiCreditoFormativoMaster_OneCertificatePerApprovedPersonPickedOnThisMachine()
+        For Each id In {1, 2, 3, 6}
+            Db.Exec("INSERT INTO W_tmp_Stampe (ID, NomeMacchina) VALUES (?, ?)", id, Environment.MachineName)
+        Next
+        FormazioneWord.CertificatiCreditoFormativoMaster(1, TipoAperturaStampa.Stampa, Db.Connection, "utente", False)
+        ' Verdi is not approved yet, Ferrari is a teacher: Bianchi and Rossi, by surname
+        Dim certificati = Printed().Split(ChrW(12))
+        Assert.Equal(2, certificati.Length)
+        Assert.Contains("Ing. Laura Bianchi, nato/a a Bergamo (BG) il 03/11/1975", certificati(0))
+        Assert.Contains("iscritto/a: Ingegneri di Bergamo, ha conseguito " & 8.5.ToString() & " crediti", certificati(0))
+        Assert.Contains("Ing. Mario Rossi", certificati(1))
+        Assert.Contains("ha conseguito 12 crediti", certificati(1))
+        Assert.Contains("svolto a Bergamo anno " & Today.Year, certificati(1))
+
+        FormazioneWord.CertificatiCreditoFormativoMaster(1, TipoAperturaStampa.Stampa, Db.Connection, "utente", True)
+        Assert.Contains("Arch. Anna Ferrari", Printed())
+        Assert.DoesNotContain(vbFormFeed, Printed())
+        ' edit mode: no data, one record naming each column, on the personal copy of the template
+        FormazioneWord.CertificatiCreditoFormativoMaster(1, TipoAperturaStampa.ModificaStampa, Db.Connection, "utente", False)
+        Assert.Equal(g.docPersPath & "CertificatiCreditoFormativoMaster.doc", Path.Combine(Application.Latest.Path, Application.Latest.Name))
+        Application.Latest.MailMerge.ViewMailMergeFieldCodes = 0
+        Assert.Contains("_Nome_ _Cognome_", Printed())
+    End Sub
 
     <Fact>
     Public Sub FoglioPresenzeLezione_EditModeOpensThePersonalCopyUnprotectedWithItsFields()
-        g.docPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Stampe") & Path.DirectorySeparatorChar
-        g.docPersPath = Path.Combine(Path.GetTempPath(), "ixvebex-pers-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(g.docPersPath)
-        ErrorLog.ShowDialogs = False
         FormazioneWord.FoglioPresenzeLezione(1, TipoAperturaStampa.ModificaStampa, Nothing, "utente", 0)
         Dim doc = Application.Latest
         Assert.Equal(g.docPersPath & "FoglioPresenzeLezione.doc", Path.Combine(doc.Path, doc.Name))

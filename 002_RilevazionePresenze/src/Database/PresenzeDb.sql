@@ -20,7 +20,11 @@ CREATE TABLE Persone (
     ComuneNascita TEXT(50) COLLATE NOCASE,
     ProvNascita TEXT(2) COLLATE NOCASE,
     cd_matr INT,
-    CodiceTessera TEXT(20) COLLATE NOCASE
+    CodiceTessera TEXT(20) COLLATE NOCASE,
+    TitoloOn TEXT(20) COLLATE NOCASE,
+    TitoloOnEsteso TEXT(50) COLLATE NOCASE,
+    Appellativo TEXT(20) COLLATE NOCASE,
+    AppellativoEsteso TEXT(50) COLLATE NOCASE
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -57,7 +61,9 @@ CREATE TABLE LezioneDocenti (
     IDLezione INT,
     IDPersona INT,
     TitoloLezioneDocente TEXT(255) COLLATE NOCASE,
-    Compenso CURRENCY
+    Compenso CURRENCY,
+    OrarioInizio INT,
+    OrarioFine INT
 );
 
 CREATE TABLE tb_clienti (
@@ -95,7 +101,11 @@ CREATE TABLE Edizioni (
     flgSoloPagatiOccupanoPosto YESNO NOT NULL DEFAULT 0,
     flgGestioneListaAttesa YESNO NOT NULL DEFAULT 0,
     flgUsaPortale YESNO NOT NULL DEFAULT 0,
-    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0
+    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0,
+    CodEdizioneRag TEXT(20) COLLATE NOCASE,
+    Dove TEXT(255) COLLATE NOCASE,
+    Quando TEXT(255) COLLATE NOCASE,
+    IDModuloMaster INT
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30).
