@@ -23,7 +23,8 @@
 --     6 today 00:00-23:59. Enrolled: Rossi (so a swipe today fits two lessons), Russo.
 --   Edition 3 (FAD, streaming only, in 5 days): hidden from the import list; its lesson is not imported.
 --   Teachers' fees (Compenso) in hundredths of euro. Letters and certificates: titles, Ferrari's address, credits
---   approved in edition 1 for Rossi (12) and Bianchi (8.5) and for the teacher Ferrari, Verdi's not yet approved.
+--   approved in edition 1 for Rossi (12) and Bianchi (8.5) and for the teacher Ferrari, Verdi's not yet approved;
+--   Rossi and Bianchi in section A of the register (PersonaAlbi).
 --   Option Formazione/ReadTesserinoSanitario = True: the import copies it, so health-card reads are on.
 
 CREATE TABLE Persone (
@@ -40,7 +41,12 @@ CREATE TABLE Persone (
     TitoloOn TEXT(20) COLLATE NOCASE,
     TitoloOnEsteso TEXT(50) COLLATE NOCASE,
     Appellativo TEXT(20) COLLATE NOCASE,
-    AppellativoEsteso TEXT(50) COLLATE NOCASE
+    AppellativoEsteso TEXT(50) COLLATE NOCASE,
+    legge818 YESNO NOT NULL DEFAULT 0,
+    requisiti818 TEXT(255) COLLATE NOCASE,
+    dt_domanda818 DATETIME,
+    dt_delibera818 DATETIME,
+    dt_modifica818 DATETIME
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -50,7 +56,9 @@ CREATE TABLE Q_CodStatoPersona (
     flgInterno YESNO NOT NULL DEFAULT 0,
     CodTipoOrdine TEXT(10) COLLATE NOCASE,
     TipoOrdine TEXT(50) COLLATE NOCASE,
-    ComuneOrdine TEXT(50) COLLATE NOCASE
+    ComuneOrdine TEXT(50) COLLATE NOCASE,
+    IDPersonaAlbo INT,
+    IscrittoOrdineDi TEXT(50) COLLATE NOCASE
 );
 
 CREATE TABLE EvForm (
@@ -121,7 +129,8 @@ CREATE TABLE Edizioni (
     CodEdizioneRag TEXT(20) COLLATE NOCASE,
     Dove TEXT(255) COLLATE NOCASE,
     Quando TEXT(255) COLLATE NOCASE,
-    IDModuloMaster INT
+    IDModuloMaster INT,
+    CodiceMateria TEXT(10) COLLATE NOCASE
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30). TipoRilevazione and Tolleranza are set by
@@ -216,6 +225,7 @@ CREATE TABLE Accrediti (
     IDPersona INT,
     IDEdizione INT,
     NumCrediti INT,
+    NumMinutiPresenza INT,
     DataApprovazione DATETIME,
     flgDocente YESNO NOT NULL DEFAULT 0,
     StampatoAttestato YESNO NOT NULL DEFAULT 0
@@ -231,9 +241,39 @@ CREATE TABLE MasterModuli (
     NomeModulo TEXT(255) COLLATE NOCASE
 );
 
--- An edition's first lesson day (the import lists the editions by it).
+-- Kinds of order, a person's registration in a section and sector of the register (albo).
+CREATE TABLE L_OrdineTipi (
+    Codice TEXT(10) COLLATE NOCASE NOT NULL PRIMARY KEY,
+    Nome TEXT(100) COLLATE NOCASE
+);
+
+CREATE TABLE PersonaAlbi (
+    IDPersonaAlbo INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDSezioneSettore INT,
+    NumIscrizione TEXT(20) COLLATE NOCASE
+);
+
+CREATE TABLE L_SezioneSettore (
+    IDSezioneSettore INTEGER PRIMARY KEY AUTOINCREMENT,
+    Nome TEXT(100) COLLATE NOCASE,
+    Ambito TEXT(100) COLLATE NOCASE,
+    Sezione TEXT(10) COLLATE NOCASE,
+    NomeSezione TEXT(100) COLLATE NOCASE,
+    Settore TEXT(10) COLLATE NOCASE,
+    NomeSettore TEXT(100) COLLATE NOCASE
+);
+
+-- A person's attendance in an edition, as hours and minutes (750 minutes = 12h 30').
+CREATE VIEW p_ContPresenzeEdizione AS
+SELECT Lezioni.IDEdizione, LezioniPresenze.IDPersona,
+       (Sum(LezioniPresenze.NumMinutiPresenza) / 60) || 'h ' || printf('%02d', Sum(LezioniPresenze.NumMinutiPresenza) % 60) || '''' AS SommaOrePresenzeT
+FROM LezioniPresenze INNER JOIN Lezioni ON LezioniPresenze.IDLezione = Lezioni.IDLezione
+GROUP BY Lezioni.IDEdizione, LezioniPresenze.IDPersona;
+
+-- An edition's first lesson day (the import lists the editions by it) and its last.
 CREATE VIEW p_EdizioniDataInizio AS
-SELECT DISTINCT Lezioni.IDEdizione, Lezioni.DataLezione AS DataInizio
+SELECT DISTINCT Lezioni.IDEdizione, Lezioni.DataLezione AS DataInizio,
+       (SELECT Max(L.DataLezione) FROM Lezioni AS L WHERE L.IDEdizione = Lezioni.IDEdizione) AS DataFine
 FROM Lezioni
 WHERE Lezioni.DataLezione = (SELECT Min(L.DataLezione) FROM Lezioni AS L WHERE L.IDEdizione = Lezioni.IDEdizione);
 
@@ -319,13 +359,21 @@ UPDATE Persone SET TitoloOn = 'Ing.', TitoloOnEsteso = 'Ingegnere', Appellativo 
 UPDATE Persone SET TitoloOn = 'Arch.', TitoloOnEsteso = 'Architetto', Appellativo = 'Gent.ma', AppellativoEsteso = 'Gentilissima' WHERE IDPersona = 6;
 UPDATE LezioneDocenti SET OrarioInizio = (SELECT L.OrarioInizio FROM Lezioni AS L WHERE L.IDLezione = LezioneDocenti.IDLezione),
     OrarioFine = (SELECT L.OrarioFine FROM Lezioni AS L WHERE L.IDLezione = LezioneDocenti.IDLezione);
-UPDATE Edizioni SET CodEdizioneRag = 'RAG-' || IDEdizione, Dove = 'Bergamo', Quando = 'anno ' || NumAnno;
+UPDATE Edizioni SET CodEdizioneRag = 'RAG-' || IDEdizione, Dove = 'Bergamo', Quando = 'anno ' || NumAnno, CodiceMateria = 'SIC';
 
 INSERT INTO p_IndirizziPersonePredefiniti (ID, Tabella, Indirizzo, CAP, Comune, Prov) VALUES
     (6, 'Persone', 'Corso Francia 20', '10138', 'Torino', 'TO');
 
-INSERT INTO Accrediti (IDAccredito, IDPersona, IDEdizione, NumCrediti, DataApprovazione, flgDocente, StampatoAttestato) VALUES
-    (1, 1, 1, 120, datetime('now', 'localtime', 'start of day', '-1 days'), 0, 0),
-    (2, 2, 1, 85, datetime('now', 'localtime', 'start of day', '-1 days'), 0, 0),
-    (3, 3, 1, 40, NULL, 0, 0),
-    (4, 6, 1, 60, datetime('now', 'localtime', 'start of day', '-1 days'), -1, 0);
+INSERT INTO L_OrdineTipi (Codice, Nome) VALUES ('ING', 'Ordine degli Ingegneri'), ('ARC', 'Ordine degli Architetti');
+
+INSERT INTO L_SezioneSettore (IDSezioneSettore, Nome, Ambito, Sezione, NomeSezione, Settore, NomeSettore) VALUES
+    (1, 'Sezione A - settore civile e ambientale', 'Ingegneria', 'A', 'Sezione A', 'a', 'civile e ambientale');
+
+INSERT INTO PersonaAlbi (IDPersonaAlbo, IDSezioneSettore, NumIscrizione) VALUES (1, 1, 'A-1234'), (2, 1, 'A-2345');
+UPDATE Q_CodStatoPersona SET IDPersonaAlbo = IDPersona, IscrittoOrdineDi = ComuneOrdine WHERE IDPersona IN (1, 2);
+
+INSERT INTO Accrediti (IDAccredito, IDPersona, IDEdizione, NumCrediti, NumMinutiPresenza, DataApprovazione, flgDocente, StampatoAttestato) VALUES
+    (1, 1, 1, 120, 690, datetime('now', 'localtime', 'start of day', '-1 days'), 0, 0),
+    (2, 2, 1, 85, 510, datetime('now', 'localtime', 'start of day', '-1 days'), 0, 0),
+    (3, 3, 1, 40, 240, NULL, 0, 0),
+    (4, 6, 1, 60, 360, datetime('now', 'localtime', 'start of day', '-1 days'), -1, 0);

@@ -215,6 +215,23 @@ Public Class FormazioneWordTests
     End Sub
 
     <Fact>
+    Public Sub CertificatiCreditoFormativo_MergesTheRegisterAttendanceAndLessonHoursOfEachPerson()
+        File.WriteAllText(Dir & "Crediti.doc", "{MERGEFIELD TitoloOn} {MERGEFIELD Cognome}, {MERGEFIELD OrdineEsteso} n. {MERGEFIELD NumIscrizione} ({MERGEFIELD SezioneSettore})" & vbCrLf &
+                          "{MERGEFIELD CodiceUnivocoAccredito}: {MERGEFIELD NumAccrediti} crediti, {MERGEFIELD NumOrePresenzaConvalidate} ore su {MERGEFIELD DurataT}" & vbCrLf)
+        For Each id In {1, 2, 3}
+            Db.Exec("INSERT INTO W_tmp_Stampe (ID, NomeMacchina) VALUES (?, ?)", id, Environment.MachineName)
+        Next
+        FormazioneWord.CertificatiCreditoFormativo(1, TipoAperturaStampa.Stampa, Db.Connection, "utente", False, "Crediti.doc")
+        Dim certificati = Printed().Split(ChrW(12))
+        Assert.Equal(2, certificati.Length)
+        Assert.Equal("Ing. Bianchi, Ordine degli Ingegneri Bergamo n. A-2345 (Sezione A - settore civile e ambientale)" & vbCrLf &
+                     "SIC-AGG-1-2: " & 8.5.ToString() & " crediti, " & 8.5.ToString("0.0") & " ore su 32h 29'" & vbCrLf, certificati(0))
+        Assert.StartsWith("Ing. Rossi, Ordine degli Ingegneri Bergamo n. A-1234", certificati(1))
+        ' the data file it merged: a header row and one row per person
+        Assert.Equal(3, File.ReadAllLines(Dir & "Attestato.too").Length)
+    End Sub
+
+    <Fact>
     Public Sub FoglioPresenzeLezione_EditModeOpensThePersonalCopyUnprotectedWithItsFields()
         FormazioneWord.FoglioPresenzeLezione(1, TipoAperturaStampa.ModificaStampa, Nothing, "utente", 0)
         Dim doc = Application.Latest

@@ -24,7 +24,12 @@ CREATE TABLE Persone (
     TitoloOn TEXT(20) COLLATE NOCASE,
     TitoloOnEsteso TEXT(50) COLLATE NOCASE,
     Appellativo TEXT(20) COLLATE NOCASE,
-    AppellativoEsteso TEXT(50) COLLATE NOCASE
+    AppellativoEsteso TEXT(50) COLLATE NOCASE,
+    legge818 YESNO NOT NULL DEFAULT 0,
+    requisiti818 TEXT(255) COLLATE NOCASE,
+    dt_domanda818 DATETIME,
+    dt_delibera818 DATETIME,
+    dt_modifica818 DATETIME
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -34,7 +39,9 @@ CREATE TABLE Q_CodStatoPersona (
     flgInterno YESNO NOT NULL DEFAULT 0,
     CodTipoOrdine TEXT(10) COLLATE NOCASE,
     TipoOrdine TEXT(50) COLLATE NOCASE,
-    ComuneOrdine TEXT(50) COLLATE NOCASE
+    ComuneOrdine TEXT(50) COLLATE NOCASE,
+    IDPersonaAlbo INT,
+    IscrittoOrdineDi TEXT(50) COLLATE NOCASE
 );
 
 CREATE TABLE EvForm (
@@ -105,7 +112,8 @@ CREATE TABLE Edizioni (
     CodEdizioneRag TEXT(20) COLLATE NOCASE,
     Dove TEXT(255) COLLATE NOCASE,
     Quando TEXT(255) COLLATE NOCASE,
-    IDModuloMaster INT
+    IDModuloMaster INT,
+    CodiceMateria TEXT(10) COLLATE NOCASE
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30).
