@@ -34,7 +34,10 @@ CREATE TABLE Persone (
     ComuneNascita TEXT(50) COLLATE NOCASE,
     ProvNascita TEXT(2) COLLATE NOCASE,
     cd_matr INT,
-    CodiceTessera TEXT(20) COLLATE NOCASE
+    CodiceTessera TEXT(20) COLLATE NOCASE,
+    AppellativoEsteso TEXT(50) COLLATE NOCASE,
+    TitoloOnEsteso TEXT(50) COLLATE NOCASE,
+    DataUltimaModifica DATETIME
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -44,14 +47,18 @@ CREATE TABLE Q_CodStatoPersona (
     flgInterno YESNO NOT NULL DEFAULT 0,
     CodTipoOrdine TEXT(10) COLLATE NOCASE,
     TipoOrdine TEXT(50) COLLATE NOCASE,
-    ComuneOrdine TEXT(50) COLLATE NOCASE
+    ComuneOrdine TEXT(50) COLLATE NOCASE,
+    CodStatoPersona3 TEXT(3) COLLATE NOCASE,
+    IscrittoOrdineDi TEXT(255) COLLATE NOCASE
 );
 
 CREATE TABLE EvForm (
     IDEvForm INTEGER PRIMARY KEY AUTOINCREMENT,
     CodEvForm TEXT(20) COLLATE NOCASE,
     TitoloEvForm TEXT(255) COLLATE NOCASE,
-    NumAnno INT
+    NumAnno INT,
+    flgMaster YESNO NOT NULL DEFAULT 0,
+    flgIsAnagraficaMaster YESNO NOT NULL DEFAULT 0
 );
 
 CREATE TABLE Badges (
@@ -109,7 +116,8 @@ CREATE TABLE Edizioni (
     flgSoloPagatiOccupanoPosto YESNO NOT NULL DEFAULT 0,
     flgGestioneListaAttesa YESNO NOT NULL DEFAULT 0,
     flgUsaPortale YESNO NOT NULL DEFAULT 0,
-    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0
+    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0,
+    flgMaster YESNO NOT NULL DEFAULT 0
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30). TipoRilevazione and Tolleranza are set by
@@ -185,6 +193,224 @@ CREATE TABLE Z_Opzioni (
     Valore TEXT(255) COLLATE NOCASE,
     ValoreMemo MEMO COLLATE NOCASE,
     PRIMARY KEY (Gruppo, Nome)
+);
+
+-- The training credits that the library's credit computation reads (IXVEBEX clsComputeCredits and its per-order
+-- versions, clsCreditsCache, clsPeople, the statement builders) ----------------------------------------------------
+
+-- Order types: Nome & ' ' & ComuneOrdine names the order ("Ordine degli Ingegneri della provincia di Bergamo").
+CREATE TABLE L_OrdineTipi (
+    Codice TEXT(10) COLLATE NOCASE NOT NULL PRIMARY KEY,
+    CodTipoOrdine TEXT(10) COLLATE NOCASE,
+    Nome TEXT(100) COLLATE NOCASE
+);
+
+CREATE TABLE L_SezioneSettore (
+    IDSezioneSettore INTEGER PRIMARY KEY AUTOINCREMENT,
+    Nome TEXT(100) COLLATE NOCASE
+);
+
+-- A person's positions in the order's registers: Ambito A = albo, E = elenco speciale, P = praticanti; Stato I =
+-- registered. DataMod is the last change of the row.
+CREATE TABLE PersonaAlbi (
+    IDPersonaAlbo INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPersona INT,
+    Ambito TEXT(1) COLLATE NOCASE,
+    Stato TEXT(1) COLLATE NOCASE,
+    IDSezioneSettore INT,
+    DataIscrizione DATETIME,
+    DataPrimaIscrizione DATETIME,
+    DataAnzianita DATETIME,
+    DataMod DATETIME
+);
+
+-- The current position of each registered person.
+CREATE VIEW Q_Posizioni AS
+SELECT IDPersona, Ambito, CASE Ambito WHEN 'A' THEN 'Albo' WHEN 'E' THEN 'Elenco speciale' ELSE 'Praticanti' END AS DescAmbitoOrdine,
+       IDSezioneSettore, DataIscrizione, DataPrimaIscrizione, DataAnzianita
+FROM PersonaAlbi WHERE Stato = 'I';
+
+CREATE TABLE PersoneIndirizzi (
+    IDIndirizzo INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPersona INT,
+    flgPredefinito YESNO NOT NULL DEFAULT 0,
+    Presso TEXT(100) COLLATE NOCASE,
+    Indirizzo TEXT(255) COLLATE NOCASE,
+    Comune TEXT(50) COLLATE NOCASE,
+    Localita TEXT(50) COLLATE NOCASE,
+    Prov TEXT(2) COLLATE NOCASE,
+    CAP TEXT(5) COLLATE NOCASE,
+    CodStato TEXT(3) COLLATE NOCASE,
+    Nazione TEXT(50) COLLATE NOCASE
+);
+
+-- Each person's default address; IndComplML is the address on two lines, as printed on a letter.
+CREATE VIEW p_IndirizziPersonePredefiniti AS
+SELECT IDPersona AS ID, Presso, Indirizzo, Comune, Localita, Prov, CAP, CodStato, Nazione,
+       Indirizzo || char(13, 10) || CAP || ' ' || Comune || ' (' || Prov || ')' AS IndComplML
+FROM PersoneIndirizzi WHERE flgPredefinito <> 0;
+
+-- Categories a person belongs to (1 = permanent disability, ISIConstants.IDCategoriaDisabilitaPermanente_ODCEC).
+CREATE TABLE CategorieAppartenenzaPersone (
+    IDPersona INT NOT NULL,
+    IDCategoria INT NOT NULL,
+    PRIMARY KEY (IDPersona, IDCategoria)
+);
+
+-- Exemptions: NumCreditiEsentati (of which NumCreditiEsentatiMatObl in the mandatory subjects) are whole credits
+-- between DataInizioEsenzione and DataFineEsenzione, prorated by days when the period asked for cuts them.
+-- IDEsenzione 1 = maternity (IDEsenzionePerMaternita_ODCEC), 6 = first year of registration.
+CREATE TABLE PersoneEsenzioni (
+    IDPersonaEsenzione INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPersona INT,
+    IDEsenzione INT,
+    AnnoEsenzione INT,
+    DataInizioEsenzione DATETIME,
+    DataFineEsenzione DATETIME,
+    DataParto DATETIME,
+    NumCreditiEsentati DOUBLE,
+    NumCreditiEsentatiMatObl DOUBLE,
+    NoteEsenzione MEMO COLLATE NOCASE,
+    DescrizioneEsenzione TEXT(255) COLLATE NOCASE,
+    DataUltimaModifica DATETIME
+);
+
+-- Periods that change what is due (ODCEC): 1 = not practising, 2 = elenco speciale, 3 = pregnancy.
+CREATE TABLE PersonePeriodiCondizionamentoCFP (
+    IDPersonaPeriodoCondizionamentoCFP INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPersona INT,
+    IDTipoPeriodoCondizionamentoCFP INT,
+    DataInizioPeriodo DATETIME,
+    DataFinePeriodo DATETIME,
+    DescrizionePeriodoCondizionamentoCFP TEXT(255) COLLATE NOCASE,
+    NotePeriodo MEMO COLLATE NOCASE,
+    flgModificabile YESNO NOT NULL DEFAULT 0,
+    flgImportatoDaAlbo YESNO NOT NULL DEFAULT 0
+);
+
+CREATE TABLE LC_AccreditiTipiAnnullamenti (
+    IDAnnullamento INTEGER PRIMARY KEY AUTOINCREMENT,
+    NomeAnnullamento TEXT(100) COLLATE NOCASE,
+    flgStampaInReport YESNO NOT NULL DEFAULT 0
+);
+
+-- Special kinds of training: MaxCrediti caps a kind's credits in a year, MaxCreditiGruppoAnni (ARC, AVV) in a
+-- group of years, a parent (IDEvFormParticolarePadre) caps its children together. The calculators index arrays by
+-- IDEvFormParticolare, so the ids run from 1 without gaps. 1 = FAD (IDEvFormParticolareFAD_AVV), 2 = FAD without
+-- biometric identification (IDEvFormParticolareFADSenzaIdentificazioneBiometrica_ODCEC).
+CREATE TABLE L_EvFormParticolari (
+    IDEvFormParticolare INT NOT NULL PRIMARY KEY,
+    IDEvFormParticolarePadre INT,
+    Descrizione TEXT(255) COLLATE NOCASE,
+    NumCrediti DOUBLE,
+    MaxCrediti DOUBLE,
+    MaxCreditiGruppoAnni DOUBLE,
+    flgValidoPerEventiInterni YESNO NOT NULL DEFAULT 0,
+    flgValidoPerEventiNonInterni YESNO NOT NULL DEFAULT 0
+);
+
+-- A person's credits. NumCrediti is in tenths of a credit (15 = 1.5). A credit counts once approved
+-- (DataApprovazione), unless cancelled (flgAnnullato, TipoAnnullamento) or disabled; flgCreditiSpecifici marks the
+-- mandatory subjects (ethics), flgAutocertificato the self-certified ones. CodTipoAbilitazione..5 name the
+-- qualifications a credit is valid for (CodTipoAbilitazione.vb), CodiceMateria..5 the subjects.
+CREATE TABLE Accrediti (
+    IDAccredito INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPersona INT,
+    IDEdizione INT,
+    IDEnte INT,
+    TitoloEdizione TEXT(255) COLLATE NOCASE,
+    NumCrediti INT,
+    AnnoAccredito INT,
+    CodQualitaEvForm TEXT(1) COLLATE NOCASE,
+    DataEvento DATETIME,
+    DataApprovazione DATETIME,
+    IDEvFormParticolare INT,
+    flgCreditiSpecifici YESNO NOT NULL DEFAULT 0,
+    flgAutocertificato YESNO NOT NULL DEFAULT 0,
+    flgAnnullato YESNO NOT NULL DEFAULT 0,
+    flgDisabilitato YESNO NOT NULL DEFAULT 0,
+    TipoAnnullamento INT,
+    CodTipoAbilitazione TEXT(50) COLLATE NOCASE,
+    CodTipoAbilitazione2 TEXT(50) COLLATE NOCASE,
+    CodTipoAbilitazione3 TEXT(50) COLLATE NOCASE,
+    CodTipoAbilitazione4 TEXT(50) COLLATE NOCASE,
+    CodTipoAbilitazione5 TEXT(50) COLLATE NOCASE,
+    CodiceMateria TEXT(50) COLLATE NOCASE,
+    CodiceMateria2 TEXT(50) COLLATE NOCASE,
+    CodiceMateria3 TEXT(50) COLLATE NOCASE,
+    CodiceMateria4 TEXT(50) COLLATE NOCASE,
+    CodiceMateria5 TEXT(50) COLLATE NOCASE,
+    CodiciMateriaMEF TEXT(255) COLLATE NOCASE,
+    CodiceAccreditamentoEventoCN TEXT(50) COLLATE NOCASE,
+    CodTipoOrdine TEXT(10) COLLATE NOCASE,
+    ComuneOrdine TEXT(50) COLLATE NOCASE,
+    AttPartCitta TEXT(50) COLLATE NOCASE,
+    AttPartSedeUnivIstTecnico TEXT(255) COLLATE NOCASE,
+    AttPartCorsoUniversitario TEXT(255) COLLATE NOCASE,
+    AttPartTipoIncaricoContratto TEXT(255) COLLATE NOCASE,
+    AttPartEsameSostenuto TEXT(255) COLLATE NOCASE,
+    AttPartCFUConseguiti INT,
+    AttPartCommissioneOrganismo TEXT(255) COLLATE NOCASE,
+    AttPartDataRiunione DATETIME,
+    AttPartNomeRivista TEXT(255) COLLATE NOCASE,
+    AttPartTitoloPubblicazione TEXT(255) COLLATE NOCASE,
+    AttPartNomeCuratore TEXT(255) COLLATE NOCASE,
+    AttPartEditore TEXT(255) COLLATE NOCASE,
+    AttPartAnnoPubblicazione INT,
+    AttPartNumCart1500Battute INT,
+    DataUltimaModifica DATETIME
+);
+
+-- What is due: a group of years (NumMinCrediti, of which NumMinCreditiObl in the mandatory subjects) and its single
+-- years. A group's years are calendar years, except in GEM's older quinquennium whose years are 1 to 5 (the year
+-- of registration in the quinquennium). A calendar year belongs to one group only. Groups from 11 on are ODCEC's
+-- rules from 2023, with particular minimums (CodiceVincoloParticolare OVER_65) for the group and for each year.
+CREATE TABLE LM_VincoliGruppoAnni (
+    IDVincolo INTEGER PRIMARY KEY AUTOINCREMENT,
+    DescrizioneVincolo TEXT(100) COLLATE NOCASE,
+    IDRegolamento INT,
+    NumMinCrediti DOUBLE,
+    NumMinCreditiObl DOUBLE
+);
+
+CREATE TABLE LM_VincoliSingoloAnno (
+    IDVincolo INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDVincoloGruppoAnni INT,
+    IDRegolamento INT,
+    Anno INT,
+    NumMinCrediti DOUBLE,
+    NumMinCreditiObl DOUBLE,
+    NumMinCreditiTeorici DOUBLE
+);
+
+CREATE TABLE LM_VincoliParticolariGruppoAnni (
+    ID INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDRegolamento INT,
+    IDVincoloGruppoAnni INT,
+    CodiceVincoloParticolare TEXT(50) COLLATE NOCASE,
+    NumMinimoCrediti DOUBLE,
+    NumMinimoCreditiObbl DOUBLE
+);
+
+CREATE TABLE LM_VincoliParticolariSingoloAnno (
+    ID INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDRegolamento INT,
+    IDVincoloGruppoAnni INT,
+    Anno INT,
+    CodiceVincoloParticolare TEXT(50) COLLATE NOCASE,
+    NumMinimoCrediti DOUBLE,
+    NumMinimoCreditiObbl DOUBLE
+);
+
+-- ODCEC from 2023: the CNDCEC subjects that the MEF groups cap per year (LimiteNrCFP credits for the whole group
+-- CodiceGruppoMaterieMEF, when perLimiteNrCFP).
+CREATE TABLE L_CNDCEC_MEF_limiti_cfp_materie (
+    ID INTEGER PRIMARY KEY AUTOINCREMENT,
+    AnnoCompetenza INT,
+    CodiceMateriaCNDCEC TEXT(20) COLLATE NOCASE,
+    CodiceGruppoMaterieMEF TEXT(10) COLLATE NOCASE,
+    LimiteNrCFP DOUBLE,
+    perLimiteNrCFP YESNO NOT NULL DEFAULT 0
 );
 
 -- An edition's first lesson day (the import lists the editions by it).
@@ -269,3 +495,138 @@ INSERT INTO EdizioneIscritti (IDEdizione, IDPersona, NumIscrizione, DataIscrizio
     (1, 6, 4, datetime('now', 'localtime', 'start of day', '-30 days', '+10 hours'), 0, 0, -1, 0, NULL, 0, NULL, 0),
     (2, 1, 1, datetime('now', 'localtime', 'start of day', '-12 days', '+9 hours'), 0, 0, 0, 0, NULL, 0, NULL, 0),
     (2, 4, 2, datetime('now', 'localtime', 'start of day', '-10 days', '+18 hours'), 0, 0, 0, 0, NULL, 0, NULL, 0);
+
+-- Training credits (read by the library's credit computation) ----------------------------------------------------
+
+INSERT INTO L_OrdineTipi (Codice, CodTipoOrdine, Nome) VALUES
+    ('ARC', 'ARC', 'Ordine degli Architetti P.P.C. della provincia di'),
+    ('ASS', 'ASS', 'Ordine degli Assistenti Sociali della regione'),
+    ('AVV', 'AVV', 'Ordine degli Avvocati di'),
+    ('CDL', 'CDL', 'Ordine dei Consulenti del Lavoro della provincia di'),
+    ('COM', 'COM', 'Ordine dei Dottori Commercialisti e degli Esperti Contabili di'),
+    ('GEM', 'GEM', 'Collegio dei Geometri e Geometri Laureati della provincia di'),
+    ('ING', 'ING', 'Ordine degli Ingegneri della provincia di');
+
+INSERT INTO L_SezioneSettore (IDSezioneSettore, Nome) VALUES
+    (1, 'Ingegnere'), (2, 'Architetto'), (3, 'Avvocato'), (4, 'Dottore commercialista'), (5, 'Geometra'), (6, 'Assistente sociale');
+
+INSERT INTO LC_AccreditiTipiAnnullamenti (IDAnnullamento, NomeAnnullamento, flgStampaInReport) VALUES
+    (1, 'Presenza non sufficiente', -1), (2, 'Evento annullato dall''ente', -1);
+
+INSERT INTO L_EvFormParticolari (IDEvFormParticolare, IDEvFormParticolarePadre, Descrizione, NumCrediti, MaxCrediti, MaxCreditiGruppoAnni,
+                                 flgValidoPerEventiInterni, flgValidoPerEventiNonInterni) VALUES
+    (1, NULL, 'Formazione a distanza (FAD)', 0, 15, 30, -1, -1),
+    (2, NULL, 'FAD senza identificazione biometrica', 0, 10, 20, -1, -1),
+    (3, 5, 'Pubblicazioni e articoli', 2, 5, 10, 0, -1),
+    (4, 5, 'Docenze e relazioni in eventi formativi', 1, 10, 20, -1, -1),
+    (5, NULL, 'Attività professionali particolari', 0, 20, 25, 0, -1);
+
+INSERT INTO LM_VincoliGruppoAnni (IDVincolo, DescrizioneVincolo, IDRegolamento, NumMinCrediti, NumMinCreditiObl) VALUES
+    (1, 'Triennio 2014-2016', 1, 60, 12),
+    (2, 'Triennio 2017-2019', 1, 60, 12),
+    (3, 'Quinquennio di iscrizione', 1, 50, 0),
+    (10, 'Triennio 2020-2022', 1, 90, 9),
+    (11, 'Triennio 2023-2025', 2, 90, 9);
+
+INSERT INTO LM_VincoliSingoloAnno (IDVincoloGruppoAnni, IDRegolamento, Anno, NumMinCrediti, NumMinCreditiObl, NumMinCreditiTeorici) VALUES
+    (1, 1, 2014, 20, 4, 20), (1, 1, 2015, 20, 4, 20), (1, 1, 2016, 20, 4, 20),
+    (2, 1, 2017, 20, 4, 20), (2, 1, 2018, 20, 4, 20), (2, 1, 2019, 20, 4, 20),
+    (3, 1, 1, 10, 0, 10), (3, 1, 2, 10, 0, 10), (3, 1, 3, 10, 0, 10), (3, 1, 4, 10, 0, 10), (3, 1, 5, 10, 0, 10),
+    (10, 1, 2020, 20, 3, 30), (10, 1, 2021, 20, 3, 30), (10, 1, 2022, 20, 3, 30),
+    (11, 2, 2023, 20, 3, 30), (11, 2, 2024, 20, 3, 30), (11, 2, 2025, 20, 3, 30);
+
+INSERT INTO LM_VincoliParticolariGruppoAnni (IDRegolamento, IDVincoloGruppoAnni, CodiceVincoloParticolare, NumMinimoCrediti, NumMinimoCreditiObbl) VALUES
+    (2, 11, 'OVER_65', 45, 6);
+
+INSERT INTO LM_VincoliParticolariSingoloAnno (IDRegolamento, IDVincoloGruppoAnni, Anno, CodiceVincoloParticolare, NumMinimoCrediti, NumMinimoCreditiObbl) VALUES
+    (2, 11, 2023, 'OVER_65', 10, 2), (2, 11, 2024, 'OVER_65', 10, 2), (2, 11, 2025, 'OVER_65', 10, 2);
+
+INSERT INTO L_CNDCEC_MEF_limiti_cfp_materie (AnnoCompetenza, CodiceMateriaCNDCEC, CodiceGruppoMaterieMEF, LimiteNrCFP, perLimiteNrCFP) VALUES
+    (2023, 'C.4.1', 'C4', 5, -1), (2023, 'C.4.2', 'C4', 5, -1), (2023, 'B.6.1', 'B6', 4, -1),
+    (2024, 'C.4.1', 'C4', 5, -1), (2024, 'C.4.2', 'C4', 5, -1), (2024, 'B.6.1', 'B6', 4, -1),
+    (2025, 'C.4.1', 'C4', 5, -1), (2025, 'C.4.2', 'C4', 5, -1), (2025, 'B.6.1', 'B6', 4, -1);
+
+INSERT INTO Persone (IDPersona, Cognome, Nome, CodiceFiscale, Sesso, DataNascita, ComuneNascita, ProvNascita, cd_matr, CodiceTessera, AppellativoEsteso, TitoloOnEsteso) VALUES
+    (7, 'Conti', 'Paolo', 'CNTPLA70C10L219K', 'M', '1970-03-10 00:00:00', 'Torino', 'TO', NULL, '000107', 'Egregio', 'Arch.'),
+    (8, 'Greco', 'Elena', 'GRCLNE82H55A794R', 'F', '1982-06-15 00:00:00', 'Bergamo', 'BG', NULL, '000108', 'Gentile', 'Avv.'),
+    (9, 'Marino', 'Luigi', 'MRNLGU75M02H501T', 'M', '1975-08-02 00:00:00', 'Roma', 'RM', NULL, '000109', 'Egregio', 'Dott.'),
+    (10, 'Costa', 'Marco', 'CSTMRC78D20B157Q', 'M', '1978-04-20 00:00:00', 'Brescia', 'BS', NULL, '000110', 'Egregio', 'Geom.'),
+    (11, 'Fontana', 'Giulia', 'FNTGLI85T41F205W', 'F', '1985-12-01 00:00:00', 'Milano', 'MI', NULL, '000111', 'Gentile', 'Dott.ssa');
+UPDATE Persone SET AppellativoEsteso = 'Egregio', TitoloOnEsteso = 'Ing.' WHERE IDPersona = 1;
+
+INSERT INTO Q_CodStatoPersona (IDPersona, CodStatoPersona, StatoPersona, flgInterno, CodTipoOrdine, TipoOrdine, ComuneOrdine, CodStatoPersona3, IscrittoOrdineDi) VALUES
+    (7, 'EST', 'Iscritto ad altro Ordine', 0, 'ARC', 'Architetti', 'Torino', 'EST', 'Ordine degli Architetti P.P.C. della provincia di Torino'),
+    (8, 'EST', 'Iscritto ad altro Ordine', 0, 'AVV', 'Avvocati', 'Bergamo', 'EST', 'Ordine degli Avvocati di Bergamo'),
+    (9, 'EST', 'Iscritto ad altro Ordine', 0, 'COM', 'Commercialisti', 'Roma', 'EST', 'Ordine dei Dottori Commercialisti e degli Esperti Contabili di Roma'),
+    (10, 'EST', 'Iscritto ad altro Ordine', 0, 'GEM', 'Geometri', 'Brescia', 'EST', 'Collegio dei Geometri e Geometri Laureati della provincia di Brescia'),
+    (11, 'EST', 'Iscritto ad altro Ordine', 0, 'ASS', 'Assistenti sociali', 'Lombardia', 'EST', 'Ordine degli Assistenti Sociali della regione Lombardia');
+UPDATE Q_CodStatoPersona SET CodStatoPersona3 = CodStatoPersona, IscrittoOrdineDi = 'Ordine degli Ingegneri della provincia di ' || ComuneOrdine WHERE IDPersona <= 5;
+
+INSERT INTO PersonaAlbi (IDPersona, Ambito, Stato, IDSezioneSettore, DataIscrizione, DataPrimaIscrizione, DataAnzianita, DataMod) VALUES
+    (1, 'A', 'I', 1, '2008-03-01 00:00:00', '2008-03-01 00:00:00', '2008-03-01 00:00:00', '2020-01-10 00:00:00'),
+    (7, 'A', 'I', 2, '1998-09-15 00:00:00', '1998-09-15 00:00:00', '1998-09-15 00:00:00', '2020-01-10 00:00:00'),
+    (8, 'A', 'I', 3, '2010-01-20 00:00:00', '2010-01-20 00:00:00', '2010-01-20 00:00:00', '2020-01-10 00:00:00'),
+    (9, 'A', 'I', 4, '2003-05-05 00:00:00', '2003-05-05 00:00:00', '2003-05-05 00:00:00', '2020-01-10 00:00:00'),
+    (10, 'A', 'I', 5, '2006-01-01 00:00:00', '2006-01-01 00:00:00', '2006-01-01 00:00:00', '2020-01-10 00:00:00'),
+    (11, 'A', 'I', 6, '2021-01-01 00:00:00', '2021-01-01 00:00:00', '2021-01-01 00:00:00', '2021-01-10 00:00:00');
+
+INSERT INTO PersoneIndirizzi (IDPersona, flgPredefinito, Presso, Indirizzo, Comune, Localita, Prov, CAP, CodStato, Nazione) VALUES
+    (1, -1, NULL, 'Via Roma 12', 'Bergamo', NULL, 'BG', '24121', 'ITA', 'Italia'),
+    (7, -1, NULL, 'Corso Francia 40', 'Torino', NULL, 'TO', '10138', 'ITA', 'Italia'),
+    (8, -1, 'Studio legale Greco', 'Via XX Settembre 8', 'Bergamo', NULL, 'BG', '24122', 'ITA', 'Italia'),
+    (9, -1, NULL, 'Via Nazionale 150', 'Roma', NULL, 'RM', '00184', 'ITA', 'Italia'),
+    (10, -1, NULL, 'Via Milano 3', 'Brescia', NULL, 'BS', '25126', 'ITA', 'Italia'),
+    (11, -1, NULL, 'Viale Monza 77', 'Milano', 'Gorla', 'MI', '20127', 'ITA', 'Italia');
+
+-- Credits (NumCrediti in tenths), by person:
+--   1 Rossi (ING) 2021-2023: 12 + 4 ordinary, 20 FAD (15 a year count), 5 ethics, 3 self-certified (article), 6
+--     cancelled, 8 ordinary; 15 credits exempted (illness, first half of 2023).
+--   7 Conti (ARC) 2017-2019, 8 Greco (AVV) 2017-2019, 9 Marino (COM) 2020-2022 (older rules) and 2023-2025,
+--   10 Costa (GEM) 2010-2013 (quinquennium of registration) and 2017-2019, 11 Fontana (ASS) 2021-2024.
+INSERT INTO Accrediti (IDPersona, TitoloEdizione, NumCrediti, AnnoAccredito, CodQualitaEvForm, DataEvento, DataApprovazione, IDEvFormParticolare,
+                       flgCreditiSpecifici, flgAutocertificato, flgAnnullato, TipoAnnullamento, CodTipoAbilitazione, CodiceMateria, CodTipoOrdine, ComuneOrdine) VALUES
+    (1, 'Aggiornamento sulla sicurezza nei cantieri', 120, 2021, 'F', '2021-03-15 00:00:00', '2021-04-01 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ING', 'Bergamo'),
+    (1, 'Seminario BIM e appalti', 40, 2021, 'F', '2021-06-10 00:00:00', '2021-06-30 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ING', 'Bergamo'),
+    (1, 'Normativa antincendio (FAD)', 200, 2022, 'F', '2022-02-20 00:00:00', '2022-03-01 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'ING', 'Bergamo'),
+    (1, 'Etica e deontologia professionale', 50, 2022, 'F', '2022-05-12 00:00:00', '2022-05-20 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'ING', 'Bergamo'),
+    (1, 'Articolo su rivista tecnica', 30, 2022, 'F', '2022-11-03 00:00:00', '2022-12-01 00:00:00', 3, 0, -1, 0, NULL, NULL, NULL, 'ING', 'Bergamo'),
+    (1, 'Convegno sulle strutture in legno', 60, 2023, 'F', '2023-04-14 00:00:00', '2023-04-20 00:00:00', NULL, 0, 0, -1, 1, NULL, NULL, 'ING', 'Bergamo'),
+    (1, 'Convegno sull''efficienza energetica', 80, 2023, 'F', '2023-09-21 00:00:00', '2023-10-01 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ING', 'Bergamo'),
+    (7, 'Corso di aggiornamento professionale', 150, 2017, 'F', '2017-03-10 00:00:00', '2017-03-20 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ARC', 'Torino'),
+    (7, 'Deontologia e compensi professionali', 40, 2017, 'F', '2017-05-05 00:00:00', '2017-05-15 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'ARC', 'Torino'),
+    (7, 'Progettazione accessibile (FAD)', 180, 2018, 'F', '2018-02-01 00:00:00', '2018-02-10 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'ARC', 'Torino'),
+    (7, 'Articoli su rivista di architettura', 80, 2018, 'F', '2018-10-10 00:00:00', '2018-11-10 00:00:00', 3, 0, -1, 0, NULL, NULL, NULL, 'ARC', 'Torino'),
+    (7, 'Docenza al corso di restauro', 120, 2019, 'F', '2019-06-06 00:00:00', '2019-06-16 00:00:00', 4, 0, -1, 0, NULL, NULL, NULL, 'ARC', 'Torino'),
+    (7, 'Seminario di urbanistica', 100, 2019, 'F', '2019-09-09 00:00:00', '2019-09-19 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ARC', 'Torino'),
+    (8, 'Corso di diritto processuale civile', 120, 2017, 'F', '2017-04-04 00:00:00', '2017-04-14 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'AVV', 'Bergamo'),
+    (8, 'Deontologia forense', 30, 2017, 'F', '2017-11-11 00:00:00', '2017-11-21 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'AVV', 'Bergamo'),
+    (8, 'Diritto di famiglia (FAD)', 100, 2018, 'F', '2018-03-03 00:00:00', '2018-03-13 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'AVV', 'Bergamo'),
+    (8, 'Procedura penale e deontologia (FAD)', 80, 2018, 'F', '2018-09-09 00:00:00', '2018-09-19 00:00:00', 1, -1, 0, 0, NULL, NULL, NULL, 'AVV', 'Bergamo'),
+    (8, 'Relazione al convegno forense', 60, 2019, 'F', '2019-05-05 00:00:00', '2019-05-15 00:00:00', 4, 0, -1, 0, NULL, NULL, NULL, 'AVV', 'Bergamo'),
+    (8, 'Convegno sulla riforma del processo', 90, 2019, 'F', '2019-10-10 00:00:00', '2019-10-20 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'AVV', 'Bergamo'),
+    (9, 'Revisione degli enti locali', 100, 2020, 'F', '2020-03-03 00:00:00', '2020-03-13 00:00:00', NULL, 0, 0, 0, NULL, 'COM-RevEntLoc', NULL, 'COM', 'Roma'),
+    (9, 'Deontologia professionale', 30, 2020, 'F', '2020-06-06 00:00:00', '2020-06-16 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'COM', 'Roma'),
+    (9, 'Bilancio e principi contabili', 200, 2021, 'F', '2021-02-02 00:00:00', '2021-02-12 00:00:00', NULL, 0, 0, 0, NULL, 'RL/A-MaterieGruppoA', 'A.1.1', 'COM', 'Roma'),
+    (9, 'Fiscalità internazionale (FAD)', 150, 2021, 'F', '2021-09-09 00:00:00', '2021-09-19 00:00:00', 2, 0, 0, 0, NULL, NULL, NULL, 'COM', 'Roma'),
+    (9, 'Crisi d''impresa e sovraindebitamento', 120, 2022, 'F', '2022-04-04 00:00:00', '2022-04-14 00:00:00', NULL, 0, 0, 0, NULL, 'Corsi-OCC', NULL, 'COM', 'Roma'),
+    (9, 'Principi di revisione ISA', 100, 2023, 'F', '2023-03-03 00:00:00', '2023-03-13 00:00:00', NULL, 0, 0, 0, NULL, 'RL/A-MaterieGruppoA', 'A.2.1', 'COM', 'Roma'),
+    (9, 'Diritto tributario', 60, 2023, 'F', '2023-05-05 00:00:00', '2023-05-15 00:00:00', NULL, 0, 0, 0, NULL, 'RL/B-MaterieGruppoB', 'B.6.1', 'COM', 'Roma'),
+    (9, 'Deontologia e ordinamento professionale', 30, 2023, 'F', '2023-10-10 00:00:00', '2023-10-20 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'COM', 'Roma'),
+    (9, 'Sistemi informativi aziendali', 80, 2024, 'F', '2024-02-02 00:00:00', '2024-02-12 00:00:00', NULL, 0, 0, 0, NULL, 'RL/C-MaterieGruppoC', 'C.4.1', 'COM', 'Roma'),
+    (9, 'Scuola di alta formazione (SAF)', 120, 2024, 'F', '2024-06-06 00:00:00', '2024-06-16 00:00:00', NULL, 0, 0, 0, NULL, 'Corsi-SAF', NULL, 'COM', 'Roma'),
+    (9, 'Tecnica professionale', 150, 2025, 'F', '2025-01-15 00:00:00', '2025-01-25 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'COM', 'Roma'),
+    (10, 'Catasto e topografia', 100, 2010, 'F', '2010-05-05 00:00:00', '2010-05-15 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (10, 'Sicurezza nei cantieri', 80, 2011, 'F', '2011-04-04 00:00:00', '2011-04-14 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (10, 'Estimo immobiliare (FAD)', 120, 2012, 'F', '2012-03-03 00:00:00', '2012-03-13 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (10, 'Deontologia professionale', 20, 2013, 'F', '2013-10-10 00:00:00', '2013-10-20 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (10, 'Rilievo con laser scanner', 150, 2017, 'F', '2017-06-06 00:00:00', '2017-06-16 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (10, 'Certificazione energetica (FAD)', 200, 2018, 'F', '2018-04-04 00:00:00', '2018-04-14 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (10, 'Deontologia e regolamento', 30, 2019, 'F', '2019-02-02 00:00:00', '2019-02-12 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'GEM', 'Brescia'),
+    (11, 'Etica e deontologia del servizio sociale', 50, 2021, 'F', '2021-03-03 00:00:00', '2021-03-13 00:00:00', NULL, -1, 0, 0, NULL, NULL, NULL, 'ASS', 'Lombardia'),
+    (11, 'Supervisione professionale', 100, 2022, 'F', '2022-05-05 00:00:00', '2022-05-15 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ASS', 'Lombardia'),
+    (11, 'Tutela dei minori (FAD)', 80, 2023, 'F', '2023-09-09 00:00:00', '2023-09-19 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'ASS', 'Lombardia'),
+    (11, 'Pubblicazione su rivista di servizio sociale', 30, 2024, 'F', '2024-01-20 00:00:00', '2024-02-20 00:00:00', 3, 0, -1, 0, NULL, NULL, NULL, 'ASS', 'Lombardia');
+
+INSERT INTO PersoneEsenzioni (IDPersona, IDEsenzione, AnnoEsenzione, DataInizioEsenzione, DataFineEsenzione, NumCreditiEsentati, NumCreditiEsentatiMatObl, DescrizioneEsenzione) VALUES
+    (1, 2, 2023, '2023-01-01 00:00:00', '2023-06-30 00:00:00', 15, 0, 'Esonero per malattia'),
+    (9, 2, 2025, '2025-02-01 00:00:00', '2025-05-31 00:00:00', 10, 1, 'Esonero per grave malattia');

@@ -20,7 +20,10 @@ CREATE TABLE Persone (
     ComuneNascita TEXT(50) COLLATE NOCASE,
     ProvNascita TEXT(2) COLLATE NOCASE,
     cd_matr INT,
-    CodiceTessera TEXT(20) COLLATE NOCASE
+    CodiceTessera TEXT(20) COLLATE NOCASE,
+    AppellativoEsteso TEXT(50) COLLATE NOCASE,
+    TitoloOnEsteso TEXT(50) COLLATE NOCASE,
+    DataUltimaModifica DATETIME
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -30,14 +33,18 @@ CREATE TABLE Q_CodStatoPersona (
     flgInterno YESNO NOT NULL DEFAULT 0,
     CodTipoOrdine TEXT(10) COLLATE NOCASE,
     TipoOrdine TEXT(50) COLLATE NOCASE,
-    ComuneOrdine TEXT(50) COLLATE NOCASE
+    ComuneOrdine TEXT(50) COLLATE NOCASE,
+    CodStatoPersona3 TEXT(3) COLLATE NOCASE,
+    IscrittoOrdineDi TEXT(255) COLLATE NOCASE
 );
 
 CREATE TABLE EvForm (
     IDEvForm INTEGER PRIMARY KEY AUTOINCREMENT,
     CodEvForm TEXT(20) COLLATE NOCASE,
     TitoloEvForm TEXT(255) COLLATE NOCASE,
-    NumAnno INT
+    NumAnno INT,
+    flgMaster YESNO NOT NULL DEFAULT 0,
+    flgIsAnagraficaMaster YESNO NOT NULL DEFAULT 0
 );
 
 CREATE TABLE Badges (
@@ -95,7 +102,8 @@ CREATE TABLE Edizioni (
     flgSoloPagatiOccupanoPosto YESNO NOT NULL DEFAULT 0,
     flgGestioneListaAttesa YESNO NOT NULL DEFAULT 0,
     flgUsaPortale YESNO NOT NULL DEFAULT 0,
-    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0
+    flgEsportatoInRilevPres YESNO NOT NULL DEFAULT 0,
+    flgMaster YESNO NOT NULL DEFAULT 0
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30).
