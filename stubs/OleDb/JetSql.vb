@@ -145,6 +145,104 @@ Namespace System.Data.OleDb
             Loop
         End Function
 
+        Private ReadOnly ListEnd As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"FROM", "INTO", "WHERE", "GROUP", "HAVING", "ORDER", "UNION", "PIVOT"}
+
+        ''' <summary>
+        ''' Jet lets a SELECT item use the alias of another item of the same list (before or after it), SQLite does not:
+        ''' such an unqualified name becomes the other item's expression in parentheses. A comparison or logical item
+        ''' gives -1 for true, as in Jet.
+        ''' </summary>
+        Private Function InlineAliases(ByVal tokens As List(Of Token)) As List(Of Token)
+            Dim result As New List(Of Token)
+            Dim i As Integer = 0
+            While i < tokens.Count
+                result.Add(tokens(i))
+                If Not tokens(i).Is("SELECT") Then i += 1 : Continue While
+                ' the list runs from after SELECT to FROM (or the end of this query) at the same depth
+                Dim depth As Integer = 0, j As Integer = i + 1
+                Dim items As New List(Of List(Of Token)) From {New List(Of Token)}
+                While j < tokens.Count
+                    Dim t = tokens(j)
+                    If t.Text = "(" Then depth += 1
+                    If t.Text = ")" Then depth -= 1
+                    If depth < 0 OrElse (depth = 0 AndAlso t.Kind = Kind.Word AndAlso ListEnd.Contains(t.Text)) Then Exit While
+                    If depth = 0 AndAlso t.Text = "," Then items.Add(New List(Of Token)) Else items(items.Count - 1).Add(t)
+                    j += 1
+                End While
+                Dim aliases As New Dictionary(Of String, List(Of Token))(StringComparer.OrdinalIgnoreCase)
+                Dim exprs As New List(Of List(Of Token))
+                Dim names As New List(Of String)
+                For Each item In items
+                    Dim k = item.FindLastIndex(Function(x) x.Kind <> Kind.Space)
+                    Dim asAt = If(k > 0, item.FindLastIndex(k - 1, Function(x) x.Kind <> Kind.Space), -1)
+                    Dim name As String = Nothing
+                    If asAt >= 0 AndAlso item(asAt).Is("AS") AndAlso (item(k).Kind = Kind.Word OrElse item(k).Kind = Kind.Bracket) Then
+                        name = item(k).Text.Trim("["c, "]"c)
+                        exprs.Add(item.Take(asAt).ToList())
+                        If Not aliases.ContainsKey(name) Then aliases.Add(name, exprs(exprs.Count - 1))
+                    Else
+                        exprs.Add(item)
+                    End If
+                    names.Add(name)
+                Next
+                If aliases.Count = 0 Then i += 1 : Continue While
+                For n As Integer = 0 To items.Count - 1
+                    If n > 0 Then result.Add(New Token(Kind.Symbol, ","))
+                    If names(n) Is Nothing Then
+                        result.AddRange(Expand(exprs(n), aliases, New List(Of String)))
+                    Else
+                        result.AddRange(Expand(exprs(n), aliases, New List(Of String) From {names(n)}, True))
+                        result.AddRange({New Token(Kind.Space, " "), New Token(Kind.Word, "AS"), New Token(Kind.Space, " "), New Token(Kind.Bracket, "[" & names(n) & "]")})
+                    End If
+                Next
+                i = j
+            End While
+            Return result
+        End Function
+
+        ''' <summary>An item's expression with the aliases of the other items it names replaced; a logical one as -1/0.</summary>
+        Private Function Expand(ByVal expr As List(Of Token), ByVal aliases As Dictionary(Of String, List(Of Token)), ByVal visiting As List(Of String), Optional ByVal asValue As Boolean = False) As List(Of Token)
+            Dim result As New List(Of Token)
+            For k As Integer = 0 To expr.Count - 1
+                Dim t = expr(k)
+                Dim name = t.Text.Trim("["c, "]"c)
+                Dim p = k - 1, n = k + 1
+                While p >= 0 AndAlso expr(p).Kind = Kind.Space : p -= 1 : End While
+                While n < expr.Count AndAlso expr(n).Kind = Kind.Space : n += 1 : End While
+                If (t.Kind = Kind.Word OrElse t.Kind = Kind.Bracket) AndAlso aliases.ContainsKey(name) AndAlso Not visiting.Contains(name, StringComparer.OrdinalIgnoreCase) AndAlso
+                   (p < 0 OrElse expr(p).Text <> ".") AndAlso (n >= expr.Count OrElse (expr(n).Text <> "." AndAlso expr(n).Text <> "(")) Then
+                    result.Add(New Token(Kind.Symbol, "("))
+                    result.AddRange(Expand(aliases(name), aliases, visiting.Concat({name}).ToList(), True))
+                    result.Add(New Token(Kind.Symbol, ")"))
+                Else
+                    result.Add(New Token(t.Kind, t.Text))
+                End If
+            Next
+            If asValue AndAlso IsLogical(result) Then
+                result.Insert(0, New Token(Kind.Symbol, "-"))
+                result.Insert(1, New Token(Kind.Symbol, "("))
+                result.Add(New Token(Kind.Symbol, ")"))
+            End If
+            Return result
+        End Function
+
+        ''' <summary>Whether an expression is a comparison or a logical one at its top level.</summary>
+        Private Function IsLogical(ByVal expr As List(Of Token)) As Boolean
+            Dim t = expr.Where(Function(x) x.Kind <> Kind.Space).ToList()
+            While t.Count > 1 AndAlso t(0).Text = "(" AndAlso Closing(t, 0) = t.Count - 1
+                t = t.Skip(1).Take(t.Count - 2).ToList()
+            End While
+            Dim depth As Integer = 0, logical As Boolean = False
+            For Each x In t
+                If x.Text = "(" Then depth += 1
+                If x.Text = ")" Then depth -= 1
+                If depth <> 0 Then Continue For
+                If x.Is("CASE") Then Return False
+                If x.Text = "=" OrElse x.Text = "<" OrElse x.Text = ">" OrElse {"AND", "OR", "NOT", "IS", "LIKE", "BETWEEN", "IN"}.Any(Function(w) x.Is(w)) Then logical = True
+            Next
+            Return logical
+        End Function
+
         ''' <summary>Jet's & takes Null as empty text, SQLite's || gives Null: each operand is wrapped in ifnull(x, '').</summary>
         Private Sub WrapConcatenations(ByVal tokens As List(Of Token))
             Dim i As Integer = 0
@@ -168,7 +266,8 @@ Namespace System.Data.OleDb
 
         ''' <summary>Jet SQL to SQLite SQL. connection attaches the other databases that the SQL names.</summary>
         Friend Function Rewrite(ByVal sql As String, ByVal connection As OleDbConnection) As String
-            Dim tokens = Tokenize(sql)
+            If sql.TrimStart().StartsWith("TRANSFORM", StringComparison.OrdinalIgnoreCase) Then Return Crosstab(Tokenize(sql), connection)
+            Dim tokens = InlineAliases(Tokenize(sql))
             WrapConcatenations(tokens)
             Dim words = tokens.Where(Function(t) t.Kind = Kind.Word).Select(Function(t) t.Text.ToUpperInvariant()).ToList()
             Dim first As String = If(words.Count > 0, words(0), "")
@@ -265,6 +364,47 @@ Namespace System.Data.OleDb
             Next
             If limit IsNot Nothing Then result.Append(" LIMIT ").Append(limit)
             Return result.ToString()
+        End Function
+
+        ''' <summary>
+        ''' Jet's crosstab, TRANSFORM agg(x) SELECT ... FROM ... GROUP BY ... PIVOT p: the values of p come first (in
+        ''' order), then the SELECT gets one column per value, named by it, that aggregates x over that value's rows.
+        ''' </summary>
+        Private Function Crosstab(ByVal tokens As List(Of Token), ByVal connection As OleDbConnection) As String
+            Dim text = Function(a As Integer, b As Integer) String.Concat(tokens.Skip(a).Take(b - a).Select(Function(t) If(t.Kind = Kind.JetDate, "#" & t.Text & "#", t.Text)))
+            Dim at = Function(word As String, from As Integer)
+                         Dim depth As Integer = 0
+                         For k As Integer = from To tokens.Count - 1
+                             If tokens(k).Text = "(" Then depth += 1
+                             If tokens(k).Text = ")" Then depth -= 1
+                             If depth = 0 AndAlso tokens(k).Is(word) Then Return k
+                         Next
+                         Return -1
+                     End Function
+            Dim selectAt = at("SELECT", 0), pivotAt = at("PIVOT", 0), fromAt = at("FROM", selectAt)
+            Dim groupAt = at("GROUP", fromAt)
+            Dim transformAt = tokens.FindIndex(Function(t) t.Is("TRANSFORM"))
+            Dim aggregateEnd = at("AS", transformAt)
+            If aggregateEnd < 0 OrElse aggregateEnd > selectAt Then aggregateEnd = selectAt
+            Dim open = tokens.FindIndex(transformAt, Function(t) t.Text = "(")
+            Dim close = Closing(tokens, open)
+            Dim pivot As String = text(pivotAt + 1, tokens.Count).Trim()
+            Dim source As String = text(fromAt, If(groupAt < 0, pivotAt, groupAt))
+
+            Dim columns As New StringBuilder()
+            Using cmd As New SqliteCommand(Rewrite("SELECT DISTINCT " & pivot & " " & source & " ORDER BY 1", connection), connection.OpenSqlite())
+                Using reader = cmd.ExecuteReader()
+                    While reader.Read()
+                        Dim value As Object = reader.GetValue(0)
+                        Dim name As String = If(IsDBNull(value), "<>", Convert.ToString(value, CultureInfo.InvariantCulture))
+                        Dim literal As String = If(IsDBNull(value), "Null", If(TypeOf value Is String, "'" & CStr(value).Replace("'", "''") & "'", Convert.ToString(value, CultureInfo.InvariantCulture)))
+                        Dim test As String = If(IsDBNull(value), "(" & pivot & ") Is Null", "(" & pivot & ") = " & literal)
+                        columns.Append(", ").Append(text(transformAt + 1, open + 1)).Append("IIf(").Append(test).Append(", ").Append(text(open + 1, close))
+                        columns.Append(", Null)").Append(text(close, aggregateEnd)).Append(" AS [").Append(name.Replace("]", "")).Append("]")
+                    End While
+                End Using
+            End Using
+            Return Rewrite(text(selectAt, fromAt).TrimEnd() & columns.ToString() & " " & text(fromAt, pivotAt), connection)
         End Function
 
         ''' <summary>Jet's column types in CREATE and ALTER TABLE, so that values read back with Jet's .NET types.</summary>

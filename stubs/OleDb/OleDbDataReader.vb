@@ -52,15 +52,21 @@ Namespace System.Data.OleDb
             Dim schema As DataTable = inner.GetSchemaTable()
             If schema Is Nothing Then Return Nothing
             schema.Columns("DataType").ReadOnly = False
-            schema.Columns("AllowDBNull").ReadOnly = False
+            For Each name In {"AllowDBNull", "IsKey", "IsUnique"}
+                schema.Columns(name).ReadOnly = False
+            Next
             ' Over several tables a column may come from the outer side of a join, where Jet gives Null even for a
-            ' required column (a Yes/No of an edition that a credit does not have).
+            ' required column (a Yes/No of an edition that a credit does not have), and a table's key is no key of the rows.
             Dim joined As Boolean = schema.Rows.Cast(Of DataRow).Select(Function(r) r("BaseTableName").ToString()).Where(Function(t) t <> "").Distinct(StringComparer.OrdinalIgnoreCase).Count() > 1
             For i As Integer = 0 To schema.Rows.Count - 1
                 Dim row = schema.Rows(i)
                 row("ColumnName") = JetName(CStr(row("ColumnName")))
                 If Computed(i) Then row("DataType") = GetType(Object)
-                If joined Then row("AllowDBNull") = True
+                If joined Then
+                    row("AllowDBNull") = True
+                    row("IsKey") = False
+                    row("IsUnique") = False
+                End If
             Next
             Return schema
         End Function

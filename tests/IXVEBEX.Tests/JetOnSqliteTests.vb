@@ -177,4 +177,33 @@ Public Class JetOnSqliteTests
         Assert.Equal("IDEdizionePresenze", dt.PrimaryKey.Single().ColumnName)
         AdoUtils.CloseAndDisposeAdoConnection(ado)
     End Sub
+    <Fact>
+    Public Sub JetQueryForms_AliasesOfTheSameList_Crosstab_RowsOverAJoin()
+        Insert(10, 540, New Date(2025, 3, 5), True)
+        Insert(11, 600, New Date(2026, 3, 5), True)
+        Insert(11, 780, New Date(2026, 3, 5), False)
+        ' an item may use another item's alias, before or after it; a comparison gives -1 for true
+        Dim dt As DataTable = DataUtils.LoadDataTable(conn, "SELECT IDPersona, IIf([Mattina], 'M', 'P') AS Turno, ([Ore] < 12) AS Mattina, Ora \ 60 AS Ore FROM EdizionePresenzeExtra ORDER BY Ora")
+        Assert.Equal({"M", "M", "P"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Turno"))))
+        Assert.Equal(-1, CInt(dt.Rows(0)("Mattina")))
+        Assert.Equal(0, CInt(dt.Rows(2)("Mattina")))
+
+        ' TRANSFORM ... PIVOT: one column per value of the pivot, in order, Null where a row has none
+        dt = DataUtils.LoadDataTable(conn, "TRANSFORM Sum(Ora) AS Minuti SELECT IDPersona, Count(*) AS Timbrature FROM EdizionePresenzeExtra WHERE Ora > 0 GROUP BY IDPersona PIVOT IIf(flgIn, 'Entrata', 'Uscita')")
+        Assert.Equal({"IDPersona", "Timbrature", "Entrata", "Uscita"}, dt.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Assert.Equal(540, CInt(dt.Rows(0)("Entrata")))
+        Assert.True(IsDBNull(dt.Rows(0)("Uscita")))
+        Assert.Equal(2, CInt(dt.Rows(1)("Timbrature")))
+        Assert.Equal(780, CInt(dt.Rows(1)("Uscita")))
+        dt = DataUtils.LoadDataTable(conn, "TRANSFORM Max(Ora) SELECT IDPersona FROM EdizionePresenzeExtra GROUP BY IDPersona PIVOT Year(Data)")
+        Assert.Equal({"IDPersona", "2025", "2026"}, dt.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+
+        ' over a join a table's key repeats and a required Yes/No of the outer side is Null
+        SQLUtils.ExecSqlCommand("CREATE TABLE Lezioni ([IDLezione] COUNTER, [Materia] TEXT(10), CONSTRAINT [pk] PRIMARY KEY ([IDLezione]))", conn)
+        SQLUtils.ExecSqlCommand("INSERT INTO Lezioni (IDLezione, Materia) VALUES (7, 'SIC')", conn)
+        SQLUtils.ExecSqlCommand("INSERT INTO Lezioni (IDLezione, Materia) VALUES (8, 'BIM')", conn)
+        dt = DataUtils.LoadDataTable(conn, "SELECT Lezioni.IDLezione, EdizionePresenzeExtra.flgIn FROM Lezioni LEFT JOIN EdizionePresenzeExtra ON Lezioni.IDLezione = EdizionePresenzeExtra.IDLezione ORDER BY Lezioni.IDLezione")
+        Assert.Equal(4, dt.Rows.Count)
+        Assert.True(IsDBNull(dt.Rows(3)("flgIn")))
+    End Sub
 End Class
