@@ -23,6 +23,10 @@
 --     6 today 00:00-23:59. Enrolled: Rossi (so a swipe today fits two lessons), Russo.
 --   Edition 3 (FAD, streaming only, in 5 days): hidden from the import list; its lesson is not imported.
 --   Option Formazione/ReadTesserinoSanitario = True: the import copies it, so health-card reads are on.
+--   Training credits (read by the library's credit computation; at the end of the file): Rossi (ING, 2021-2023) and
+--     7 Conti (ARC), 8 Greco (AVV), 9 Marino (COM, older and 2023 rules), 10 Costa (GEM, both rules), 11 Fontana
+--     (ASS), with exemptions for Rossi and Marino; the special kinds of training and the constraints of the groups
+--     of years 2014-2016 (1), 2017-2019 (2), the quinquennium of registration (3), 2020-2022 (10), 2023-2025 (11).
 
 CREATE TABLE Persone (
     IDPersona INTEGER PRIMARY KEY AUTOINCREMENT,
