@@ -185,15 +185,14 @@ Public Class clsComputeCreditsOut_ARC
             vincolo = New clsVincoliGruppoPeriodi(connection, cComputeCredits.IDVingoloGruppoAnni)
 
             Dim i As Integer = 0
-            ' The i-th constraint reads the i-th name in nomiAnniVerificheCFP_GEM, so that array
-            ' must have at least as many entries as vincoliSingoloAnno.
+            ' Each constraint year reads the verification that ConteggiVerifiche keyed by that year.
             For Each vincoloPeriodo As clsVincoliPeriodo In vincolo.vincoliSingoloAnno
                 Dim datiEcVerifiche As modDataStructures.DatiEcVerificheStruct
                 ' A year with no verification data is still written, with the values CleanData
                 ' leaves.
                 datiEcVerifiche.CleanData()
-                If cComputeCredits.DatiVerifiche.ContainsKey(VELVOVOConstants.nomiAnniVerificheCFP_GEM(i)) Then
-                    datiEcVerifiche = cComputeCredits.DatiVerifiche(VELVOVOConstants.nomiAnniVerificheCFP_GEM(i))
+                If cComputeCredits.DatiVerifiche.ContainsKey(vincoloPeriodo.Anno.ToString) Then
+                    datiEcVerifiche = cComputeCredits.DatiVerifiche(vincoloPeriodo.Anno.ToString)
                 End If
 
                 Dim datarow As DataRow = dsReportOut.Tables("DatiEcVerifiche").NewRow

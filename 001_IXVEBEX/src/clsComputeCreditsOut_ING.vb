@@ -294,8 +294,8 @@ Public Class clsComputeCreditsOut_ING
                 ' The variable is reset before each lookup, so a year missing from DatiVerifiche
                 ' gets cleared figures rather than the previous year's.
                 verificheData.CleanData()
-                If cComputeCredits.DatiVerifiche.ContainsKey(i) Then
-                    verificheData = cComputeCredits.DatiVerifiche(i)
+                If cComputeCredits.DatiVerifiche.ContainsKey(i.ToString) Then
+                    verificheData = cComputeCredits.DatiVerifiche(i.ToString)
                 End If
                 'carico il datarow
                 Dim row As DataRow = dsReportOut.Tables("DatiEcVerifiche").NewRow()
