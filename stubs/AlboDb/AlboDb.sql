@@ -39,7 +39,9 @@ CREATE TABLE Persone (
     ProvNascita TEXT(2) COLLATE NOCASE,
     cd_matr INT,
     CodiceTessera TEXT(20) COLLATE NOCASE,
+    Appellativo TEXT(20) COLLATE NOCASE,
     AppellativoEsteso TEXT(50) COLLATE NOCASE,
+    TitoloOn TEXT(20) COLLATE NOCASE,
     TitoloOnEsteso TEXT(50) COLLATE NOCASE,
     DataUltimaModifica DATETIME
 );
@@ -248,11 +250,19 @@ CREATE TABLE PersoneIndirizzi (
     Nazione TEXT(50) COLLATE NOCASE
 );
 
--- Each person's default address; IndComplML is the address on two lines, as printed on a letter.
+-- Each person's default address (Tabella: whose address); IndComplML is the address on two lines, as printed on a
+-- letter, IndComplSL on one.
 CREATE VIEW p_IndirizziPersonePredefiniti AS
-SELECT IDPersona AS ID, Presso, Indirizzo, Comune, Localita, Prov, CAP, CodStato, Nazione,
-       Indirizzo || char(13, 10) || CAP || ' ' || Comune || ' (' || Prov || ')' AS IndComplML
+SELECT IDPersona AS ID, 'Persone' AS Tabella, Presso, Indirizzo, Comune, Localita, Prov, CAP, CodStato, Nazione,
+       Indirizzo || char(13, 10) || CAP || ' ' || Comune || ' (' || Prov || ')' AS IndComplML,
+       Indirizzo || ' - ' || CAP || ' ' || Comune || ' (' || Prov || ')' AS IndComplSL
 FROM PersoneIndirizzi WHERE flgPredefinito <> 0;
+
+-- The bodies that organise the events a credit comes from.
+CREATE TABLE Enti (
+    IDEnte INTEGER PRIMARY KEY AUTOINCREMENT,
+    NomeEnte TEXT(255) COLLATE NOCASE
+);
 
 -- Categories a person belongs to (1 = permanent disability, ISIConstants.IDCategoriaDisabilitaPermanente_ODCEC).
 CREATE TABLE CategorieAppartenenzaPersone (
@@ -557,6 +567,9 @@ INSERT INTO Persone (IDPersona, Cognome, Nome, CodiceFiscale, Sesso, DataNascita
     (10, 'Costa', 'Marco', 'CSTMRC78D20B157Q', 'M', '1978-04-20 00:00:00', 'Brescia', 'BS', NULL, '000110', 'Egregio', 'Geom.'),
     (11, 'Fontana', 'Giulia', 'FNTGLI85T41F205W', 'F', '1985-12-01 00:00:00', 'Milano', 'MI', NULL, '000111', 'Gentile', 'Dott.ssa');
 UPDATE Persone SET AppellativoEsteso = 'Egregio', TitoloOnEsteso = 'Ing.' WHERE IDPersona = 1;
+UPDATE Persone SET Appellativo = substr(AppellativoEsteso, 1, 3) || '.', TitoloOn = TitoloOnEsteso WHERE AppellativoEsteso IS NOT NULL;
+
+INSERT INTO Enti (IDEnte, NomeEnte) VALUES (1, 'Fondazione dell''Ordine degli Ingegneri di Bergamo');
 
 INSERT INTO Q_CodStatoPersona (IDPersona, CodStatoPersona, StatoPersona, flgInterno, CodTipoOrdine, TipoOrdine, ComuneOrdine, CodStatoPersona3, IscrittoOrdineDi) VALUES
     (7, 'EST', 'Iscritto ad altro Ordine', 0, 'ARC', 'Architetti', 'Torino', 'EST', 'Ordine degli Architetti P.P.C. della provincia di Torino'),
@@ -630,6 +643,8 @@ INSERT INTO Accrediti (IDPersona, TitoloEdizione, NumCrediti, AnnoAccredito, Cod
     (11, 'Supervisione professionale', 100, 2022, 'F', '2022-05-05 00:00:00', '2022-05-15 00:00:00', NULL, 0, 0, 0, NULL, NULL, NULL, 'ASS', 'Lombardia'),
     (11, 'Tutela dei minori (FAD)', 80, 2023, 'F', '2023-09-09 00:00:00', '2023-09-19 00:00:00', 1, 0, 0, 0, NULL, NULL, NULL, 'ASS', 'Lombardia'),
     (11, 'Pubblicazione su rivista di servizio sociale', 30, 2024, 'F', '2024-01-20 00:00:00', '2024-02-20 00:00:00', 3, 0, -1, 0, NULL, NULL, NULL, 'ASS', 'Lombardia');
+
+UPDATE Accrediti SET IDEnte = 1 WHERE CodTipoOrdine = 'ING';
 
 INSERT INTO PersoneEsenzioni (IDPersona, IDEsenzione, AnnoEsenzione, DataInizioEsenzione, DataFineEsenzione, NumCreditiEsentati, NumCreditiEsentatiMatObl, DescrizioneEsenzione) VALUES
     (1, 2, 2023, '2023-01-01 00:00:00', '2023-06-30 00:00:00', 15, 0, 'Esonero per malattia'),

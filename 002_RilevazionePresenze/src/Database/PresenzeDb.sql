@@ -21,7 +21,9 @@ CREATE TABLE Persone (
     ProvNascita TEXT(2) COLLATE NOCASE,
     cd_matr INT,
     CodiceTessera TEXT(20) COLLATE NOCASE,
+    Appellativo TEXT(20) COLLATE NOCASE,
     AppellativoEsteso TEXT(50) COLLATE NOCASE,
+    TitoloOn TEXT(20) COLLATE NOCASE,
     TitoloOnEsteso TEXT(50) COLLATE NOCASE,
     DataUltimaModifica DATETIME
 );
