@@ -233,6 +233,32 @@ Public Class CreditComputationTests
         Next
     End Sub
 
+    Private Class Propagator
+        Implements IAccreditationEventsPropagator
+        Public Event AccreditationEvent(ByVal parEventCategory As IAccreditationEventsPropagator.AccreditationEventsCategory) Implements IAccreditationEventsPropagator.AccreditationEvent
+        Public Sub Raise(ByVal category As IAccreditationEventsPropagator.AccreditationEventsCategory)
+            RaiseEvent AccreditationEvent(category)
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub CreditsCache_ReloadsOnTheAccreditationEventsForIt_WhenTheUserFollowsThem()
+        Dim p = db.AddPerson("ING")
+        db.AddCredit(p, #3/3/2021#, 100)
+        ' the user follows the changes of the credits (either kind of option subscribes the cache)
+        db.Exec("INSERT INTO Z_Opzioni (Gruppo, Nome, Valore) VALUES (?, 'fromSingleRegistryCreditsToMultiRegistryCredits', 'True')", "Form|" & Environment.UserName & "|")
+        g.IsPortaleUpdating = Function() False
+        Dim events As New Propagator
+        Dim cache = clsCreditsCache.GetClsCreditsCacheInstance(db.Connection, False, events)
+        db.AddCredit(p, #5/5/2022#, 80)
+        Assert.Equal(10, Compute("ING", p, 2021, 2022, cache:=cache).TotCreditiPeriodo)       ' the cache still has what it loaded
+
+        events.Raise(IAccreditationEventsPropagator.AccreditationEventsCategory.fromMultiRegistryCreditsToSingleRegistryCredits)
+        Assert.Equal(10, Compute("ING", p, 2021, 2022, cache:=cache).TotCreditiPeriodo)     ' not an event for the cache
+        events.Raise(IAccreditationEventsPropagator.AccreditationEventsCategory.fromSingleRegistryCreditsToMultiRegistryCredits)
+        Assert.Equal(18, Compute("ING", p, 2021, 2022, cache:=cache).TotCreditiPeriodo)
+    End Sub
+
     <Fact>
     Public Sub ConstraintsQuery_YearsAndGroupOfAPerson_InRowsAndAsCrosstab()
         Dim p = ArchitectWithCreditsOf2017To2019()
