@@ -229,6 +229,7 @@ Namespace System.Data.OleDb
         ''' <summary>Whether an expression is a comparison or a logical one at its top level.</summary>
         Private Function IsLogical(ByVal expr As List(Of Token)) As Boolean
             Dim t = expr.Where(Function(x) x.Kind <> Kind.Space).ToList()
+            If t.Count = 0 OrElse {"DISTINCT", "DISTINCTROW", "TOP", "ALL"}.Any(Function(w) t(0).Is(w)) Then Return False
             While t.Count > 1 AndAlso t(0).Text = "(" AndAlso Closing(t, 0) = t.Count - 1
                 t = t.Skip(1).Take(t.Count - 2).ToList()
             End While
