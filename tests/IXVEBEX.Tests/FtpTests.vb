@@ -84,7 +84,7 @@ Public Class FtpTests
     End Sub
 
     ''' <summary>Z_Opzioni's FTP settings (group Formazione) pointing at the test server, in folder dir.</summary>
-    Private Shared Sub Settings(db As AlboDbFile, dir As String)
+    Private Shared Sub Settings(db As TrainingDatabase, dir As String)
         For Each s In {("XmlFtpEnabled", "True"), ("XmlFtpServer", Host), ("XmlFtpPort", CStr(Port)), ("XmlFtpUser", User), ("XmlFtpPassword", Password),
                        ("XmlFtpUploadDirectory", dir), ("XmlFtpDownloadDirectory", dir), ("XmlFtpAutoDeleteDownloadedFiles", "True")}
             db.Exec("INSERT INTO Z_Opzioni (Gruppo, Nome, Descrizione, Valore) VALUES ('Formazione', ?, ?, ?)", s.Item1, "FTP: " & s.Item1, s.Item2)
@@ -99,7 +99,7 @@ Public Class FtpTests
         Dim backup As String = Path.Combine(Path.GetTempPath(), "bk-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(backup)
         Assert.Equal(FtpCommander.enBoolean.eTrue, Commander.CreateDirectoryIfMissing("/", dir.Substring(1)))
-        Using db As New AlboDbFile
+        Using db As New TrainingDatabase
             Settings(db, dir)
             Assert.True(myFtp.ISIupload(db.Connection, sent, True, False, backup))
             Assert.True(File.Exists(backup & name))                    ' the local backup copy
@@ -120,7 +120,7 @@ Public Class FtpTests
 
     <Fact>
     Public Sub FtpConfig_ShowsTheXmlFtpSettingsAndSavesTheEditedValueWhenClosed()
-        Using db As New AlboDbFile
+        Using db As New TrainingDatabase
             Settings(db, "/in")
             Using f As New frmFtpConfig(db.Connection)
                 f.Show()

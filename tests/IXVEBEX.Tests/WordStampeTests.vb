@@ -108,7 +108,7 @@ End Class
 Public Class FormazioneWordTests
     Implements IDisposable
 
-    Private ReadOnly Db As New AlboDbFile
+    Private ReadOnly Db As New TrainingDatabase
     Private ReadOnly Dir As String = WordStampeTests.Folder()
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -224,9 +224,9 @@ Public Class FormazioneWordTests
         FormazioneWord.CertificatiCreditoFormativo(1, TipoAperturaStampa.Stampa, Db.Connection, "utente", False, "Crediti.doc")
         Dim certificati = Printed().Split(ChrW(12))
         Assert.Equal(2, certificati.Length)
-        Assert.Equal("Ing. Bianchi, Ordine degli Ingegneri Bergamo n. A-2345 (Sezione A - settore civile e ambientale)" & vbCrLf &
+        Assert.Equal("Ing. Bianchi, Ordine degli Ingegneri della provincia di Bergamo n. A-2345 (Sezione A - settore civile e ambientale)" & vbCrLf &
                      "SIC-AGG-1-2: " & 8.5.ToString() & " crediti, " & 8.5.ToString("0.0") & " ore su 32h 29'" & vbCrLf, certificati(0))
-        Assert.StartsWith("Ing. Rossi, Ordine degli Ingegneri Bergamo n. A-1234", certificati(1))
+        Assert.StartsWith("Ing. Rossi, Ordine degli Ingegneri della provincia di Bergamo n. A-1234", certificati(1))
         ' the data file it merged: a header row and one row per person
         Assert.Equal(3, File.ReadAllLines(Dir & "Attestato.too").Length)
     End Sub

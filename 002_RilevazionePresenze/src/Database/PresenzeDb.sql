@@ -29,7 +29,8 @@ CREATE TABLE Persone (
     requisiti818 TEXT(255) COLLATE NOCASE,
     dt_domanda818 DATETIME,
     dt_delibera818 DATETIME,
-    dt_modifica818 DATETIME
+    dt_modifica818 DATETIME,
+    DataUltimaModifica DATETIME
 );
 
 CREATE TABLE Q_CodStatoPersona (
@@ -41,14 +42,17 @@ CREATE TABLE Q_CodStatoPersona (
     TipoOrdine TEXT(50) COLLATE NOCASE,
     ComuneOrdine TEXT(50) COLLATE NOCASE,
     IDPersonaAlbo INT,
-    IscrittoOrdineDi TEXT(50) COLLATE NOCASE
+    CodStatoPersona3 TEXT(3) COLLATE NOCASE,
+    IscrittoOrdineDi TEXT(255) COLLATE NOCASE
 );
 
 CREATE TABLE EvForm (
     IDEvForm INTEGER PRIMARY KEY AUTOINCREMENT,
     CodEvForm TEXT(20) COLLATE NOCASE,
     TitoloEvForm TEXT(255) COLLATE NOCASE,
-    NumAnno INT
+    NumAnno INT,
+    flgMaster YESNO NOT NULL DEFAULT 0,
+    flgIsAnagraficaMaster YESNO NOT NULL DEFAULT 0
 );
 
 CREATE TABLE Badges (
@@ -113,7 +117,8 @@ CREATE TABLE Edizioni (
     Dove TEXT(255) COLLATE NOCASE,
     Quando TEXT(255) COLLATE NOCASE,
     IDModuloMaster INT,
-    CodiceMateria TEXT(10) COLLATE NOCASE
+    CodiceMateria TEXT(10) COLLATE NOCASE,
+    flgMaster YESNO NOT NULL DEFAULT 0
 );
 
 -- OrarioInizio and OrarioFine are minutes from midnight (570 = 09:30).
