@@ -567,7 +567,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
       p_totCreditiNonCarNonObbl = cfpNonCar
       p_totCreditiNonUtiliObbl = cfpNonUtileObbl
       p_totCreditiNonUtiliNonObbl = cfpNonUtileNonObbl
-      p_TotAccrediti = TotAccrediti
+      p_TotAccrediti = myContEventi
       '
       myGroupedMEFSubjectAccumulator = Nothing
 

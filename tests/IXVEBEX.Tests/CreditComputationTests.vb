@@ -150,6 +150,7 @@ Public Class CreditComputationTests
         Dim c = DirectCast(Compute("COM", p, 2023, 2025, group:=11, regulation:=2), clsComputeCredits_COM_2023)
 
         Assert.Equal(32, c.TotCreditiPeriodo)
+        Assert.Equal(5, c.TotAccrediti)
         Assert.Equal(24, c.TotCreditiComputabili)           ' the 8 during the exemption do not count
         Assert.Equal(10, c.totCreditiAbilRLG_MaterieGruppoA)
         Assert.Equal(4, c.totCfpMefB6)                      ' 11 in B6, capped at 4 a year
