@@ -109,7 +109,10 @@ Public MustInherit Class AbstractSerialPortReader
     Public Shared Function GetComPortsNumber() As List(Of Integer)
         Dim retListComPorts As New List(Of Integer)
 
-        For Each strPort As String In IO.Ports.SerialPort.GetPortNames()
+        ' Under Mono on Linux the ports are device paths (/dev/ttyS0), and "COM3" opens the entry COM3 of the working
+        ' directory (a link to the device): those entries are this platform's COMn ports, the device paths are skipped.
+        For Each strPort As String In IO.Ports.SerialPort.GetPortNames().Concat(IO.Directory.GetFileSystemEntries(".", "COM*").Select(AddressOf IO.Path.GetFileName))
+            If Not IsNumeric(strPort.ToUpper().Replace("COM", "")) Then Continue For
             ' Turns names like "COM3" into 3. A name with no number after COM makes CType throw,
             ' and the whole call fails.
             retListComPorts.Add(CType(strPort.ToUpper().Replace("COM", ""), Integer))
