@@ -110,7 +110,7 @@ Public Class ISIBarcode
                     If System.Text.RegularExpressions.Regex.IsMatch(Barcode.Trim, "^\d{" & CStr(LunghezzaIDEdizione + LunghezzaIDPersona) & "}$") Then
                         m_LastReadedFields.BarcodeType = enTipoBarcode.BarcodeApplicativo
                         m_LastReadedFields.IDEdizione = CInt(Barcode.Substring(0, LunghezzaIDEdizione))
-                        m_LastReadedFields.IDPersona = CInt(Barcode.Substring(LunghezzaIDEdizione + 1))
+                        m_LastReadedFields.IDPersona = CInt(Barcode.Substring(LunghezzaIDEdizione))
 
                         ' -1 marks values this layout does not carry. Consumers must not use
                         ' them as IDs.
@@ -145,7 +145,7 @@ Public Class ISIBarcode
                     If System.Text.RegularExpressions.Regex.IsMatch(Barcode.Trim, "^\d{" & CStr(LunghezzaIDEdizione + LunghezzaNumPrenotazioneXML) & "}$") Then
                         m_LastReadedFields.BarcodeType = enTipoBarcode.BarcodeXML
                         m_LastReadedFields.IDEdizione = CInt(Barcode.Substring(0, LunghezzaIDEdizione))
-                        m_LastReadedFields.NumPrenotazioneXML = CInt(Barcode.Substring(LunghezzaIDEdizione + 1))
+                        m_LastReadedFields.NumPrenotazioneXML = CInt(Barcode.Substring(LunghezzaIDEdizione))
 
                         m_LastReadedFields.IDPersona = -1
                         m_LastReadedFields.PortaleIDIscrizione = -1
@@ -182,8 +182,8 @@ Public Class ISIBarcode
                         ' whatever case the reader sent.
                         Dim tmpCodiceFiscale As String = Barcode.Trim.ToUpper
                         If tmpCodiceFiscale.Length = LunghezzaBarcodeTesserinoSanitario AndAlso _
-                            IXVEBEX.Utils.StringFilter(tmpCodiceFiscale, IXVEBEX.Utils.FilterType.MantieniLettere, "").Length = LunghezzaBarcodeTesserinoSanitario AndAlso _
-                            IXVEBEX.Utils.StringFilter(tmpCodiceFiscale, IXVEBEX.Utils.FilterType.MantieniNumeri, "").Length >= 9 AndAlso _
+                            IXVEBEX.Utils.StringFilter(tmpCodiceFiscale, IXVEBEX.Utils.FilterType.DistilLetterAndDigit, "").Length = LunghezzaBarcodeTesserinoSanitario AndAlso _
+                            IXVEBEX.Utils.StringFilter(tmpCodiceFiscale, IXVEBEX.Utils.FilterType.MantieniLettere, "").Length >= 9 AndAlso _
                             IXVEBEX.CodiceFiscale.ValidaCodiceFiscale(Barcode.Trim, False) Then
 
                             m_LastReadedFields.BarcodeType = enTipoBarcode.BarcodeTesserinoSanitario

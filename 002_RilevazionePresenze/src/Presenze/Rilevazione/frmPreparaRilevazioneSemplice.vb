@@ -265,7 +265,7 @@ Public Class frmPreparaRilevazioneSemplice
             ' At this point there are at most four checked items. Checked item i goes to reader
             ' slot i.
             For i As Integer = 0 To clbCOM.CheckedItems.Count - 1
-                Dim comDestra As Integer = CInt(IXVEBEX.ISIVarie.StringFilter(clbCOM.CheckedItems(i).ToString, IXVEBEX.ISIVarie.FilterType.AllAllowed, ""))
+                Dim comDestra As Integer = CInt(IXVEBEX.ISIVarie.StringFilter(clbCOM.CheckedItems(i).ToString, IXVEBEX.ISIVarie.FilterType.Numbers, ""))
                 pannello.PannelliAttivi(i) = True
                 pannello.PannelliCOMport(i) = comDestra
             Next

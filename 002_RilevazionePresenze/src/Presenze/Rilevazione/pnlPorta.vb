@@ -550,6 +550,8 @@ Partial Public Class pnlPorta
                                 OnBarcodeXMLRead(LastReadedBarcodeFields)
                             Case ISIBarcode.enTipoBarcode.BarcodeEAN13
                                 OnBarcodeEAN13Read(LastReadedBarcodeFields)
+                            Case ISIBarcode.enTipoBarcode.BarcodeTesserinoSanitario
+                                OnBarcodeTesserinoSanitarioRead(LastReadedBarcodeFields)
                         End Select
                 Case Else
                     ' LastReadedBadgeFields and LastReadedBarcodeFields keep their values from the
