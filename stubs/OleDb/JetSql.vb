@@ -229,9 +229,10 @@ Namespace System.Data.OleDb
                                     For k As Integer = n + 1 To close - 1
                                         Dim a = tokens(k)
                                         If a.Text = "ifnull(" OrElse a.Text = ",'')" Then a.Text = "" : Continue For
-                                        If a.Text = "," AndAlso args.Count < 3 Then args.Add("") : Continue For
+                                        If a.Text = "," AndAlso args.Count < 3 Then args.Add("") : a.Text = "" : Continue For
                                         args(args.Count - 1) &= If(a.Kind = Kind.Text, a.Text.Substring(1, a.Text.Length - 2).Replace("''", "'"), If(a.Text = "&", "", a.Text))
                                         a.Text = ""
+                                        a.Kind = Kind.Space                                     ' taken: the loop passes over it
                                     Next
                                     t.Text = "(" & Rewrite("SELECT " & args(0) & " FROM " & args(1) & If(args.Count > 2, " WHERE " & args(2), "") & " LIMIT 1", connection) & ")"
                                     tokens(n).Text = ""

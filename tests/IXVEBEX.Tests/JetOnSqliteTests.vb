@@ -97,6 +97,8 @@ Public Class JetOnSqliteTests
         Assert.Equal("bcd", row("Mi"))
         Assert.Equal(3, CInt(row("Pos")))
         Assert.Equal(4, CInt(row("N")))
+        ' DFirst with a criterion taken from the outer row, twice in one expression (the recorder's seat count)
+        Assert.Equal("545", Scalar("SELECT IIf(IsNull(DFirst('Ora','EdizionePresenzeExtra','IDPersona=' & [E].[IDPersona])),'',Trim(DFirst('Ora','EdizionePresenzeExtra','IDPersona=' & [E].[IDPersona]))) FROM EdizionePresenzeExtra AS E"))
     End Sub
 
     <Fact>
