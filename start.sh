@@ -10,6 +10,8 @@ need=""
 command -v mono >/dev/null 2>&1 || need="$need mono-complete"
 command -v sqlite3 >/dev/null 2>&1 || need="$need sqlite3"
 command -v xvfb-run >/dev/null 2>&1 || need="$need xvfb xauth"
+command -v gcc >/dev/null 2>&1 || need="$need gcc libc6-dev"
+command -v socat >/dev/null 2>&1 || need="$need socat"
 if [ -n "$need" ]; then apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need; fi
 
 data="${RP_DATA:-$HOME/RilevazionePresenze}"
@@ -22,7 +24,7 @@ if [ ! -s "$data/PresenzeDb.mdb" ]; then
 fi
 
 # Mono keeps the registry as files; HKLM\SOFTWARE\VELVOVO Sviluppo Informatico\RilevazionePresenze holds the paths.
-key="/etc/mono/registry/LocalMachine/software/velvovo sviluppo informatico/rilevazionepresenze"
+key="${MONO_REGISTRY_PATH:-/etc/mono/registry}/LocalMachine/software/velvovo sviluppo informatico/rilevazionepresenze"
 if ! grep -q 'name="PresenzeDbPath"[^>]*>[^<]' "$key/values.xml" 2>/dev/null; then
   mkdir -p "$key"
   cat > "$key/values.xml" <<XML
@@ -36,6 +38,9 @@ XML
 fi
 
 dotnet build 002_RilevazionePresenze/src/RilevazionePresenze.vbproj -c Release -nologo -v q -clp:ErrorsOnly
+# lets Mono's SerialPort open a pseudo-terminal (a virtual reader, see the README)
+gcc -shared -fPIC -o stubs/PtyModem/ptymodem.so stubs/PtyModem/ptymodem.c -ldl
+export LD_PRELOAD="$root/stubs/PtyModem/ptymodem.so"
 export MONO_IOMAP=all
 cd 002_RilevazionePresenze/src/bin/Release/net48
 if [ -n "${DISPLAY:-}" ]; then exec mono RilevazionePresenze.exe; else exec xvfb-run -a mono RilevazionePresenze.exe; fi

@@ -15,7 +15,8 @@ Public Class SerialPortReader
             ' Port settings are 9600 baud with no parity. The other settings keep the SerialPort
             ' defaults.
             comPort = New IO.Ports.SerialPort("COM" & comPortNumber.ToString, 9600, IO.Ports.Parity.None)
-            comPort.DiscardNull = True
+            ' Mono's SerialPort does not implement DiscardNull and never raises DataReceived: there a timer looks for bytes.
+            If Type.GetType("Mono.Runtime") Is Nothing Then comPort.DiscardNull = True Else pollTimer = New Threading.Timer(AddressOf PollBytes, Nothing, 100, 100)
             ' -1 means an infinite timeout, so ReadChar waits until a character arrives.
             comPort.ReadTimeout = -1
             '
@@ -63,6 +64,7 @@ Public Class SerialPortReader
     Public Overrides Sub FineRicezione()
 
         Try
+            If pollTimer IsNot Nothing Then pollTimer.Dispose()
             ' Controllo di sicurezza
             If comPort IsNot Nothing Then
                 '
@@ -97,6 +99,15 @@ Public Class SerialPortReader
     '
     '
     '
+    Private pollTimer As Threading.Timer
+    Private Sub PollBytes(ByVal state As Object)
+        Try
+            Dim p As IO.Ports.SerialPort = comPort
+            If p IsNot Nothing AndAlso p.IsOpen AndAlso p.BytesToRead > 0 Then SerialDataReceived(p, Nothing)
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Sub SerialDataReceived(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs)
         ' Protegge dalla rientranza
         Static alreadyInEvent As Boolean = False
