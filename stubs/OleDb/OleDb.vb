@@ -345,7 +345,8 @@ Namespace System.Data.OleDb
         End Function
 
         Public Shadows Function ExecuteReader(Optional ByVal behavior As CommandBehavior = CommandBehavior.Default) As OleDbDataReader
-            Return New OleDbDataReader(Build().ExecuteReader(behavior))
+            Dim cmd As SqliteCommand = Build()
+            Return New OleDbDataReader(cmd.ExecuteReader(behavior), Text.RegularExpressions.Regex.IsMatch(cmd.CommandText, "\bJOIN\b", Text.RegularExpressions.RegexOptions.IgnoreCase))
         End Function
 
         Protected Overrides Function ExecuteDbDataReader(ByVal behavior As CommandBehavior) As DbDataReader

@@ -11,9 +11,11 @@ Namespace System.Data.OleDb
         Inherits DbDataReader
 
         Private ReadOnly inner As SqliteDataReader
+        Private ReadOnly joined As Boolean
 
-        Friend Sub New(ByVal inner As SqliteDataReader)
+        Friend Sub New(ByVal inner As SqliteDataReader, Optional ByVal joined As Boolean = False)
             Me.inner = inner
+            Me.joined = joined
         End Sub
 
         Private Function Computed(ByVal i As Integer) As Boolean
@@ -52,8 +54,12 @@ Namespace System.Data.OleDb
             Dim schema As DataTable = inner.GetSchemaTable()
             If schema Is Nothing Then Return Nothing
             schema.Columns("DataType").ReadOnly = False
+            schema.Columns("BaseTableName").ReadOnly = False
             For i As Integer = 0 To schema.Rows.Count - 1
                 Dim row = schema.Rows(i)
+                ' Jet's key info on a join lists the hidden keys of every joined table, so the framework finds several base
+                ' tables (a DataTable filled with the schema keeps its name, gets no primary key): here none is given.
+                If joined Then row("BaseTableName") = DBNull.Value
                 row("ColumnName") = JetName(CStr(row("ColumnName")))
                 If Computed(i) Then row("DataType") = GetType(Object)
             Next

@@ -118,6 +118,12 @@ Public Class JetOnSqliteTests
         Assert.Equal(2, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra")))
         Assert.Equal(1, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra WHERE flgIn")))
         Assert.Contains("Copia", DataUtils.DataTable2ArrayList(conn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing), "TABLE_NAME").Cast(Of String))
+        ' FillSchema names the table after its one base table; a join (Jet lists every joined table's key) keeps the name
+        Dim uno As New DataTable, join As New DataTable
+        DataUtils.LoadSchema(conn, uno, New OleDbDataAdapter, "SELECT * FROM Copia")
+        DataUtils.LoadSchema(conn, join, New OleDbDataAdapter, "SELECT Copia.Ora FROM Copia LEFT JOIN EdizionePresenzeExtra AS E ON Copia.IDPersona = E.IDPersona")
+        Assert.Equal("Copia", uno.TableName)
+        Assert.Equal("", join.TableName)
     End Sub
 
     <Fact>
