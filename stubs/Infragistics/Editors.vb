@@ -645,6 +645,13 @@ Namespace Global.Infragistics.Win.Misc
         Public Sub New()
             Controls.Add(ClientArea)
         End Sub
+
+        ''' <summary>ClientArea takes the new size at once, even while layout is suspended: the designer's anchored
+        ''' children are placed against it when ClientArea resumes layout.</summary>
+        Protected Overrides Sub OnSizeChanged(ByVal e As EventArgs)
+            ClientArea.Size = ClientSize
+            MyBase.OnSizeChanged(e)
+        End Sub
     End Class
 
 End Namespace
