@@ -39,6 +39,27 @@ Public Class TestDatabases
         End Using
     End Sub
 
+    ''' <summary>What Importazione Dati writes for these editions: the whole shared tables, the editions' enrolments, the
+    ''' imported editions and the reader options (Formazione's in AlboDb, RilevazionePresenze's here).</summary>
+    Public Sub ImportEditions(ParamArray ids As Integer())
+        Dim sql As New Text.StringBuilder("ATTACH '" & Folder & "AlboDb.mdb' AS albo;")
+        For Each t In {"Persone", "Q_CodStatoPersona", "EvForm", "Badges", "LezioneDocenti", "tb_clienti", "tb_tipi_ordine", "Edizioni", "Lezioni"}
+            sql.Append("DELETE FROM main." & t & "; INSERT INTO main." & t & " SELECT * FROM albo." & t & ";")
+        Next
+        Dim list = String.Join(",", ids)
+        Dim cols As New List(Of String)
+        Using c As New SqliteConnection("Data Source=" & Folder & "PresenzeDb.mdb"), cmd As New SqliteCommand("PRAGMA table_info(EdizioneIscritti)", c)
+            c.Open()
+            Using r = cmd.ExecuteReader()
+                While r.Read() : cols.Add("[" & r.GetString(1) & "]") : End While
+            End Using
+        End Using
+        sql.Append("INSERT INTO EdizioneIscritti (" & String.Join(",", cols) & ") SELECT " & String.Join(",", cols) & " FROM albo.EdizioneIscritti WHERE IDEdizione IN (" & list & ");")
+        sql.Append("INSERT INTO Z_EdizioniImportate (IDEdizione, Descrizione) SELECT IDEdizione, TitoloEdizione FROM albo.Edizioni WHERE IDEdizione IN (" & list & ");")
+        sql.Append("INSERT INTO Z_Opzioni (Gruppo, Nome, Descrizione, Valore) SELECT 'RilevazionePresenze', Nome, '', Valore FROM albo.Z_Opzioni WHERE Gruppo = 'Formazione' AND Nome IN ('ReadTesserinoSanitario', 'DontReadTesserinoSanitarioInterniSenzaBadge', 'BadgeContactlessMifare');")
+        RunScript(Folder & "PresenzeDb.mdb", sql.ToString)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         ISIADOLibs.ISIConn.CloseOpenDbConnectionFORCED(0)
         Directory.Delete(Folder, True)
