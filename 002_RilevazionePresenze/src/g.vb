@@ -49,7 +49,7 @@ Public Module g
         PresenzeDbFileTitle = IXVEBEX.ISIRegistry.GetISIKey(IXVEBEX.ISIRegistry.Chiavi.Cartelle, IXVEBEX.ISIRegistry.vociReg.PresenzeDbFileTitle)
         PresenzeDbFileName = PresenzeDbPath & PresenzeDbFileTitle
 
-        FotoProfessionistiPath = PresenzeDbPath & "FotoProfessionisti" + "\"
+        FotoProfessionistiPath = PresenzeDbPath & "FotoProfessionisti" + IO.Path.DirectorySeparatorChar
 
         exeFileTitle = System.IO.Path.GetFileName(Assembly.GetExecutingAssembly.Location)
         ' The trailing backslash lets file names be appended directly.
