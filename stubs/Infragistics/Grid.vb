@@ -465,6 +465,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         End Sub
 
         Private Sub Dgv_CurrentCellChanged(sender As Object, e As EventArgs) Handles Dgv.CurrentCellChanged
+            If Not IsHandleCreated Then Return          ' rows bound before the grid is shown activate none
             Dim i As Integer = If(Dgv.CurrentRow Is Nothing, -1, Dgv.CurrentRow.Index)
             If i = m_lastRow Then Return
             m_lastRow = i
@@ -472,6 +473,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         End Sub
 
         Private Sub Dgv_SelectionChanged(sender As Object, e As EventArgs) Handles Dgv.SelectionChanged
+            If Not IsHandleCreated Then Return          ' nor select any
             RaiseEvent AfterSelectChange(Me, New AfterSelectChangeEventArgs)
         End Sub
 
