@@ -334,10 +334,12 @@ Namespace System.Data.OleDb
                                     Dim args As New List(Of String) From {""}
                                     For k As Integer = n + 1 To close - 1
                                         Dim a = tokens(k).Text
+                                        Dim isText As Boolean = tokens(k).Kind = Kind.Text
                                         tokens(k).Text = ""
+                                        tokens(k).Kind = Kind.Space                                     ' taken: the loop passes over it
                                         If a = "ifnull(" OrElse a = ",'')" OrElse a = "&" Then Continue For
                                         If a = "," AndAlso args.Count < 3 Then args.Add("") : Continue For
-                                        args(args.Count - 1) &= If(tokens(k).Kind = Kind.Text, a.Substring(1, a.Length - 2).Replace("''", "'"), a)
+                                        args(args.Count - 1) &= If(isText, a.Substring(1, a.Length - 2).Replace("''", "'"), a)
                                     Next
                                     t.Text = "(" & Rewrite("SELECT " & args(0) & " FROM " & args(1) & If(args.Count > 2, " WHERE " & args(2), "") & " LIMIT 1", connection) & ")"
                                     tokens(n).Text = ""

@@ -11,9 +11,11 @@ Namespace System.Data.OleDb
         Inherits DbDataReader
 
         Private ReadOnly inner As SqliteDataReader
+        Private ReadOnly joined As Boolean
 
-        Friend Sub New(ByVal inner As SqliteDataReader)
+        Friend Sub New(ByVal inner As SqliteDataReader, Optional ByVal joined As Boolean = False)
             Me.inner = inner
+            Me.joined = joined
         End Sub
 
         Private Function Computed(ByVal i As Integer) As Boolean
@@ -57,12 +59,16 @@ Namespace System.Data.OleDb
             Next
             ' Over several tables a column may come from the outer side of a join, where Jet gives Null even for a
             ' required column (a Yes/No of an edition that a credit does not have), and a table's key is no key of the rows.
-            Dim joined As Boolean = schema.Rows.Cast(Of DataRow).Select(Function(r) r("BaseTableName").ToString()).Where(Function(t) t <> "").Distinct(StringComparer.OrdinalIgnoreCase).Count() > 1
+            Dim overJoin As Boolean = joined OrElse schema.Rows.Cast(Of DataRow).Select(Function(r) r("BaseTableName").ToString()).Where(Function(t) t <> "").Distinct(StringComparer.OrdinalIgnoreCase).Count() > 1
+            schema.Columns("BaseTableName").ReadOnly = False
             For i As Integer = 0 To schema.Rows.Count - 1
                 Dim row = schema.Rows(i)
+                ' Jet's key info on a join lists the hidden keys of every joined table, so the framework finds several base
+                ' tables (a DataTable filled with the schema keeps its name, gets no primary key): here none is given.
+                If overJoin Then row("BaseTableName") = DBNull.Value
                 row("ColumnName") = JetName(CStr(row("ColumnName")))
                 If Computed(i) Then row("DataType") = GetType(Object)
-                If joined Then
+                If overJoin Then
                     row("AllowDBNull") = True
                     row("IsKey") = False
                     row("IsUnique") = False
