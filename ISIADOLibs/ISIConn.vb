@@ -121,7 +121,9 @@ Public Class ISIConn
         Return getConnection.BeginTransaction()
     End Function
 
-    Public Function CreateISIDataAdapter(ByVal table As DataTable, ByVal sql As String, ByVal fillSchema As Boolean) As ISIDA.ISIDA
+    ''' <summary>An adapter filling table; a table not yet created (Nothing) is created here for the caller.</summary>
+    Public Function CreateISIDataAdapter(ByRef table As DataTable, ByVal sql As String, ByVal fillSchema As Boolean) As ISIDA.ISIDA
+        If table Is Nothing Then table = New DataTable
         Return New ISIDA.ISIDA(Me, table, sql, fillSchema)
     End Function
 

@@ -552,11 +552,11 @@ Public Class frmEsportazione
 
 #Region "Utility"
     ''' <summary>
-    ''' Replaces the saved query NomeQuery with SQL, and does nothing unless Conn is a DAO
-    ''' connection. A failed CREATE is logged here, not rethrown.
+    ''' Replaces the saved query NomeQuery with SQL, and does nothing unless Conn is an OLE DB (Jet)
+    ''' connection, as in frmNascondiLezione. A failed CREATE is logged here, not rethrown.
     ''' </summary>
     Private Function CreaQueryDef(ByVal Conn As ISIADOLibs.ISIConn, ByVal SQL As String, ByVal NomeQuery As String) As Boolean
-        If Conn.ConnectionType <> ISIADOLibs.ISIConn.enConnectionType.DAO Then
+        If Conn.ConnectionType <> ISIADOLibs.ISIConn.enConnectionType.dbcOLEDB Then
             Return False
         End If
 

@@ -68,12 +68,12 @@ Public Class frmImportazione
             ' under "2 Settimane" (14) but not under "1 Settimana" (7).
             sqlText = " SELECT Edizioni.IDEdizione, Edizioni.IDEvForm, p_EdizioniDataInizio.DataInizio, DateDiff('d',DateValue(Now()),[DataInizio]) AS TraNgiorni, EvForm.CodEvForm, Edizioni.NumEdizione, Edizioni.NumAnno, Edizioni.TitoloEdizione, Edizioni.TipoEdizione, Edizioni.NumCrediti, Edizioni.NumOreDurata, Edizioni.Costo " & _
                       " FROM (Edizioni LEFT JOIN EvForm ON Edizioni.IDEvForm = EvForm.IDEvForm) LEFT JOIN p_EdizioniDataInizio ON Edizioni.IDEdizione = p_EdizioniDataInizio.IDEdizione " & _
-                      " WHERE (p_EdizioniDataInizio.DataInizio IS NOT NULL) And (YEAR(p_EdizioniDataInizio.DataInizio) >= " & CInt(ISIADOLibs.ISIOpzioni.GetValoreOpzioni(Principale.AlboDbISIConn, "RilevazionePresenze", "YearFromLoadEditionEvents", "2022", False)) & ") "
+                      " WHERE (p_EdizioniDataInizio.DataInizio IS NOT NULL) And (YEAR(p_EdizioniDataInizio.DataInizio) >= " & CInt(ISIADOLibs.ISIOpzioni.GetValoreOpzioni(Principale.PresenzeDbISIConn, "RilevazionePresenze", "YearFromLoadEditionEvents", "2022", False)) & ") "
 
             ' Prende il numero di lezioni totali e di streaming
             ' per poter individuare quelle che non sono da mostrare per gli eventi FaD (100% streaming)
             Dim sqlText_NumLezSt As String
-            sqlText_NumLezSt = "SELECT [Lezioni].[IDLezione], [Lezioni].[IDEdizione], [Lezioni].[CodTipoLezione] FROM [Lezioni] WHERE (YEAR([Lezioni].[DataLezione])>= " & CInt(ISIADOLibs.ISIOpzioni.GetValoreOpzioni(Principale.AlboDbISIConn, "RilevazionePresenze", "YearFromLoadEditionEvents", "2022", False)) & ") ORDER BY [Lezioni].[IDEdizione], [Lezioni].[IDLezione]"
+            sqlText_NumLezSt = "SELECT [Lezioni].[IDLezione], [Lezioni].[IDEdizione], [Lezioni].[CodTipoLezione] FROM [Lezioni] WHERE (YEAR([Lezioni].[DataLezione])>= " & CInt(ISIADOLibs.ISIOpzioni.GetValoreOpzioni(Principale.PresenzeDbISIConn, "RilevazionePresenze", "YearFromLoadEditionEvents", "2022", False)) & ") ORDER BY [Lezioni].[IDEdizione], [Lezioni].[IDLezione]"
 
             IXVEBEX.DataUtils.LoadSchema(RemoteDbConn, RmtDt_Edizioni, RmtDa_Edizioni, sqlText, True)
             ' These two columns are filled in LoadData. They exist only in memory and are never

@@ -103,7 +103,7 @@ Namespace System.Data.OleDb
 
         Public Overrides Sub Open()
             If _state = ConnectionState.Open Then Throw New InvalidOperationException("The connection is already open.")
-            Dim path As String = DataSource.Replace("\\", "\")
+            Dim path As String = LocalPath(DataSource)
             If Setting("Extended Properties").StartsWith("Excel", StringComparison.OrdinalIgnoreCase) Then
                 Excel = New ExcelWorkbook(path, Not Setting("Extended Properties").ToUpperInvariant().Contains("HDR=NO"))
                 Sqlite = Excel.Connection
@@ -157,13 +157,23 @@ Namespace System.Data.OleDb
             Return Sqlite
         End Function
 
-        ''' <summary>The schema name under which another database file is attached to this connection.</summary>
+        ''' <summary>A Jet file path as this machine spells it: Windows' \ separators become its own.</summary>
+        Private Shared Function LocalPath(ByVal path As String) As String
+            Return path.Replace("\\", "\").Replace("\"c, IO.Path.DirectorySeparatorChar)
+        End Function
+
+        ''' <summary>
+        ''' The schema name under which another database file is attached to this connection. It is attached without file
+        ''' locks (as a URI with nolock): Jet lets the process's other connections write a file that a query here, even
+        ''' inside a transaction, has read, where SQLite would hold its lock on the file until the transaction ends.
+        ''' </summary>
         Friend Function AttachAlias(ByVal path As String) As String
+            path = LocalPath(path)
             Dim name As String = Nothing
             If Not attached.TryGetValue(path, name) Then
                 name = "jetdb" & (attached.Count + 1).ToString()
                 Using cmd As New SqliteCommand("ATTACH DATABASE ? AS " & name, OpenSqlite())
-                    cmd.Parameters.Add(New SqliteParameter With {.Value = path})
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = New Uri(IO.Path.GetFullPath(path)).AbsoluteUri & "?nolock=1"})
                     cmd.ExecuteNonQuery()
                 End Using
                 attached.Add(path, name)
