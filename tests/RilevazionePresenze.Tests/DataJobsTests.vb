@@ -1,0 +1,171 @@
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports Infragistics.Win.UltraWinGrid
+Imports ISIADOLibs
+Imports RilevazionePresenze
+
+''' <summary>
+''' The menu's data jobs through their forms, on fresh databases (the shipped schema and the training database's
+''' sample data): import, export, attendance list, move of extra swipes, hidden lessons, options, password.
+''' </summary>
+Public Class DataJobsTests
+    Implements IDisposable
+
+    Private ReadOnly dbs As New TestDatabases()
+    Private ReadOnly dialogs As New Dialogs()
+
+    Public Sub New()
+        Principale.PresenzeDbDAOEngine = New DAO.DBEngineClass()            ' as Principale.Main's InitClass
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        dialogs.Dispose()
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        dbs.Dispose()
+    End Sub
+
+    ''' <summary>The rows of a query on one of the two database files, read with SQLite itself, columns joined by |.</summary>
+    Private Function Rows(ByVal db As String, ByVal sql As String) As List(Of String)
+        Dim result As New List(Of String)
+        Using conn As New SqliteConnection("Data Source=" & dbs.Folder & db & ".mdb")
+            conn.Open()
+            Using cmd As New SqliteCommand(sql, conn), r = cmd.ExecuteReader()
+                While r.Read()
+                    result.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) If(r.IsDBNull(i), "", Convert.ToString(r.GetValue(i))))))
+                End While
+            End Using
+        End Using
+        Return result
+    End Function
+
+    Private Sub Swipes(ByVal table As String, ParamArray personLessonMinutes As Integer()())
+        For Each s In personLessonMinutes
+            TestDatabases.RunScript(dbs.Folder & "PresenzeDb.mdb", String.Format("INSERT INTO {0} (IDPersona, IDLezione, Ora, Data) VALUES ({1}, {2}, {3}, datetime('now', 'localtime', 'start of day', '+{3} minutes'))", table, s(0), If(s(1) = 0, "NULL", s(1).ToString()), s(2)))
+        Next
+    End Sub
+
+    Private Shared Sub Activate(ByVal grid As UltraGrid, ByVal column As String, ByVal value As Integer)
+        grid.ActiveRow = grid.Rows.Cast(Of UltraGridRow).First(Function(r) CInt(r.Cells(column).Value) = value)
+    End Sub
+
+    Private Shared Function Column(ByVal grid As UltraGrid, ParamArray keys As String()) As List(Of String)
+        Return grid.Rows.Cast(Of UltraGridRow).Select(Function(r) String.Join("|", keys.Select(Function(k) Convert.ToString(r.Cells(k).Value)))).ToList()
+    End Function
+
+    ''' <summary>Imports an edition through frmImportazione as its Importa button does; overwrite answers frmImportOption.</summary>
+    Private Sub Import(ByVal idEdizione As Integer, Optional ByVal overwrite As Boolean = False)
+        dialogs.Handle = Function(d)
+                             Dim o = TryCast(d, frmImportOption)
+                             If o Is Nothing Then Return False
+                             o.RadioButtonOverwrite.Checked = overwrite
+                             o.btnOK.PerformClick()
+                             Return True
+                         End Function
+        Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+            f.Show()
+            Activate(f.uGrid, "IDEdizione", idEdizione)
+            f.Importa.PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>Exports a lesson through frmEsportazione as its Esporta button does.</summary>
+    Private Sub Export(ByVal idEdizione As Integer, ByVal idLezione As Integer)
+        Using f As New frmEsportazione(Principale.PresenzeDbISIConn.getConnection)
+            f.Show()
+            f.uceMostraTutti.Checked = True
+            Activate(f.ugEventi, "IDEdizione", idEdizione)
+            Activate(f.ugLezioni, "IDLezione", idLezione)
+            f.Esporta.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Import_CopiesTheEditionIntoTheLocalTables_TheMarkOnTheTrainingDatabase_AndThePhotos()
+        Dim albo = dbs.Folder & "albo/"                                   ' the training database's own folder, for its photos
+        Directory.CreateDirectory(albo & "FotoProfessionisti")
+        File.WriteAllText(albo & "FotoProfessionisti/RSSMRA80E12F205L.jpg", "foto")
+        g.AlboDbPath = albo
+        Import(1)
+        Assert.Equal({"Importazione terminata!"}, dialogs.Texts)
+        Assert.Equal({"6"}, Rows("PresenzeDb", "SELECT count(*) FROM Persone"))
+        Assert.Equal({"1", "2", "3", "5", "6"}, Rows("PresenzeDb", "SELECT IDLezione FROM Lezioni ORDER BY 1"))   ' no final test, no streaming
+        Assert.Equal({"1", "2", "3", "6"}, Rows("PresenzeDb", "SELECT IDPersona FROM EdizioneIscritti WHERE IDEdizione = 1 ORDER BY 1"))
+        Assert.Equal({"1|Aggiornamento coordinatori per la sicurezza nei cantieri"}, Rows("PresenzeDb", "SELECT * FROM Z_EdizioniImportate"))
+        Assert.Equal({"ReadTesserinoSanitario|True"}, Rows("PresenzeDb", "SELECT Nome, Valore FROM Z_Opzioni WHERE Nome LIKE 'ReadTesserino%'"))
+        Assert.Equal({"1|True", "2|False"}, Rows("AlboDb", "SELECT IDEdizione, flgEsportatoInRilevPres FROM Edizioni WHERE IDEdizione < 3"))
+        Assert.Equal("foto", File.ReadAllText(dbs.Folder & "FotoProfessionisti/RSSMRA80E12F205L.jpg"))
+    End Sub
+
+    <Fact>
+    Public Sub Import_ListsTheTrainingEditionsFromTheYearSavedInTheOptions()
+        Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+            Assert.Equal({"1|False", "2|False", "3|True"}, Column(f.uGrid, "IDEdizione", "DoNotShow").OrderBy(Function(x) x))   ' the streaming-only one is hidden
+        End Using
+        ISIOpzioni.SetValoreOpzioni(Principale.PresenzeDbISIConn, "RilevazionePresenze", "YearFromLoadEditionEvents", (Date.Today.Year + 1).ToString(), "", " ", False)
+        Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+            Assert.Empty(Column(f.uGrid, "IDEdizione"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportAgain_KeepsOrDeletesTheSwipes_AndReplacesTheEnrolments()
+        Import(1)
+        Swipes("EdizionePresenze", {1, 1, 540})
+        Import(1, overwrite:=False)
+        Assert.Equal({"1"}, Rows("PresenzeDb", "SELECT count(*) FROM EdizionePresenze"))
+        Assert.Equal({"4"}, Rows("PresenzeDb", "SELECT count(*) FROM EdizioneIscritti"))
+        Import(1, overwrite:=True)
+        Assert.Equal({"0"}, Rows("PresenzeDb", "SELECT count(*) FROM EdizionePresenze"))
+        Assert.Equal({"4"}, Rows("PresenzeDb", "SELECT count(*) FROM EdizioneIscritti"))
+        Assert.Equal(3, dialogs.Texts.Where(Function(t) t = "Importazione terminata!").Count())
+    End Sub
+
+    ''' <summary>Rossi swipes three times, Bianchi once, Esposito (not enrolled) twice; Rossi swipes in another edition's lesson too.</summary>
+    Private Sub ImportAndSwipe()
+        Import(1)
+        Import(2)
+        Swipes("EdizionePresenze", {1, 1, 540}, {1, 1, 600}, {1, 1, 1020}, {2, 1, 550}, {5, 1, 560}, {5, 1, 1000}, {1, 6, 500}, {1, 6, 1100})
+        dialogs.Texts.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub Export_WritesFirstAndLastSwipe_EnrolsTheSwiper_AndMarksTheLesson()
+        ImportAndSwipe()
+        Export(1, 1)
+        Assert.Equal("Esportazione terminata!", dialogs.Texts.Last())
+        Assert.Equal({"1|540|1020|True", "2|550||True", "5|560|1000|True"}, Rows("AlboDb", "SELECT IDPersona, OraEntrata, OraUscita, flgPresDaRilevPres FROM LezioniPresenze WHERE IDLezione = 1 ORDER BY 1"))
+        Assert.Equal({"5|5|True"}, Rows("AlboDb", "SELECT IDPersona, NumIscrizione, flgDaRilevPres FROM EdizioneIscritti WHERE IDEdizione = 1 AND IDPersona = 5"))
+        Assert.Equal({"1|A|0", "2||"}, Rows("AlboDb", "SELECT IDLezione, TipoRilevazione, Tolleranza FROM Lezioni WHERE IDLezione IN (1, 2)"))
+        Assert.Equal({"1|1"}, Rows("PresenzeDb", "SELECT IDEdizione, IDLezione FROM Z_LezioniEsportate WHERE DataEsportazione = date('now', 'localtime') || ' 00:00:00'"))
+    End Sub
+
+    <Fact>
+    Public Sub Export_WithSingleSwipe_GivesTheExitOfTheOnlySwipe_AndTheDayLongTolerance()
+        ImportAndSwipe()
+        ISIOpzioni.SetValoreOpzioni(Principale.PresenzeDbISIConn, "RilevazionePresenze", "useSingolaStrisciata", "True", "", " ", False)
+        Export(1, 1)
+        Assert.Equal({"1|540|1020", "2|550|550", "5|560|1000"}, Rows("AlboDb", "SELECT IDPersona, OraEntrata, OraUscita FROM LezioniPresenze WHERE IDLezione = 1 ORDER BY 1"))
+        Assert.Equal({"1380"}, Rows("AlboDb", "SELECT Tolleranza FROM Lezioni WHERE IDLezione = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub Export_OfAnExportedLessonRewritesItOnlyWhenConfirmed_AndAnEmptyLessonIsRefused()
+        ImportAndSwipe()
+        Export(1, 1)
+        Swipes("EdizionePresenze", {2, 1, 1030})
+        dialogs.Answer = DialogResult.No
+        Export(1, 1)
+        Assert.Equal({"2|550|"}, Rows("AlboDb", "SELECT IDPersona, OraEntrata, OraUscita FROM LezioniPresenze WHERE IDLezione = 1 AND IDPersona = 2"))
+        dialogs.Answer = DialogResult.Yes
+        Export(1, 1)
+        Assert.Equal({"1|540|1020", "2|550|1030", "5|560|1000"}, Rows("AlboDb", "SELECT IDPersona, OraEntrata, OraUscita FROM LezioniPresenze WHERE IDLezione = 1 ORDER BY 1"))
+        Assert.Equal({"1"}, Rows("AlboDb", "SELECT count(*) FROM EdizioneIscritti WHERE IDEdizione = 1 AND IDPersona = 5"))
+        dialogs.Texts.Clear()
+        Export(1, 2)
+        Assert.StartsWith("Attenzione, questa lezione NON ha nessuna rilevazione!", dialogs.Texts.Single())
+        Assert.Empty(Rows("AlboDb", "SELECT * FROM LezioniPresenze WHERE IDLezione = 2"))
+        Assert.Equal({"1"}, Rows("PresenzeDb", "SELECT IDLezione FROM Z_LezioniEsportate"))
+    End Sub
+End Class
