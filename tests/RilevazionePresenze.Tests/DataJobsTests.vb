@@ -65,6 +65,7 @@ Public Class DataJobsTests
                          End Function
         Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
             f.Show()
+            f.uosFiltro.CheckedIndex = 5                                          ' Tutti: also the editions already started
             Activate(f.uGrid, "IDEdizione", idEdizione)
             f.Importa.PerformClick()
         End Using
@@ -168,4 +169,140 @@ Public Class DataJobsTests
         Assert.Empty(Rows("AlboDb", "SELECT * FROM LezioniPresenze WHERE IDLezione = 2"))
         Assert.Equal({"1"}, Rows("PresenzeDb", "SELECT IDLezione FROM Z_LezioniEsportate"))
     End Sub
+
+    <Fact>
+    Public Sub AttendanceList_MergesEntryAndExitIntoTheEnrolled_AddsTheWalkIns_ChangesLesson_AndExportsToExcel()
+        Import(1)
+        Swipes("EdizionePresenze", {1, 1, 540}, {1, 1, 600}, {1, 1, 1020}, {2, 1, 550}, {5, 1, 560}, {5, 1, 1000}, {1, 2, 500})
+        Using f As New frmMostraPresenze2(Principale.PresenzeDbISIConn.getConnection, 1, 1, True)
+            f.Show()
+            Assert.Equal({"Bianchi|2|9:10|", "Esposito||9:20|16:40", "Ferrari|4||", "Rossi|1|9:00|17:00", "Verdi|3||"},
+                         Column(f.uGridPresenze, "Cognome", "NumIscrizione", "OraIngresso", "OraUscita"))
+            dialogs.SaveAs = dbs.Folder & "presenze.xls"
+            f.btnExportExcel.PerformClick()
+            dialogs.Handle = Function(d)
+                                 Dim s = TryCast(d, frmSceltaLezione)
+                                 If s Is Nothing Then Return False
+                                 Activate(s.ugEventi, "IDEdizione", 1)
+                                 Activate(s.ugLezioni, "IDLezione", 2)
+                                 s.ConfermaLezione.PerformClick()
+                                 Return True
+                             End Function
+            f.btnChooseLesson.PerformClick()
+            Assert.Equal("8:20", Column(f.uGridPresenze, "Cognome", "OraIngresso").Single(Function(r) r.StartsWith("Rossi")).Split("|"c)(1))
+        End Using
+        Using stream = File.OpenRead(dbs.Folder & "presenze.xls")
+            Dim sheet = NPOI.SS.UserModel.WorkbookFactory.Create(stream).GetSheet("Dati Esportati")
+            Dim header = sheet.GetRow(0).Cells.Select(Function(c) c.StringCellValue).ToList()
+            Assert.Equal(6, sheet.LastRowNum + 1)
+            Dim rossi = Enumerable.Range(1, 5).Select(Function(r) sheet.GetRow(r)).Single(Function(r) r.GetCell(header.IndexOf("Cognome")).ToString() = "Rossi")
+            Assert.Equal({"9:00", "17:00"}, {"OraIngresso", "OraUscita"}.Select(Function(h) rossi.GetCell(header.IndexOf(h)).ToString()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MoveExtraSwipes_CopiesTheLogIntoTheChosenLesson_EmptyingItFirst_AndExportsTheLog()
+        Import(1)
+        Swipes("EdizionePresenze", {2, 2, 545})
+        Swipes("EdizionePresenzeExtra", {5, 0, 600}, {1, 0, 610})
+        Using f As New frmTrasferisciPresenzeExtra(Principale.PresenzeDbISIConn.getConnection)
+            f.Show()
+            f.cmbLezione.Value = 2
+            f.chbSvuotaLezione.Checked = True
+            f.ConfermaLezione.PerformClick()
+            Assert.Equal({"1|610", "5|600"}, Rows("PresenzeDb", "SELECT IDPersona, Ora FROM EdizionePresenze WHERE IDLezione = 2 ORDER BY 1"))
+            Assert.Contains("Sono state copiate 2 presenze!", dialogs.Texts)
+            dialogs.SaveAs = dbs.Folder & "extra.xls"
+            f.btnExportExcel.PerformClick()
+        End Using
+        Using stream = File.OpenRead(dbs.Folder & "extra.xls")
+            Dim sheet = NPOI.SS.UserModel.WorkbookFactory.Create(stream).GetSheet("Dati Esportati")
+            Assert.Equal({"Esposito", "Rossi"}, Enumerable.Range(1, sheet.LastRowNum).Select(Function(r) sheet.GetRow(r).GetCell(1).ToString()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HideLesson_MarksItExported_AndTheEditionLeavesTheListsOnceAllItsLessonsAreHidden()
+        Import(2)
+        Using f As New frmNascondiLezione(Principale.PresenzeDbISIConn.getConnection)
+            f.Show()
+            Activate(f.ugEventi, "IDEdizione", 2)
+            Activate(f.ugLezioni, "IDLezione", 5)
+            f.Esporta.PerformClick()
+            Assert.Equal({"5|Esportata", "6|Non Rilevata"}, Column(f.ugLezioni, "IDLezione", "Stato"))
+        End Using
+        Assert.Equal({"2|5|"}, Rows("PresenzeDb", "SELECT * FROM Z_LezioniEsportate"))
+        Using f As New frmSceltaLezione(Principale.PresenzeDbISIConn.getConnection)        ' the lesson picker of the lists
+            Assert.Equal({"2"}, Column(f.ugEventi, "IDEdizione"))
+        End Using
+        Using f As New frmNascondiLezione(Principale.PresenzeDbISIConn.getConnection)
+            f.Show()
+            Activate(f.ugEventi, "IDEdizione", 2)
+            Activate(f.ugLezioni, "IDLezione", 6)
+            f.Esporta.PerformClick()
+        End Using
+        For Each f As Form In {New frmSceltaLezione(Principale.PresenzeDbISIConn.getConnection), New frmNascondiLezione(Principale.PresenzeDbISIConn.getConnection)}
+            Assert.Empty(Column(Find(Of UltraGrid)(f, "ugEventi"), "IDEdizione"))
+            f.Dispose()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Options_SavedByConfiguraAreReadBack()
+        Using f As New frmOpzioni
+            f.Show()
+            f.uosIsFullScreen.Value = True
+            f.uosAutoLockScreen.Value = True
+            f.DecSecTimeOut.ValoreNumerico = 2                                      ' below the floor of 3 (30 s)
+            f.SecAP.ValoreNumerico = 45
+            f.NupBigYearFromLoadEditionEvents.ValoreNumerico = 2025
+            Find(Of CheckedListBox)(f, "clbCOMIgnorate").SetItemChecked(2, True)
+            Find(Of Button)(f, "btnSalvaConfigurazione").PerformClick()
+        End Using
+        Assert.Equal({"Configurazione salvata!", "Chiudere e riavviare il programma per attivare la nuova configurazione."}, dialogs.Texts)
+        Using f As New frmOpzioni
+            Assert.Equal({True, True}, {CBool(f.uosIsFullScreen.Value), CBool(f.uosAutoLockScreen.Value)})
+            Assert.Equal({3, 45, 2025}, {f.DecSecTimeOut.ValoreNumerico, f.SecAP.ValoreNumerico, f.NupBigYearFromLoadEditionEvents.ValoreNumerico})
+            Assert.Equal({"COM 3"}, Find(Of CheckedListBox)(f, "clbCOMIgnorate").CheckedItems.Cast(Of String))
+        End Using
+        Assert.Equal(30000, g.FormTimeOut)
+    End Sub
+
+    ''' <summary>frmRichiestaPassword is answered with these entries in turn, typed on its keyboard (Nothing: Annulla).</summary>
+    Private Sub TypePasswords(ParamArray entries As String())
+        Dim queue As New Queue(Of String)(entries)
+        dialogs.Handle = Function(d)
+                             Dim p = TryCast(d, Presenze.Rilevazione.frmRichiestaPassword)
+                             If p Is Nothing OrElse queue.Count = 0 Then Return p IsNot Nothing
+                             Dim entry = queue.Dequeue()
+                             If entry IsNot Nothing Then p.Tastiera.TestoDigitato = entry
+                             Find(Of Button)(p, If(entry Is Nothing, "cmdAnnulla", "cmdOk")).PerformClick()
+                             Return True
+                         End Function
+    End Sub
+
+    <Fact>
+    Public Sub Password_SetTwice_ThenCheckedByTheLockScreen()
+        TypePasswords("4321", "4321")
+        Using f As New Utilita.frmSceltaPassword
+            f.Show()
+            Find(Of Button)(f, "cmdImpostaPassword").PerformClick()
+        End Using
+        Assert.Equal({"La password è stata impostata correttamente"}, dialogs.Texts)
+        Assert.Equal({"4321"}, Rows("PresenzeDb", "SELECT Valore FROM Z_Opzioni WHERE Nome = 'PresenzePassword'"))
+        TypePasswords("1111", Nothing)
+        Using f As New frmLockScreen
+            f.Show()
+            f.Sblocco.PerformClick()
+            Assert.Equal(frmLockScreen.actionType.none, f.action)
+            TypePasswords("4321")
+            f.Sblocco.PerformClick()
+            Assert.Equal(frmLockScreen.actionType.ShowMainMenu, f.action)
+        End Using
+        Assert.Contains("Password errata. Reinserirla.", dialogs.Texts)
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True).Single(), T)
+    End Function
 End Class
