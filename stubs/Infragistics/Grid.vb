@@ -205,6 +205,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         Friend WithEvents Dgv As New DataGridView
         Private ReadOnly m_caption As New Label With {.Dock = DockStyle.Top, .Visible = False, .Height = 24, .TextAlign = ContentAlignment.MiddleLeft}
         Private m_lastRow As Integer = -2
+        Private m_building As Boolean
 
         Public Sub New()
             Dgv.Dock = DockStyle.Fill
@@ -250,8 +251,10 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         ''' <summary>Makes the DataGridView's columns, in the shown order, and binds it to the rows again.</summary>
         Private Sub BuildColumns()
             Dim cur As Integer = If(Dgv.CurrentRow Is Nothing, -1, Dgv.CurrentRow.Index)
+            m_building = True
             Dgv.DataSource = Nothing
             Dgv.Columns.Clear()
+            m_building = Data IsNot Nothing
             If Data Is Nothing Then Return
             For Each c As UltraGridColumn In DisplayLayout.Bands(0).Columns.InOrder
                 Dim dc As DataGridViewColumn
@@ -267,6 +270,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                 Dgv.Columns.Add(dc)
             Next
             Dgv.DataSource = Data
+            m_building = False
             If cur >= 0 AndAlso cur < Rows.Count Then ActiveRow = Rows(cur)
         End Sub
 
@@ -466,9 +470,14 @@ Namespace Global.Infragistics.Win.UltraWinGrid
 
         Private Sub Dgv_CurrentCellChanged(sender As Object, e As EventArgs) Handles Dgv.CurrentCellChanged
             Dim i As Integer = If(Dgv.CurrentRow Is Nothing, -1, Dgv.CurrentRow.Index)
-            If i = m_lastRow Then Return
+            If i = m_lastRow OrElse m_building Then Return                ' the row that binding makes current is not activated
             m_lastRow = i
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>The DataGridView makes its rows when it gets a binding context (once shown): hidden rows are hidden then.</summary>
+        Private Sub Dgv_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles Dgv.DataBindingComplete
+            If Not m_building Then RowStatesChanged()
         End Sub
 
         Private Sub Dgv_SelectionChanged(sender As Object, e As EventArgs) Handles Dgv.SelectionChanged

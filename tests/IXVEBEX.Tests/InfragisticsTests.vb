@@ -110,6 +110,20 @@ Public Class InfragisticsTests
     End Sub
 
     <Fact>
+    Public Sub Grid_BoundBeforeItsFormIsShown_KeepsTheRowsHiddenByInitializeRow_AndBindingActivatesNoRow()
+        Dim g As New UltraGrid With {.Dock = DockStyle.Fill}
+        Dim activated As Integer
+        AddHandler g.InitializeRow, Sub(s, e) e.Row.Hidden = CInt(e.Row.Cells("ID").Value) = 2
+        AddHandler g.AfterRowActivate, Sub() activated += 1
+        m_form.Controls.Add(g)
+        g.DataSource = People()
+        Assert.Equal(0, activated)
+        m_form.Show()
+        Application.DoEvents()
+        Assert.Equal({True, False, True}, View(g).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Visible))
+    End Sub
+
+    <Fact>
     Public Sub Grid_EuroCentColumnShowsEurosThroughTheDataFilter()
         Dim g = ShownGrid(People())
         UltraGridUtils.SetupRenvoTecColumn(g.DisplayLayout.Bands(0).Columns("Importo"), 90)

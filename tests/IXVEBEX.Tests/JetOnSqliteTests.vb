@@ -128,7 +128,10 @@ Public Class JetOnSqliteTests
         End Using
         Insert(10, 540, Today, True)
         Dim tran As OleDbTransaction = conn.BeginTransaction()
-        SQLUtils.ExecSqlCommand("INSERT INTO EdizionePresenzeExtra (IDPersona, Ora) SELECT IDPersona, Ora FROM [MS Access;DATABASE=" & other & ";PWD=x].EdizionePresenzeExtra", conn, -100, tran)
+        SQLUtils.ExecSqlCommand("INSERT INTO EdizionePresenzeExtra (IDPersona, Ora) SELECT IDPersona, Ora FROM [MS Access;DATABASE=" & other.Replace("/", "\") & ";PWD=x].EdizionePresenzeExtra", conn, -100, tran)
+        Using otherConn = DataUtils.CreateNewOleDbConnectionMDB(other.Replace("/", "\"))   ' Windows' separators; the file read
+            SQLUtils.ExecSqlCommand("DELETE FROM EdizionePresenzeExtra", otherConn)            ' in the open transaction stays writable
+        End Using
         tran.Commit()
         Assert.Equal(2, CInt(Scalar("SELECT Count(*) FROM EdizionePresenzeExtra")))
         File.Delete(other)

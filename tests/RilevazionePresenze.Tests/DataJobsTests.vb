@@ -20,7 +20,7 @@ Public Class DataJobsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         dialogs.Dispose()
-        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+        For Each f In Application.OpenForms.Cast(Of Form).Concat(dialogs.Seen).ToList()
             f.Dispose()
         Next
         dbs.Dispose()

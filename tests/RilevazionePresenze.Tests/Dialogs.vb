@@ -13,6 +13,8 @@ Public Class Dialogs
     Public Handle As Func(Of Form, Boolean)
     Public SaveAs As String
     Public ReadOnly Texts As New List(Of String)
+    ''' <summary>Every form seen open, for the test to dispose: Mono's finalizer of an undisposed dialog lays out its owner.</summary>
+    Public ReadOnly Seen As New HashSet(Of Form)
     Private ReadOnly timer As New Timer With {.Interval = 100}
     Private posted As Boolean
 
@@ -26,6 +28,7 @@ Public Class Dialogs
     End Function
 
     Private Sub Tick(sender As Object, e As EventArgs)
+        Seen.UnionWith(Application.OpenForms.Cast(Of Form))
         Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
         If f Is Nothing OrElse posted Then Return
         posted = True
