@@ -90,7 +90,7 @@ Public Class DataJobsTests
         g.AlboDbPath = albo
         Import(1)
         Assert.Equal({"Importazione terminata!"}, dialogs.Texts)
-        Assert.Equal({"6"}, Rows("PresenzeDb", "SELECT count(*) FROM Persone"))
+        Assert.Equal(Rows("AlboDb", "SELECT count(*) FROM Persone"), Rows("PresenzeDb", "SELECT count(*) FROM Persone"))   ' every person is copied
         Assert.Equal({"1", "2", "3", "5", "6"}, Rows("PresenzeDb", "SELECT IDLezione FROM Lezioni ORDER BY 1"))   ' no final test, no streaming
         Assert.Equal({"1", "2", "3", "6"}, Rows("PresenzeDb", "SELECT IDPersona FROM EdizioneIscritti WHERE IDEdizione = 1 ORDER BY 1"))
         Assert.Equal({"1|Aggiornamento coordinatori per la sicurezza nei cantieri"}, Rows("PresenzeDb", "SELECT * FROM Z_EdizioniImportate"))
