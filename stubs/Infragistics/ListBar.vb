@@ -136,11 +136,13 @@ Namespace Global.Infragistics.Win.UltraWinListBar
                 Dim pnl As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .WrapContents = False, .AutoScroll = True}
                 If m_open.Appearance IsNot Nothing Then m_open.Appearance.ApplyTo(pnl)
                 For Each it As Item In m_open.Items
-                    Dim b As New Button With {.Text = it.Text, .Tag = it, .FlatStyle = FlatStyle.Flat, .AutoSize = True,
-                                              .TextImageRelation = TextImageRelation.ImageAboveText, .MinimumSize = New Size(Math.Max(60, ClientSize.Width - 24), 0)}
+                    Dim b As New Button With {.Text = it.Text, .Tag = it, .FlatStyle = FlatStyle.Flat, .TextImageRelation = TextImageRelation.ImageAboveText,
+                                              .Width = Math.Max(60, ClientSize.Width - SystemInformation.VerticalScrollBarWidth - 6)}
                     b.FlatAppearance.BorderSize = 0
                     If m_open.ItemAppearance IsNot Nothing Then m_open.ItemAppearance.ApplyTo(b)
                     If it.Appearance IsNot Nothing Then it.Appearance.ApplyTo(b)
+                    ' the bar's width, the text wrapped under the image
+                    b.Height = If(b.Image Is Nothing, 0, b.Image.Height) + TextRenderer.MeasureText(b.Text, b.Font, New Size(b.Width - 8, 0), TextFormatFlags.WordBreak).Height + 12
                     AddHandler b.Click, Sub(s, e) RaiseEvent ItemSelected(Me, New ItemEventArgs(DirectCast(DirectCast(s, Button).Tag, Item)))
                     pnl.Controls.Add(b)
                 Next
