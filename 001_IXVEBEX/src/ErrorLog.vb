@@ -40,7 +40,8 @@ Public Class ErrorLog
         End If
         WriteEntry(text.ToString)
 
-        If ShowDialogMessageOnScreen AndAlso ShowDialogs Then
+        ' no message box from the finalizer thread (Mono finalizes there the forms never disposed): it would block it
+        If ShowDialogMessageOnScreen AndAlso ShowDialogs AndAlso Thread.CurrentThread.Name <> "Finalizer" Then
             Dim msg As String = Title & Environment.NewLine & ErrorDescription
             If ex IsNot Nothing Then msg &= Environment.NewLine & ex.Message & If(ShowStackInDialog, Environment.NewLine & ex.StackTrace, "")
             MessageBox.Show(msg.Trim, g.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
