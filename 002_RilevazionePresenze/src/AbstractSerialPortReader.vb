@@ -113,8 +113,7 @@ Public MustInherit Class AbstractSerialPortReader
         ' directory (a link to the device): those entries are this platform's COMn ports, the device paths are skipped.
         For Each strPort As String In IO.Ports.SerialPort.GetPortNames().Concat(IO.Directory.GetFileSystemEntries(".", "COM*").Select(AddressOf IO.Path.GetFileName))
             If Not IsNumeric(strPort.ToUpper().Replace("COM", "")) Then Continue For
-            ' Turns names like "COM3" into 3. A name with no number after COM makes CType throw,
-            ' and the whole call fails.
+            ' Turns names like "COM3" into 3.
             retListComPorts.Add(CType(strPort.ToUpper().Replace("COM", ""), Integer))
         Next
         Return retListComPorts
