@@ -59,15 +59,11 @@ Public Class ISIConn
     Private Shared ReadOnly openConnections As New List(Of ISIConn)
 
     Private ReadOnly connection As OleDbConnection
-    Private ReadOnly policy As enConnectionPolicy
-    Private ReadOnly updatePolicy As enUpdatePolicy
     Private ReadOnly timeout As Integer
     Public ReadOnly Property ConnectionType As enConnectionType
 
     Public Sub New(ByVal type As enConnectionType, ByVal policy As enConnectionPolicy, ByVal connectionString As String, ByVal updatePolicy As enUpdatePolicy, ByVal timeout As Integer)
         ConnectionType = type
-        Me.policy = policy
-        Me.updatePolicy = updatePolicy
         Me.timeout = timeout
         connection = New OleDbConnection(connectionString)
     End Sub
