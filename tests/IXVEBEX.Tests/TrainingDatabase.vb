@@ -18,7 +18,7 @@ Public Class TrainingDatabase
     Public Sub New()
         ErrorLog.ShowDialogs = False
         Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
-        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        Dim root As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TrainingDatabase).Assembly.Location), "../../../../.."))
         RunScript(File, IO.File.ReadAllText(Path.Combine(root, "stubs/AlboDb/AlboDb.sql")))
         Connection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & File)
         Connection.Open()

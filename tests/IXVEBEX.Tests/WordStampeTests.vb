@@ -7,7 +7,7 @@ Public Class WordStampeTests
     Friend Shared Function Folder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "ixvebex-stampe-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
         Directory.CreateDirectory(dir & "pers")
-        For Each f In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Stampe"))
+        For Each f In Directory.GetFiles(Path.Combine(Path.GetDirectoryName(GetType(TrainingDatabase).Assembly.Location), "Stampe"))
             File.Copy(f, dir & Path.GetFileName(f))
         Next
         g.docPath = dir

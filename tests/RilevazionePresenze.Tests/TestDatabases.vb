@@ -13,7 +13,7 @@ Public Class TestDatabases
     Public Sub New()
         IXVEBEX.ErrorLog.ShowDialogs = False
         Directory.CreateDirectory(Folder & "FotoProfessionisti")
-        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+        Dim root As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TestDatabases).Assembly.Location), "../../../../.."))
         RunScript(Folder & "AlboDb.mdb", File.ReadAllText(Path.Combine(root, "stubs/AlboDb/AlboDb.sql")))
         RunScript(Folder & "PresenzeDb.mdb", File.ReadAllText(Path.Combine(root, "002_RilevazionePresenze/src/Database/PresenzeDb.sql")) &
                   "; ATTACH '" & Folder & "AlboDb.mdb' AS albo; INSERT INTO Z_Ordini SELECT * FROM albo.Z_Ordini;")
