@@ -72,7 +72,7 @@ Public Class Win32Util
         Public Shared Function CreateFontIndirect(ByRef lpLogFont As gdiLOGFONT) As IntPtr
         End Function
         <DllImport("gdi32.dll", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
-        Public Shared Function DeleteObject(ByRef handle As IntPtr) As Boolean
+        Public Shared Function DeleteObject(ByVal handle As IntPtr) As Boolean
         End Function
         '##################################################
         '##################################################
