@@ -34,6 +34,7 @@ Public Module ISIRegistry
 		PresenzeDbPath
 		PresenzeDbFileTitle
 		chiave_utente
+		TeleassistenzaUrl
 		AlboDatabasePath = AlboDbPath
 		AlboDatabaseFileTitle = AlboDbFileTitle
 		PresenzeDatabasePath = PresenzeDbPath
@@ -82,6 +83,7 @@ Public Module ISIRegistry
 			Case vociReg.PresenzeDbFileTitle : vreg = "PresenzeDbFileTitle"
 			Case vociReg.PresenzeDbPath : vreg = "PresenzeDbPath"
 			Case vociReg.chiave_utente : vreg = "chiave_utente"
+			Case vociReg.TeleassistenzaUrl : vreg = "TeleassistenzaUrl"
 		End Select
 
 		Val = RKey.GetValue(vreg)
@@ -124,6 +126,7 @@ Public Module ISIRegistry
 			Case vociReg.PresenzeDbFileTitle : RKey.SetValue("PresenzeDbFileTitle", Valore)
 			Case vociReg.PresenzeDbPath : RKey.SetValue("PresenzeDbPath", Valore)
 			Case vociReg.chiave_utente : RKey.SetValue("chiave_utente", Valore)
+			Case vociReg.TeleassistenzaUrl : RKey.SetValue("TeleassistenzaUrl", Valore)
 		End Select
 		RKey.Close()
 

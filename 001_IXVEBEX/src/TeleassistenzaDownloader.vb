@@ -41,8 +41,10 @@ Public Class TeleassistenzaDownloader
         'Altrimenti qua viene intercettato estremamente tardi e il processo di download non viene eseguito prima del dialogresult
         Try
 
-            'Async da Thread esterno
-            webDownloader.DownloadDataAsync(New Uri("https://downloads.supportdesk.example/assistenza/TeleAssistenza_VELVOVO.exe"))
+            'Async da Thread esterno; l'indirizzo è nel registro (Formazione\TeleassistenzaUrl), se vuoto quello predefinito
+            Dim url As String = ISIRegistry.GetISIKey(ISIRegistry.Chiavi.Formazione, ISIRegistry.vociReg.TeleassistenzaUrl)
+            If url = "" Then url = "https://downloads.supportdesk.example/assistenza/TeleAssistenza_VELVOVO.exe"
+            webDownloader.DownloadDataAsync(New Uri(url))
 
         Catch ex As Exception
             MsgBox(ex.ToString)
