@@ -93,8 +93,8 @@ Partial Class frmWorkInProgress
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(292, 251)
-        Me.Controls.Add(Me.PictureBoxAnimation)
         Me.Controls.Add(Me.uBtnStopProcessing)
+        Me.Controls.Add(Me.PictureBoxAnimation)
         Me.Controls.Add(Me.lblStatus)
         Me.Controls.Add(Me.lblAction)
         Me.Controls.Add(Me.statusBarAction)
