@@ -12,7 +12,7 @@ Public Class FtpTests
     Private Shared ReadOnly User As String = Setting("IXVEBEX_FTP_USER", "ixvebex")
     Private Shared ReadOnly Password As String = Setting("IXVEBEX_FTP_PASSWORD", "ixvebex-test")
 
-    Private Shared Function Setting(name As String, fallback As String) As String
+    Friend Shared Function Setting(name As String, fallback As String) As String
         Dim value As String = Environment.GetEnvironmentVariable(name)
         Return If(String.IsNullOrEmpty(value), fallback, value)
     End Function

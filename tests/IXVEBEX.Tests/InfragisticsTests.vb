@@ -245,4 +245,19 @@ Public Class InfragisticsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub WorkInProgress_AClickOnTheShownStopButtonRaisesStopProcessing()
+        Using f As New frmWorkInProgress("Titolo", "Messaggio", True)
+            Dim stopped As Boolean
+            AddHandler f.StopProcessing, Sub(sender, ex) stopped = True
+            f.Show()
+            Application.DoEvents()
+            Dim stopButton = f.Controls.OfType(Of Misc.UltraButton)().Single()
+            Dim clicked = f.GetChildAtPoint(New Point(stopButton.Left + stopButton.Width \ 2, stopButton.Top + stopButton.Height \ 2))
+            Assert.Same(stopButton, clicked)
+            stopButton.PerformClick()
+            Assert.True(stopped)
+        End Using
+    End Sub
+
 End Class
