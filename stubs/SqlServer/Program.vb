@@ -131,6 +131,7 @@ Friend Class Session
     Private Shared Function ToSqlite(ByVal value As Object) As Object
         If TypeOf value Is Boolean Then Return If(CBool(value), -1L, 0L)
         If TypeOf value Is DateTime Then Return CDate(value).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+        If TypeOf value Is Decimal Then Return CDbl(value)
         Return value
     End Function
 
@@ -142,12 +143,10 @@ Friend Class Session
         Const outsideQuotes As String = "(?=(?:[^']*'[^']*')*[^']*$)"
         For Each statement In Regex.Split(sql, "(?:;|(?=\bSET\s+(?:FMTONLY|NO_BROWSETABLE)\s))" & outsideQuotes, RegexOptions.IgnoreCase).Select(Function(s) s.Trim()).Where(Function(s) s <> "")
             Dim setting = Regex.Match(statement, "^SET\s+(\w+)\s+(ON|OFF)$", RegexOptions.IgnoreCase)
+            If setting.Success AndAlso setting.Groups(2).Value.ToUpperInvariant() = "ON" Then options.Add(setting.Groups(1).Value)
+            If setting.Success AndAlso setting.Groups(2).Value.ToUpperInvariant() = "OFF" Then options.Remove(setting.Groups(1).Value)
             Dim fmtOnly = options.Contains("FMTONLY")
-            If setting.Success Then
-                If setting.Groups(2).Value.ToUpperInvariant() = "ON" Then options.Add(setting.Groups(1).Value) Else options.Remove(setting.Groups(1).Value)
-                out.Done(done)
-                Continue For
-            ElseIf fmtOnly AndAlso Not statement.StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then
+            If setting.Success OrElse (fmtOnly AndAlso Not statement.StartsWith("SELECT", StringComparison.OrdinalIgnoreCase)) Then
                 out.Done(done)
                 Continue For
             End If
@@ -209,6 +208,7 @@ Friend Class Session
                 Case TypeCode.Int64 : c.Size = 8
                 Case TypeCode.Boolean : c.Type = Tds.BitN : c.Size = 1
                 Case TypeCode.Single, TypeCode.Double : c.Type = Tds.FltN : c.Size = 8
+                Case TypeCode.Decimal : c.Type = Tds.MoneyN : c.Size = 8
                 Case TypeCode.DateTime : c.Type = Tds.DateTimeN : c.Size = 8
                 Case Else
                     Dim size = CInt(x("ColumnSize"))

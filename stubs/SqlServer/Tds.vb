@@ -12,7 +12,7 @@ Friend Class Column
 End Class
 
 Friend Module Tds
-    Friend Const IntN As Byte = &H26, BitN As Byte = &H68, FltN As Byte = &H6D, DateTimeN As Byte = &H6F, NVarChar As Byte = &HE7
+    Friend Const IntN As Byte = &H26, BitN As Byte = &H68, FltN As Byte = &H6D, MoneyN As Byte = &H6E, DateTimeN As Byte = &H6F, NVarChar As Byte = &HE7
     Friend Const Max As Integer = &HFFFF                     ' the length of an nvarchar(max), sent in chunks
     Friend ReadOnly Epoch As New DateTime(1900, 1, 1)
     Friend ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}   ' SQL_Latin1_General_CP1_CI_AS
@@ -34,13 +34,14 @@ Friend Module Tds
     Friend Function ReadValue(ByVal r As BinaryReader) As Object
         Dim type As Byte = r.ReadByte()
         Select Case type
-            Case IntN, BitN, FltN, DateTimeN
+            Case IntN, BitN, FltN, MoneyN, DateTimeN
                 r.ReadByte()
                 Dim b = r.ReadBytes(r.ReadByte())
                 If b.Length = 0 Then Return DBNull.Value
                 Select Case type
                     Case BitN : Return b(0) <> 0
                     Case FltN : Return If(b.Length = 4, BitConverter.ToSingle(b, 0), BitConverter.ToDouble(b, 0))
+                    Case MoneyN : Return If(b.Length = 4, BitConverter.ToInt32(b, 0), (CLng(BitConverter.ToInt32(b, 0)) << 32) Or BitConverter.ToUInt32(b, 4)) / 10000D
                     Case DateTimeN : Return Epoch.AddDays(BitConverter.ToInt32(b, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, 4) / 0.3))
                 End Select
                 Return If(b.Length = 8, BitConverter.ToInt64(b, 0), If(b.Length = 4, BitConverter.ToInt32(b, 0), If(b.Length = 2, BitConverter.ToInt16(b, 0), b(0))))
@@ -154,7 +155,7 @@ Friend Class TdsWriter
                 w.Write(CByte(c.Size))
             Else                                                  ' SqlClient reads a required column's values as fixed
                 Dim sizes = {0, &H30, &H34, 0, &H38, 0, 0, 0, &H7F}
-                w.Write(CByte(If(c.Type = BitN, &H32, If(c.Type = FltN, &H3E, If(c.Type = DateTimeN, &H3D, sizes(c.Size))))))
+                w.Write(CByte(If(c.Type = BitN, &H32, If(c.Type = FltN, &H3E, If(c.Type = MoneyN, &H3C, If(c.Type = DateTimeN, &H3D, sizes(c.Size)))))))
             End If
             BVarChar(c.Name)
         Next
@@ -189,6 +190,10 @@ Friend Class TdsWriter
             Select Case c.Type
                 Case BitN : w.Write(CBool(v))
                 Case FltN : w.Write(CDbl(v))
+                Case MoneyN                                       ' ten-thousandths, the high half first
+                    Dim m = CLng(CDec(v) * 10000)
+                    w.Write(CInt(m >> 32))
+                    w.Write(CUInt(m And &HFFFFFFFFL))
                 Case DateTimeN
                     w.Write((CDate(v).Date - Epoch).Days)
                     w.Write(CUInt(Math.Round(CDate(v).TimeOfDay.TotalMilliseconds * 0.3)))
