@@ -32,6 +32,7 @@
 --     of years 2014-2016 (1), 2017-2019 (2), the quinquennium of registration (3), 2020-2022 (10), 2023-2025 (11).
 --   Order types (L_OrdineTipi) and full order names (Q_CodStatoPersona.IscrittoOrdineDi), registrations of 1, 2 and
 --     7-11, default addresses (PersoneIndirizzi) of 1, 6 and 7-11.
+--   Planned tasks 1-3: the library's administrative ones (types 1-3 of PlannedTasksType), nightly from today.
 
 CREATE TABLE Persone (
     IDPersona INTEGER PRIMARY KEY AUTOINCREMENT,
@@ -350,7 +351,8 @@ CREATE TABLE L_EvFormParticolari (
     flgValidoPerEventiNonInterni YESNO NOT NULL DEFAULT 0
 );
 
--- A person's credits. NumCrediti is in tenths of a credit (15 = 1.5), NumMinutiPresenza the attendance it was
+-- A person's credits. NumCrediti is in tenths of a credit (15 = 1.5), NumCreditiSpecifici too (those of them in the
+-- mandatory subjects, the single-credit certificates print both), NumMinutiPresenza the attendance it was
 -- given for (flgDocente: as a teacher). A credit counts once approved
 -- (DataApprovazione), unless cancelled (flgAnnullato, TipoAnnullamento) or disabled; flgCreditiSpecifici marks the
 -- mandatory subjects (ethics), flgAutocertificato the self-certified ones. CodTipoAbilitazione..5 name the
@@ -362,6 +364,7 @@ CREATE TABLE Accrediti (
     IDEnte INT,
     TitoloEdizione TEXT(255) COLLATE NOCASE,
     NumCrediti INT,
+    NumCreditiSpecifici INT DEFAULT 0,
     NumMinutiPresenza INT,
     AnnoAccredito INT,
     CodQualitaEvForm TEXT(1) COLLATE NOCASE,
@@ -467,6 +470,44 @@ CREATE TABLE W_tmp_Stampe (
 CREATE TABLE MasterModuli (
     IDModulo INTEGER PRIMARY KEY AUTOINCREMENT,
     NomeModulo TEXT(255) COLLATE NOCASE
+);
+
+-- What the library's merge of a person's duplicates (AnagraficheDoppieUtils) counts, moves and deletes besides the
+-- tables above, with the columns it names: a person's rows by IDPersona; other data, e-mails and addresses by ID (the
+-- person), the telephones by ID (the address).
+CREATE TABLE LezioniPresenzeDettaglio (
+    IDLezioneDettaglio INT,
+    IDLezione INT,
+    IDEdizione INT,
+    IDPersona INT
+);
+CREATE TABLE MasterIscritti (IDPersona INT);
+CREATE TABLE ServiziIscritti (IDPersona INT);
+CREATE TABLE SpedizioniDestinatariMailFax (IDPersona INT);
+CREATE TABLE Mailing (IDPersona INT);
+CREATE TABLE AltriDati (ID INT);
+CREATE TABLE EMail (ID INT);
+CREATE TABLE Indirizzi (IDIndirizzo INTEGER PRIMARY KEY AUTOINCREMENT, ID INT);
+CREATE TABLE Telefoni (ID INT);
+
+-- The library's planned tasks (clsAdminPlannedTasks): PlannedTaskType is the name of a PlannedTasksType member, the
+-- start time a time of day (on Jet's day 0, 1899-12-30). Each run is recorded in PlannedTaskPerformed, and
+-- FlgExecutionFailure set when the caller finds that it failed.
+CREATE TABLE PlannedTasks (
+    IDPlannedTask INTEGER PRIMARY KEY AUTOINCREMENT,
+    PlannedTaskName TEXT(255) COLLATE NOCASE,
+    PlannedTaskType TEXT(100) COLLATE NOCASE,
+    StartDatePlannedTask DATETIME,
+    StartTimePlannedTask DATETIME
+);
+CREATE TABLE PlannedTaskPerformed (
+    IDPlannedTaskPerformed INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDPlannedTask INT,
+    DateExecution DATETIME,
+    TimeExecution DATETIME,
+    ExecutionLog MEMO COLLATE NOCASE,
+    ExecutionDataResult BLOB,
+    FlgExecutionFailure YESNO NOT NULL DEFAULT 0
 );
 
 -- A person's attendance in an edition, as hours and minutes (750 minutes = 12h 30').
@@ -719,8 +760,14 @@ INSERT INTO Accrediti (IDPersona, TitoloEdizione, NumCrediti, AnnoAccredito, Cod
     (11, 'Pubblicazione su rivista di servizio sociale', 30, 2024, 'F', '2024-01-20 00:00:00', '2024-02-20 00:00:00', 3, 0, -1, 0, NULL, NULL, NULL, 'ASS', 'Lombardia');
 
 UPDATE Accrediti SET IDEnte = 1 WHERE CodTipoOrdine = 'ING';
+UPDATE Accrediti SET NumCreditiSpecifici = NumCrediti WHERE flgCreditiSpecifici <> 0;
 
 INSERT INTO PersoneEsenzioni (IDPersona, IDEsenzione, AnnoEsenzione, DataInizioEsenzione, DataFineEsenzione, NumCreditiEsentati, NumCreditiEsentatiMatObl, DescrizioneEsenzione) VALUES
     (1, 2, 2023, '2023-01-01 00:00:00', '2023-06-30 00:00:00', 15, 0, 'Esonero per malattia'),
     (9, 2, 2025, '2025-02-01 00:00:00', '2025-05-31 00:00:00', 10, 1, 'Esonero per grave malattia');
 
+-- The library's three administrative planned tasks, each nightly from today.
+INSERT INTO PlannedTasks (PlannedTaskName, PlannedTaskType, StartDatePlannedTask, StartTimePlannedTask) VALUES
+    ('AggiornaFPCeDBeSito', 'AdmBLISIAggiornaFPCeDBeSitoPoiEsci', date('now', 'localtime') || ' 00:00:00', '1899-12-30 22:30:00'),
+    ('AggiornaDbEsito', 'AdmBLISIAggiornaDbEsitoPoiEsci', date('now', 'localtime') || ' 00:00:00', '1899-12-30 23:00:00'),
+    ('AggiornaDBeSitoAncheInISI', 'AdmBLISIAggiornaDBeSitoPoiEsciAncheInISI', date('now', 'localtime') || ' 00:00:00', '1899-12-30 23:30:00');

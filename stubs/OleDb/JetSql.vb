@@ -366,6 +366,7 @@ Namespace System.Data.OleDb
                 End Select
             Next
             If isDdl Then MoveCounterPrimaryKey(tokens)
+            If first = "UPDATE" Then UnqualifySetColumns(tokens)
 
             Dim result As New StringBuilder()
             For Each t In tokens
@@ -459,6 +460,25 @@ Namespace System.Data.OleDb
                 Next
             End If
             tokens(counter).Text = "INTEGER PRIMARY KEY AUTOINCREMENT"
+        End Sub
+
+        ''' <summary>Jet takes UPDATE t SET [t].[Column] = ..., SQLite only the column's own name: the qualifier goes.</summary>
+        Private Sub UnqualifySetColumns(ByVal tokens As List(Of Token))
+            Dim depth As Integer = 0, inSet As Boolean = False
+            For i As Integer = 0 To tokens.Count - 1
+                If tokens(i).Text = "(" Then depth += 1
+                If tokens(i).Text = ")" Then depth -= 1
+                If depth <> 0 Then Continue For
+                If tokens(i).Is("SET") Then inSet = True
+                If tokens(i).Is("WHERE") Then Return
+                If inSet AndAlso (tokens(i).Is("SET") OrElse tokens(i).Text = ",") Then
+                    Dim column = NextToken(tokens, i)
+                    If column > 0 AndAlso column + 2 < tokens.Count AndAlso tokens(column + 1).Text = "." Then
+                        tokens(column).Text = ""
+                        tokens(column + 1).Text = ""
+                    End If
+                End If
+            Next
         End Sub
 
         ''' <summary>A parameter value as SQLite keeps it.</summary>

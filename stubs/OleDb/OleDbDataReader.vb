@@ -1,7 +1,8 @@
 ' Part of the System.Data.OleDb stand-in: the reader over SQLite's results, typed as Jet types its columns. A column
-' with a declared type reads with that type; a computed column (no declared type: IIf, concatenations, Jet
-' functions) is typed Object, since SQLite would take the type of its first row only, and a date that a Jet function
-' gives back as text reads as a DateTime. Column names lose the ":n" that SQLite adds to a repeated name.
+' with a declared type reads with that type, an integer one as Int32 (Jet has no 64-bit integer); a computed column
+' (no declared type: IIf, concatenations, Jet functions) is typed Object, since SQLite would take the type of its
+' first row only, and a date that a Jet function gives back as text reads as a DateTime. Column names lose the ":n"
+' that SQLite adds to a repeated name.
 Imports System.Collections
 Imports System.Globalization
 
@@ -22,6 +23,11 @@ Namespace System.Data.OleDb
             Return String.IsNullOrEmpty(inner.GetDataTypeName(i))
         End Function
 
+        ''' <summary>A column of Jet's integer types (Long, Integer, Counter), which SQLite may read as Int64: Jet reads Int32.</summary>
+        Private Function Jet32(ByVal i As Integer) As Boolean
+            Return Not Computed(i) AndAlso inner.GetFieldType(i) Is GetType(Long)
+        End Function
+
         Private Shared Function JetName(ByVal name As String) As String
             Return Text.RegularExpressions.Regex.Replace(name, ":\d+$", "")
         End Function
@@ -31,11 +37,12 @@ Namespace System.Data.OleDb
         End Function
 
         Public Overrides Function GetFieldType(ByVal ordinal As Integer) As Type
-            Return If(Computed(ordinal), GetType(Object), inner.GetFieldType(ordinal))
+            Return If(Computed(ordinal), GetType(Object), If(Jet32(ordinal), GetType(Integer), inner.GetFieldType(ordinal)))
         End Function
 
         Public Overrides Function GetValue(ByVal ordinal As Integer) As Object
             Dim value As Object = inner.GetValue(ordinal)
+            If TypeOf value Is Long AndAlso Jet32(ordinal) Then Return CInt(value)
             Dim d As DateTime
             If Computed(ordinal) AndAlso TypeOf value Is String AndAlso CStr(value).Length = JetSql.DateFormat.Length AndAlso
                DateTime.TryParseExact(CStr(value), JetSql.DateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return d
@@ -68,6 +75,7 @@ Namespace System.Data.OleDb
                 If overJoin Then row("BaseTableName") = DBNull.Value
                 row("ColumnName") = JetName(CStr(row("ColumnName")))
                 If Computed(i) Then row("DataType") = GetType(Object)
+                If Jet32(i) Then row("DataType") = GetType(Integer)
                 If overJoin Then
                     row("AllowDBNull") = True
                     row("IsKey") = False

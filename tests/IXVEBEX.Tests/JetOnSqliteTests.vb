@@ -201,6 +201,22 @@ Public Class JetOnSqliteTests
     End Sub
 
     <Fact>
+    Public Sub JetIntegerKeys_ReadAsInt32_RelateAndLookUp()
+        Using db As New TrainingDatabase
+            Dim ds As New DataSet
+            For Each t In {"Persone", "PersonaAlbi"}                  ' a counter key, a Long column
+                Dim dt = DataUtils.LoadDataTable(db.Connection, "SELECT * FROM " & t)
+                dt.TableName = t
+                ds.Tables.Add(dt)
+            Next
+            Dim relation = DataUtils.AddDataRelation(ds, "Persone", "IDPersona", "PersonaAlbi", "IDPersona")
+            Assert.NotNull(relation)
+            Assert.Equal("A-1234", ds.Tables("Persone").Select("IDPersona = 1")(0).GetChildRows(relation).Single()("NumIscrizione"))
+            Assert.Equal("Rossi", DataUtils.DataTable2HashTable(ds.Tables("Persone"), "IDPersona", "Cognome")(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MissingDatabaseFile_IsReportedAsJetDoes()
         Assert.Throws(Of FileNotFoundException)(Sub() Call New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/tmp/none-" & Guid.NewGuid.ToString("N") & ".mdb").Open())
     End Sub

@@ -232,6 +232,15 @@ Public Class FormazioneWordTests
     End Sub
 
     <Fact>
+    Public Sub CreditoFormativo_TheSingleCertificatesHoldTheCreditsAndTheSpecificOnes()
+        FormazioneWord.CreditoFormativoNonDocente(1, 1, TipoAperturaStampa.Stampa, Db.Connection, "utente")
+        Assert.Contains("Ing. Mario Rossi", Printed())
+        Assert.Contains("ha conseguito 12 crediti formativi (0 specifici)" & vbCrLf & "per l'evento SIC-AGG", Printed())
+        FormazioneWord.CreditoFormativoPersonale(8, 21, TipoAperturaStampa.Stampa, Db.Connection, "utente")     ' Greco's ethics by FAD
+        Assert.Contains("ha conseguito 8 crediti formativi (8 specifici)" & vbCrLf & "per ""Procedura penale e deontologia (FAD)"" - Formazione a distanza (FAD).", Printed())
+    End Sub
+
+    <Fact>
     Public Sub FoglioPresenzeLezione_EditModeOpensThePersonalCopyUnprotectedWithItsFields()
         FormazioneWord.FoglioPresenzeLezione(1, TipoAperturaStampa.ModificaStampa, Nothing, "utente", 0)
         Dim doc = Application.Latest

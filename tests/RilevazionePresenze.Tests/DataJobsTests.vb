@@ -197,6 +197,7 @@ Public Class DataJobsTests
             Assert.Equal(6, sheet.LastRowNum + 1)
             Dim rossi = Enumerable.Range(1, 5).Select(Function(r) sheet.GetRow(r)).Single(Function(r) r.GetCell(header.IndexOf("Cognome")).ToString() = "Rossi")
             Assert.Equal({"9:00", "17:00"}, {"OraIngresso", "OraUscita"}.Select(Function(h) rossi.GetCell(header.IndexOf(h)).ToString()))
+            Assert.Equal(1, rossi.GetCell(header.IndexOf("IDPersona")).NumericCellValue)
         End Using
     End Sub
 
