@@ -42,5 +42,7 @@ dotnet build 002_RilevazionePresenze/src/RilevazionePresenze.vbproj -c Release -
 gcc -shared -fPIC -o stubs/PtyModem/ptymodem.so stubs/PtyModem/ptymodem.c -ldl
 export LD_PRELOAD="$root/stubs/PtyModem/ptymodem.so"
 export MONO_IOMAP=all
+# Windows' task scheduler, which the library starts as C:\Windows\System32\schtasks.exe: its stand-in's folder (see README)
+export PATH="$root/stubs/SchTasks/bin/Release/net48:$PATH"
 cd 002_RilevazionePresenze/src/bin/Release/net48
 if [ -n "${DISPLAY:-}" ]; then exec mono RilevazionePresenze.exe; else exec xvfb-run -a mono RilevazionePresenze.exe; fi

@@ -179,7 +179,7 @@ Public Class clsAdminPlannedTasks
 
 
     Private Function ExecuteBackground_AggiornaDbEsitoPoiEsci(ByRef parExecutionlog As Text.StringBuilder) As Boolean
-        Dim objPortalMgr As IPortaleUpdateManager2
+        Dim objPortalMgr As IPortaleUpdateManager2 = CType(Activator.CreateInstance(Type.GetType("Portale.UpdateManager, Portale", True)), IPortaleUpdateManager2)
 
         Try
 

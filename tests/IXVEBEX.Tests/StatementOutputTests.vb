@@ -82,6 +82,18 @@ Public Class StatementOutputTests
     End Sub
 
     <Fact>
+    Public Sub PrintedStatement_StartsTheJobManager()
+        g.exePath = Path.GetDirectoryName(GetType(TrainingDatabase).Assembly.Location) & Path.DirectorySeparatorChar
+        File.Delete(g.exePath & "FpcJobManager.log")
+        Dim p = db.AddPerson("ING")
+        db.AddCredit(p, #3/15/2021#, 120)
+        Dim print As New clsECPrint(form, p, db.Connection, temp, #1/1/2021#, #12/31/2022#, "prova")
+        print.PrintEC()
+        print.StartPrintProcess()
+        Assert.True(PlannedTasksTests.Logged(g.exePath & "FpcJobManager.log", "started"))
+    End Sub
+
+    <Fact>
     Public Sub Architect_PrintedStatement_ChecksEachYearOfTheGroup()
         db.Exec("UPDATE Z_Ordini SET CodOrdine = 'ARC-TO', CodTipoOrdine = 'ARC', ComuneOrdine = 'Torino'")
         Dim p = db.AddPerson("ARC")
