@@ -460,21 +460,29 @@ Namespace Global.Infragistics.Win.UltraWinEditors
         Private Sub Rebuild() Handles m_items.Changed, m_app.Changed
             SuspendLayout()
             Controls.Clear()
-            Dim x As Integer = m_origin.X + 2, y As Integer = m_origin.Y + 2, colW As Integer = 0
             For i As Integer = 0 To m_items.Count - 1
-                Dim rb As New RadioButton With {.Text = m_items(i).DisplayText, .AutoSize = True, .Checked = (i = m_index), .Tag = i}
+                Dim rb As New RadioButton With {.Text = m_items(i).DisplayText, .Checked = (i = m_index), .Tag = i}
                 If m_app IsNot Nothing Then m_app.ApplyTo(rb)
-                Dim sz As Size = rb.GetPreferredSize(Size.Empty)
-                If y > m_origin.Y + 2 AndAlso y + sz.Height > ClientSize.Height Then
-                    x += colW + m_spaceH : y = m_origin.Y + 2 : colW = 0
-                End If
-                rb.Location = New Point(x, y)
-                y += sz.Height + m_spaceV
-                colW = Math.Max(colW, sz.Width)
                 AddHandler rb.CheckedChanged, AddressOf RadioChanged
                 Controls.Add(rb)
             Next
             ResumeLayout()
+        End Sub
+
+        ''' <summary>Places the items at the set's present size, a line of text high each: from ItemOrigin down, then in
+        ''' further columns.</summary>
+        Protected Overrides Sub OnLayout(e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            Dim x As Integer = m_origin.X + 2, y As Integer = m_origin.Y + 2, colW As Integer = 0
+            For Each rb As RadioButton In Controls
+                Dim sz As Size = TextRenderer.MeasureText(rb.Text, rb.Font) + New Size(20, 2)       ' the glyph beside the text
+                If y > m_origin.Y + 2 AndAlso y + sz.Height > ClientSize.Height Then
+                    x += colW + m_spaceH : y = m_origin.Y + 2 : colW = 0
+                End If
+                rb.Bounds = New Rectangle(New Point(x, y), sz)
+                y += sz.Height + m_spaceV
+                colW = Math.Max(colW, sz.Width)
+            Next
         End Sub
 
         Private Sub RadioChanged(sender As Object, e As EventArgs)

@@ -65,10 +65,20 @@ Public Class DataJobsTests
                          End Function
         Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
             f.Show()
-            f.uosFiltro.CheckedIndex = 5                                          ' Tutti: also the editions already started
+            f.uosFiltro.Controls.OfType(Of RadioButton).Single(Function(r) r.Text = "Tutti").PerformClick()   ' also the editions already started
             Activate(f.uGrid, "IDEdizione", idEdizione)
             f.Importa.PerformClick()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Import_EveryPeriodLiesInsideItsSet_AndTuttiImportsTheEditionAlreadyStarted()
+        Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+            f.Show()
+            Assert.All(f.uosFiltro.Controls.OfType(Of RadioButton), Sub(r) Assert.True(f.uosFiltro.ClientRectangle.Contains(r.Bounds), r.Text))
+        End Using
+        Import(2)                                                           ' sample edition 2 started 3 days ago
+        Assert.Equal({"2"}, Rows("PresenzeDb", "SELECT IDEdizione FROM Z_EdizioniImportate"))
     End Sub
 
     ''' <summary>Exports a lesson through frmEsportazione as its Esporta button does.</summary>
