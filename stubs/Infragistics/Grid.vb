@@ -321,8 +321,8 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                     If Not cell.HasOwnList Then Continue For
                     Dim dc = Col(cell.Column.Key)
                     If dc Is Nothing OrElse TypeOf Dgv.Rows(i).Cells(dc.Index) Is DataGridViewComboBoxCell Then Continue For
-                    Dgv.Rows(i).Cells(dc.Index) = New DataGridViewComboBoxCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
-                                                                                   .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
+                    Dgv.Rows(i).Cells(dc.Index) = New ListCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
+                                                                   .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
                 Next
             Next
         End Sub
@@ -454,8 +454,10 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             Dim c = ModelColumn(e.ColumnIndex)
             If c Is Nothing Then Return
             Dim r = Rows(e.RowIndex)
-            If Not TypeOf Dgv.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell AndAlso (c.EditorIfAny?.DataFilter IsNot Nothing OrElse c.EditorComponent IsNot Nothing) Then
-                e.Value = UltraGridCell.DisplayText(c, e.Value, Nothing) : e.FormattingApplied = True
+            ' a list cell shows the text of its value (Mono's combo cell does not look it up)
+            Dim items = If(TypeOf Dgv.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell, r.CellOf(c).ListItems, Nothing)
+            If items IsNot Nothing OrElse c.EditorIfAny?.DataFilter IsNot Nothing OrElse c.EditorComponent IsNot Nothing Then
+                e.Value = UltraGridCell.DisplayText(c, e.Value, items) : e.FormattingApplied = True
             End If
             c.CellAppearanceIfAny?.ApplyTo(e.CellStyle, Font)
             r.AppearanceIfAny?.ApplyTo(e.CellStyle, Font)
@@ -502,6 +504,34 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             MessageBox.Show(String.Format(r.GetString("DataErrorCellUpdateUnableToUpdateValue", "Unable to update the data value: {0}"), e.Exception?.Message),
                             r.GetString("DataErrorMessageTitle", "Data Error"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Sub
+    End Class
+
+    ''' <summary>A grid cell offering its own list of values: editing starts on the item of its value, and the text chosen
+    ''' is stored as that item's value (Mono's combo cell does neither).</summary>
+    Friend Class ListCell
+        Inherits DataGridViewComboBoxCell
+
+        Private ReadOnly Property Items As List(Of ValueListItem)
+            Get
+                Return DirectCast(DataSource, List(Of ValueListItem))
+            End Get
+        End Property
+
+        Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, style As DataGridViewCellStyle)
+            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, style)
+            DirectCast(DataGridView.EditingControl, ComboBox).SelectedIndex = Items.FindIndex(Function(x) x.DisplayText = CStr(initialFormattedValue))
+        End Sub
+
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, style As DataGridViewCellStyle, textConverter As TypeConverter, valueConverter As TypeConverter) As Object
+            Dim it = Items.Find(Function(x) x.DisplayText = CStr(formattedValue))
+            Return If(it Is Nothing, MyBase.ParseFormattedValue(formattedValue, style, textConverter, valueConverter), it.DataValue)
+        End Function
+
+        ''' <summary>The text has the cell's height beside the button: Mono measures it with the grid's font, and draws none
+        ''' when the cell's own font is taller.</summary>
+        Protected Overrides Function GetContentBounds(graphics As Graphics, cellStyle As DataGridViewCellStyle, rowIndex As Integer) As Rectangle
+            Return New Rectangle(1, 0, Math.Max(1, OwningColumn.Width - 20), OwningRow.Height)
+        End Function
     End Class
 
     ''' <summary>A control that offers the bound rows as a list of values (DisplayMember shown, ValueMember kept).</summary>

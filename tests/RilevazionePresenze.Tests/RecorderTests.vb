@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Windows.Forms
 Imports RilevazionePresenze
 Imports RilevazionePresenze.Presenze.Rilevazione
 
@@ -69,6 +70,26 @@ Public Class RecorderTests
             Assert.True(frmRilevatore.SalvaPresenza(6, 1))                 ' the lesson chosen
             Assert.Equal({"1/6"}, Rows("SELECT IDPersona, IDLezione FROM EdizionePresenze"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdmittedTypes_ShowTheirTexts_AndTheOneChosenIsKept()
+        Dim lez As New frmRilevatore.EdizLez With {.IDEdizione = 1, .IDLezione = 1, .TipoIngressoAmmesso = frmRilevatore.enTipoPartecipante.Partecipante_NON_Pagante}
+        Assert.True(lez.LoadDataFromDB())                                 ' a paid edition: four types
+        Dim lezioni = {lez}
+        Using d As New Dialogs, f As New frmModificaTipologiaIngresso(lezioni)
+            f.Show()
+            Dim grid = f.uGrid.Controls.OfType(Of DataGridView).Single(), cell = grid.Rows(0).Cells("TipoIngressoAmmesso")
+            Assert.Equal("Iscritti, anche SENZA conferma di pagamento)", cell.FormattedValue)
+            grid.CurrentCell = cell
+            grid.BeginEdit(True)
+            Dim list = DirectCast(grid.EditingControl, ComboBox)
+            Assert.Equal(cell.FormattedValue, list.Text)
+            list.SelectedIndex = 0                                        ' Iscritti CON conferma di pagamento
+            grid.EndEdit()
+            DirectCast(f.Controls.Find("btnConferma", True).Single(), Button).PerformClick()
+        End Using
+        Assert.Equal(frmRilevatore.enTipoPartecipante.Partecipante_Pagante, lezioni(0).TipoIngressoAmmesso)
     End Sub
 
     <Fact>
