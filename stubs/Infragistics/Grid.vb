@@ -204,6 +204,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         Public Property UseOsThemes As DefaultableBoolean
         Friend WithEvents Dgv As New DataGridView
         Private ReadOnly m_caption As New Label With {.Dock = DockStyle.Top, .Visible = False, .Height = 24, .TextAlign = ContentAlignment.MiddleLeft}
+        Private ReadOnly m_filterRow As New Panel With {.Dock = DockStyle.Top, .Visible = False}
         Private m_lastRow As Integer = -2
         Private m_building As Boolean
 
@@ -216,6 +217,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             Dgv.RowHeadersWidth = 24
             Dgv.AutoGenerateColumns = False
             Controls.Add(Dgv)
+            Controls.Add(m_filterRow)
             Controls.Add(m_caption)
         End Sub
 
@@ -295,6 +297,35 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                 dc.SortMode = If(sortable, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
                 dc.DefaultCellStyle.Format = If(c.Format, "")
                 dc.DefaultCellStyle.WrapMode = If(c.CellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
+            Next
+            ShowFilterRow()
+        End Sub
+
+        ''' <summary>With row filtering allowed, a row of boxes above the columns: the rows stay whose value in a column
+        ''' starts with the text typed in its box (a StartsWith condition of the band's ColumnFilters).</summary>
+        Private Sub ShowFilterRow() Handles Dgv.ColumnWidthChanged, Dgv.Scroll
+            Dim band = DisplayLayout.Bands(0)
+            m_filterRow.Visible = Data IsNot Nothing AndAlso band.Override.AllowRowFiltering = DefaultableBoolean.True
+            If Not m_filterRow.Visible Then Return
+            Dim x As Integer = (Dgv.Width - Dgv.ClientSize.Width) \ 2 + If(Dgv.RowHeadersVisible, Dgv.RowHeadersWidth, 0) - Dgv.HorizontalScrollingOffset
+            For Each dc As DataGridViewColumn In Dgv.Columns
+                Dim key = dc.Name, box = TryCast(m_filterRow.Controls(key), TextBox)
+                If box Is Nothing Then
+                    box = New TextBox With {.Name = key}
+                    AddHandler box.TextChanged, Sub()
+                                                    Dim f = band.ColumnFilters(key)
+                                                    f.FilterConditions.List.RemoveAll(Function(c) c.ComparisionOperator = FilterComparisionOperator.StartsWith)
+                                                    If box.Text = "" Then f.Changed() Else f.FilterConditions.Add(FilterComparisionOperator.StartsWith, box.Text)
+                                                End Sub
+                    m_filterRow.Controls.Add(box)
+                    m_filterRow.Height = box.Height
+                End If
+                Dim cf As ColumnFilter = Nothing, typed As String = ""
+                If band.ColumnFilters.Filters.TryGetValue(key, cf) Then typed = CStr(cf.FilterConditions.List.FirstOrDefault(Function(c) c.ComparisionOperator = FilterComparisionOperator.StartsWith)?.CompareValue)
+                If box.Text <> If(typed, "") Then box.Text = typed          ' a new binding clears the filters
+                box.SetBounds(x, 0, dc.Width, box.Height)
+                box.Visible = dc.Visible
+                If dc.Visible Then x += dc.Width
             Next
         End Sub
 

@@ -37,6 +37,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
     Public Enum FilterComparisionOperator
         GreaterThanOrEqualTo
         LessThanOrEqualTo
+        StartsWith
     End Enum
     Public Enum FilterLogicalOperator
         [And]
@@ -727,9 +728,10 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        ''' <summary>Whether a cell value meets the condition (an empty cell never does).</summary>
+        ''' <summary>Whether a cell value meets the condition (an empty cell never does); StartsWith compares the value's text.</summary>
         Friend Function Meets(value As Object) As Boolean
             If value Is Nothing OrElse IsDBNull(value) OrElse m_value Is Nothing OrElse IsDBNull(m_value) Then Return False
+            If m_op = FilterComparisionOperator.StartsWith Then Return value.ToString.StartsWith(m_value.ToString, StringComparison.CurrentCultureIgnoreCase)
             Dim cmp As Integer
             Try
                 cmp = Comparer.Default.Compare(value, System.Convert.ChangeType(m_value, value.GetType))

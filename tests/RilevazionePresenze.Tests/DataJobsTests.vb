@@ -232,6 +232,20 @@ Public Class DataJobsTests
     End Sub
 
     <Fact>
+    Public Sub MoveExtraSwipes_FilteredByName_CopiesOnlyThatPersonsSwipes()
+        Import(1)
+        Swipes("EdizionePresenzeExtra", {5, 0, 600}, {1, 0, 610}, {1, 0, 620})
+        Using f As New frmTrasferisciPresenzeExtra(Principale.PresenzeDbISIConn.getConnection)
+            f.Show()
+            Find(Of TextBox)(f.ugPres, "Cognome").Text = "ros"                 ' the filter box over the Cognome column
+            Assert.Equal(2, f.ugPres.Rows.VisibleRowCount)
+            f.cmbLezione.Value = 2
+            f.ConfermaLezione.PerformClick()
+        End Using
+        Assert.Equal({"1|610", "1|620"}, Rows("PresenzeDb", "SELECT IDPersona, Ora FROM EdizionePresenze WHERE IDLezione = 2 ORDER BY 2"))
+    End Sub
+
+    <Fact>
     Public Sub HideLesson_MarksItExported_AndTheEditionLeavesTheListsOnceAllItsLessonsAreHidden()
         Import(2)
         Using f As New frmNascondiLezione(Principale.PresenzeDbISIConn.getConnection)
