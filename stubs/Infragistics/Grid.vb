@@ -204,6 +204,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
         Public Property UseOsThemes As DefaultableBoolean
         Friend WithEvents Dgv As New DataGridView
         Private ReadOnly m_caption As New Label With {.Dock = DockStyle.Top, .Visible = False, .Height = 24, .TextAlign = ContentAlignment.MiddleLeft}
+        Private ReadOnly m_filterRow As New Panel With {.Dock = DockStyle.Top, .Visible = False}
         Private m_lastRow As Integer = -2
         Private m_building As Boolean
 
@@ -216,6 +217,7 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             Dgv.RowHeadersWidth = 24
             Dgv.AutoGenerateColumns = False
             Controls.Add(Dgv)
+            Controls.Add(m_filterRow)
             Controls.Add(m_caption)
         End Sub
 
@@ -296,6 +298,35 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                 dc.DefaultCellStyle.Format = If(c.Format, "")
                 dc.DefaultCellStyle.WrapMode = If(c.CellMultiLine = DefaultableBoolean.True, DataGridViewTriState.True, DataGridViewTriState.NotSet)
             Next
+            ShowFilterRow()
+        End Sub
+
+        ''' <summary>With row filtering allowed, a row of boxes above the columns: the rows stay whose value in a column
+        ''' starts with the text typed in its box (a StartsWith condition of the band's ColumnFilters).</summary>
+        Private Sub ShowFilterRow() Handles Dgv.ColumnWidthChanged, Dgv.Scroll
+            Dim band = DisplayLayout.Bands(0)
+            m_filterRow.Visible = Data IsNot Nothing AndAlso band.Override.AllowRowFiltering = DefaultableBoolean.True
+            If Not m_filterRow.Visible Then Return
+            Dim x As Integer = (Dgv.Width - Dgv.ClientSize.Width) \ 2 + If(Dgv.RowHeadersVisible, Dgv.RowHeadersWidth, 0) - Dgv.HorizontalScrollingOffset
+            For Each dc As DataGridViewColumn In Dgv.Columns
+                Dim key = dc.Name, box = TryCast(m_filterRow.Controls(key), TextBox)
+                If box Is Nothing Then
+                    box = New TextBox With {.Name = key}
+                    AddHandler box.TextChanged, Sub()
+                                                    Dim f = band.ColumnFilters(key)
+                                                    f.FilterConditions.List.RemoveAll(Function(c) c.ComparisionOperator = FilterComparisionOperator.StartsWith)
+                                                    If box.Text = "" Then f.Changed() Else f.FilterConditions.Add(FilterComparisionOperator.StartsWith, box.Text)
+                                                End Sub
+                    m_filterRow.Controls.Add(box)
+                    m_filterRow.Height = box.Height
+                End If
+                Dim cf As ColumnFilter = Nothing, typed As String = ""
+                If band.ColumnFilters.Filters.TryGetValue(key, cf) Then typed = CStr(cf.FilterConditions.List.FirstOrDefault(Function(c) c.ComparisionOperator = FilterComparisionOperator.StartsWith)?.CompareValue)
+                If box.Text <> If(typed, "") Then box.Text = typed          ' a new binding clears the filters
+                box.SetBounds(x, 0, dc.Width, box.Height)
+                box.Visible = dc.Visible
+                If dc.Visible Then x += dc.Width
+            Next
         End Sub
 
         ''' <summary>Hides the rows that are hidden or filtered out; gives cells with their own list a drop-down.</summary>
@@ -321,8 +352,8 @@ Namespace Global.Infragistics.Win.UltraWinGrid
                     If Not cell.HasOwnList Then Continue For
                     Dim dc = Col(cell.Column.Key)
                     If dc Is Nothing OrElse TypeOf Dgv.Rows(i).Cells(dc.Index) Is DataGridViewComboBoxCell Then Continue For
-                    Dgv.Rows(i).Cells(dc.Index) = New DataGridViewComboBoxCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
-                                                                                   .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
+                    Dgv.Rows(i).Cells(dc.Index) = New ListCell With {.DataSource = cell.ListItems.ToList(), .DisplayMember = "DisplayText",
+                                                                   .ValueMember = "DataValue", .FlatStyle = FlatStyle.Flat}
                 Next
             Next
         End Sub
@@ -454,8 +485,10 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             Dim c = ModelColumn(e.ColumnIndex)
             If c Is Nothing Then Return
             Dim r = Rows(e.RowIndex)
-            If Not TypeOf Dgv.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell AndAlso (c.EditorIfAny?.DataFilter IsNot Nothing OrElse c.EditorComponent IsNot Nothing) Then
-                e.Value = UltraGridCell.DisplayText(c, e.Value, Nothing) : e.FormattingApplied = True
+            ' a list cell shows the text of its value (Mono's combo cell does not look it up)
+            Dim items = If(TypeOf Dgv.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell, r.CellOf(c).ListItems, Nothing)
+            If items IsNot Nothing OrElse c.EditorIfAny?.DataFilter IsNot Nothing OrElse c.EditorComponent IsNot Nothing Then
+                e.Value = UltraGridCell.DisplayText(c, e.Value, items) : e.FormattingApplied = True
             End If
             c.CellAppearanceIfAny?.ApplyTo(e.CellStyle, Font)
             r.AppearanceIfAny?.ApplyTo(e.CellStyle, Font)
@@ -502,6 +535,34 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             MessageBox.Show(String.Format(r.GetString("DataErrorCellUpdateUnableToUpdateValue", "Unable to update the data value: {0}"), e.Exception?.Message),
                             r.GetString("DataErrorMessageTitle", "Data Error"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Sub
+    End Class
+
+    ''' <summary>A grid cell offering its own list of values: editing starts on the item of its value, and the text chosen
+    ''' is stored as that item's value (Mono's combo cell does neither).</summary>
+    Friend Class ListCell
+        Inherits DataGridViewComboBoxCell
+
+        Private ReadOnly Property Items As List(Of ValueListItem)
+            Get
+                Return DirectCast(DataSource, List(Of ValueListItem))
+            End Get
+        End Property
+
+        Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, style As DataGridViewCellStyle)
+            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, style)
+            DirectCast(DataGridView.EditingControl, ComboBox).SelectedIndex = Items.FindIndex(Function(x) x.DisplayText = CStr(initialFormattedValue))
+        End Sub
+
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, style As DataGridViewCellStyle, textConverter As TypeConverter, valueConverter As TypeConverter) As Object
+            Dim it = Items.Find(Function(x) x.DisplayText = CStr(formattedValue))
+            Return If(it Is Nothing, MyBase.ParseFormattedValue(formattedValue, style, textConverter, valueConverter), it.DataValue)
+        End Function
+
+        ''' <summary>The text has the cell's height beside the button: Mono measures it with the grid's font, and draws none
+        ''' when the cell's own font is taller.</summary>
+        Protected Overrides Function GetContentBounds(graphics As Graphics, cellStyle As DataGridViewCellStyle, rowIndex As Integer) As Rectangle
+            Return New Rectangle(1, 0, Math.Max(1, OwningColumn.Width - 20), OwningRow.Height)
+        End Function
     End Class
 
     ''' <summary>A control that offers the bound rows as a list of values (DisplayMember shown, ValueMember kept).</summary>

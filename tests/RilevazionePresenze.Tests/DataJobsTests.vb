@@ -65,10 +65,20 @@ Public Class DataJobsTests
                          End Function
         Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
             f.Show()
-            f.uosFiltro.CheckedIndex = 5                                          ' Tutti: also the editions already started
+            f.uosFiltro.Controls.OfType(Of RadioButton).Single(Function(r) r.Text = "Tutti").PerformClick()   ' also the editions already started
             Activate(f.uGrid, "IDEdizione", idEdizione)
             f.Importa.PerformClick()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Import_EveryPeriodLiesInsideItsSet_AndTuttiImportsTheEditionAlreadyStarted()
+        Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+            f.Show()
+            Assert.All(f.uosFiltro.Controls.OfType(Of RadioButton), Sub(r) Assert.True(f.uosFiltro.ClientRectangle.Contains(r.Bounds), r.Text))
+        End Using
+        Import(2)                                                           ' sample edition 2 started 3 days ago
+        Assert.Equal({"2"}, Rows("PresenzeDb", "SELECT IDEdizione FROM Z_EdizioniImportate"))
     End Sub
 
     ''' <summary>Exports a lesson through frmEsportazione as its Esporta button does.</summary>
@@ -220,6 +230,20 @@ Public Class DataJobsTests
             Dim sheet = NPOI.SS.UserModel.WorkbookFactory.Create(stream).GetSheet("Dati Esportati")
             Assert.Equal({"Esposito", "Rossi"}, Enumerable.Range(1, sheet.LastRowNum).Select(Function(r) sheet.GetRow(r).GetCell(1).ToString()))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub MoveExtraSwipes_FilteredByName_CopiesOnlyThatPersonsSwipes()
+        Import(1)
+        Swipes("EdizionePresenzeExtra", {5, 0, 600}, {1, 0, 610}, {1, 0, 620})
+        Using f As New frmTrasferisciPresenzeExtra(Principale.PresenzeDbISIConn.getConnection)
+            f.Show()
+            Find(Of TextBox)(f.ugPres, "Cognome").Text = "ros"                 ' the filter box over the Cognome column
+            Assert.Equal(2, f.ugPres.Rows.VisibleRowCount)
+            f.cmbLezione.Value = 2
+            f.ConfermaLezione.PerformClick()
+        End Using
+        Assert.Equal({"1|610", "1|620"}, Rows("PresenzeDb", "SELECT IDPersona, Ora FROM EdizionePresenze WHERE IDLezione = 2 ORDER BY 2"))
     End Sub
 
     <Fact>
