@@ -25,7 +25,9 @@ fi
 
 # Mono keeps the registry as files; HKLM\SOFTWARE\VELVOVO Sviluppo Informatico\RilevazionePresenze holds the paths.
 key="${MONO_REGISTRY_PATH:-/etc/mono/registry}/LocalMachine/software/velvovo sviluppo informatico/rilevazionepresenze"
-if ! grep -q 'name="PresenzeDbPath"[^>]*>[^<]' "$key/values.xml" 2>/dev/null; then
+# true when the key's values.xml holds a PresenzeDbPath; Mono writes an entry over two lines (name, then type and value)
+path_set() { tr -d '\n' 2>/dev/null < "$1/values.xml" | grep -q 'name="PresenzeDbPath"[^>]*>[^<]'; }
+if ! path_set "$key"; then
   mkdir -p "$key"
   cat > "$key/values.xml" <<XML
 <values>

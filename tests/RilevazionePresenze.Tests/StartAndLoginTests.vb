@@ -38,6 +38,34 @@ Public Class StartAndLoginTests
         Assert.True(CheckLogin("admin", "admin"))
     End Sub
 
+    ''' <summary>Runs start.sh's check on a registry key's folder: true when it keeps the database path.</summary>
+    Private Shared Function StartScriptSeesThePath(ByVal keyFolder As String) As Boolean
+        Using bash = Process.Start(New ProcessStartInfo("bash") With {.RedirectStandardInput = True, .UseShellExecute = False, .WorkingDirectory = TestDatabases.Root})
+            bash.StandardInput.WriteLine("eval ""$(grep '^path_set()' start.sh)""; path_set '" & keyFolder & "'")
+            bash.StandardInput.Close()
+            bash.WaitForExit()
+            Return bash.ExitCode = 0
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub StartScript_KeepsTheDatabasePathAsMonoWritesIt()
+        Dim name As String = "rp-" & Guid.NewGuid.ToString("N")                 ' a key of its own, in the store start.sh reads
+        Dim folder As String = If(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "/etc/mono/registry") & "/LocalMachine/software/" & name
+        Try
+            Using key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\" & name)
+                key.SetValue("PresenzeDbPath", "")
+                key.Flush()
+                Assert.False(StartScriptSeesThePath(folder))
+                key.SetValue("PresenzeDbPath", "/dati/")
+                key.Flush()
+                Assert.True(StartScriptSeesThePath(folder))
+            End Using
+        Finally
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\" & name, False)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Options_DefaultThenStoredValue_AndTheAutoLockFloor()
         Assert.Equal("none", ISIADOLibs.ISIOpzioni.GetValoreOpzioni(Principale.PresenzeDbISIConn, "RilevazionePresenze", "PresenzePassword", "none"))

@@ -9,13 +9,14 @@ Public Class TestDatabases
     Implements IDisposable
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "rp-" & Guid.NewGuid.ToString("N")) & "/"
+    ''' <summary>The checkout's root folder.</summary>
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TestDatabases).Assembly.Location), "../../../../.."))
 
     Public Sub New()
         IXVEBEX.ErrorLog.ShowDialogs = False
         Directory.CreateDirectory(Folder & "FotoProfessionisti")
-        Dim root As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TestDatabases).Assembly.Location), "../../../../.."))
-        RunScript(Folder & "AlboDb.mdb", File.ReadAllText(Path.Combine(root, "stubs/AlboDb/AlboDb.sql")))
-        RunScript(Folder & "PresenzeDb.mdb", File.ReadAllText(Path.Combine(root, "002_RilevazionePresenze/src/Database/PresenzeDb.sql")) &
+        RunScript(Folder & "AlboDb.mdb", File.ReadAllText(Path.Combine(Root, "stubs/AlboDb/AlboDb.sql")))
+        RunScript(Folder & "PresenzeDb.mdb", File.ReadAllText(Path.Combine(Root, "002_RilevazionePresenze/src/Database/PresenzeDb.sql")) &
                   "; ATTACH '" & Folder & "AlboDb.mdb' AS albo; INSERT INTO Z_Ordini SELECT * FROM albo.Z_Ordini;")
         g.AlboDbPath = Folder : g.AlboDbFileTitle = "AlboDb.mdb" : g.AlboDbFileName = Folder & "AlboDb.mdb"
         g.PresenzeDbPath = Folder : g.PresenzeDbFileTitle = "PresenzeDb.mdb" : g.PresenzeDbFileName = Folder & "PresenzeDb.mdb"
