@@ -21,7 +21,6 @@ Public Class frmOpenDbPathTest
             ' True.
             If TryOpenDb() Then
                 AccessoDbRiuscito = True
-                Me.Close()
             Else
                 ' After this, there are up to two login-and-wait rounds of about 250 s each.
                 Application.DoEvents()
@@ -31,12 +30,13 @@ Public Class frmOpenDbPathTest
                 ' terzo tentativo
                 TryLoginWithWait()
                 AccessoDbRiuscito = False
-                Me.Close()
             End If
         Catch ex As Exception
             Call IXVEBEX.ReallyCommonCommand.Log(ex, False, "", True, True)
-            Me.Close()
         End Try
+        ' Mono raises Shown before the dialog's own loop runs, and ignores a Close while another modal form (the main
+        ' window) is the active one: the dialog ends from its loop, through its DialogResult.
+        Me.BeginInvoke(New MethodInvoker(Sub() Me.DialogResult = DialogResult.Cancel))
     End Sub
 
     Private Sub TryLoginWithWait()
