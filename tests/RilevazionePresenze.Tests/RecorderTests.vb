@@ -99,4 +99,17 @@ Public Class RecorderTests
             Assert.True(f.cbIgnoraDataLezione.Checked)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Start_ClosesThePreparationAndShowsTheRecorder()
+        Using dialogs As New Dialogs(), f As New frmPreparaRilevazioneSemplice   ' dialogs: the notice of no readers
+            f.Show()
+            f.cmbLezione.Value = 1                                              ' today's lesson
+            f.btnAvviaRilevazioneSemplificata.PerformClick()
+            Assert.True(f.IsDisposed)
+            Assert.Equal(frmPreparaRilevazioneBis.actionType.ClosedForInitRilevazione, f.action)
+            Assert.True(f.frmRilev.Visible)
+            f.frmRilev.Dispose()
+        End Using
+    End Sub
 End Class

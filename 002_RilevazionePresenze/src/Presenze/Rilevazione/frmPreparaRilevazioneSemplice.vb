@@ -308,6 +308,7 @@ Public Class frmPreparaRilevazioneSemplice
             Me.action = frmPreparaRilevazioneBis.actionType.ClosedForInitRilevazione
 
             Me.frmRilev = pannello
+            Me.Enabled = True                           ' Mono ignores the close of a disabled form
             Me.Close()
 
             ' In debug builds the reader always opens windowed and not topmost, whatever the
