@@ -45,4 +45,6 @@ gcc -shared -fPIC -o stubs/PtyModem/ptymodem.so stubs/PtyModem/ptymodem.c -ldl
 export LD_PRELOAD="$root/stubs/PtyModem/ptymodem.so"
 export MONO_IOMAP=all
 cd 002_RilevazionePresenze/src/bin/Release/net48
-if [ -n "${DISPLAY:-}" ]; then exec mono RilevazionePresenze.exe; else exec xvfb-run -a mono RilevazionePresenze.exe; fi
+# the program reads and writes dates the Italian way, as its users run it: Mono takes the culture from LC_ALL or LANG
+it="env LC_ALL=it_IT.UTF-8 LANG=it_IT.UTF-8"
+if [ -n "${DISPLAY:-}" ]; then exec $it mono RilevazionePresenze.exe; else exec xvfb-run -a $it mono RilevazionePresenze.exe; fi
