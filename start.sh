@@ -25,7 +25,9 @@ fi
 
 # Mono keeps the registry as files; HKLM\SOFTWARE\VELVOVO Sviluppo Informatico\RilevazionePresenze holds the paths.
 key="${MONO_REGISTRY_PATH:-/etc/mono/registry}/LocalMachine/software/velvovo sviluppo informatico/rilevazionepresenze"
-if ! grep -q 'name="PresenzeDbPath"[^>]*>[^<]' "$key/values.xml" 2>/dev/null; then
+# true when the key's values.xml holds a PresenzeDbPath; Mono writes an entry over two lines (name, then type and value)
+path_set() { tr -d '\n' 2>/dev/null < "$1/values.xml" | grep -q 'name="PresenzeDbPath"[^>]*>[^<]'; }
+if ! path_set "$key"; then
   mkdir -p "$key"
   cat > "$key/values.xml" <<XML
 <values>
@@ -45,4 +47,6 @@ export MONO_IOMAP=all
 # Windows' task scheduler, which the library starts as C:\Windows\System32\schtasks.exe: its stand-in's folder (see README)
 export PATH="$root/stubs/SchTasks/bin/Release/net48:$PATH"
 cd 002_RilevazionePresenze/src/bin/Release/net48
-if [ -n "${DISPLAY:-}" ]; then exec mono RilevazionePresenze.exe; else exec xvfb-run -a mono RilevazionePresenze.exe; fi
+# the program reads and writes dates the Italian way, as its users run it: Mono takes the culture from LC_ALL or LANG
+it="env LC_ALL=it_IT.UTF-8 LANG=it_IT.UTF-8"
+if [ -n "${DISPLAY:-}" ]; then exec $it mono RilevazionePresenze.exe; else exec xvfb-run -a $it mono RilevazionePresenze.exe; fi
