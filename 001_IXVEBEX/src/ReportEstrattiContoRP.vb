@@ -1,0 +1,21 @@
+''' <summary>
+''' Typed wrapper over the statement layout of every order whose code does not start with COM-MI. ReportEstrattiContoPrint
+''' and ReportEstrattiContoPdfExport create it, and the COM-MI layouts that derive from it, by class name; each names its
+''' .rpt after its class.
+''' </summary>
+Public Class ReportEstrattiContoRP
+    Inherits CrystalDecisions.CrystalReports.Engine.ReportClass
+
+    Public Sub New()
+        MyBase.New
+    End Sub
+
+    Public Overrides Property ResourceName() As String
+        Get
+            Return Me.GetType.Name & ".rpt"
+        End Get
+        Set
+            'Do nothing
+        End Set
+    End Property
+End Class
