@@ -88,7 +88,7 @@ Public Class ReportTests
         End Using
     End Sub
 
-    Private Shared Function FirstGrid(viewer As frmStampeViewer) As DataGridView
+    Friend Shared Function FirstGrid(viewer As frmStampeViewer) As DataGridView
         Dim tabs As TabControl = CType(viewer.crv.Controls(0), TabControl)
         Return CType(tabs.TabPages(0).Controls(0), DataGridView)
     End Function
