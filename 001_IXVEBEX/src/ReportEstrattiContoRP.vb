@@ -1,7 +1,6 @@
 ''' <summary>
 ''' Typed wrapper over the statement layout of every order whose code does not start with COM-MI. ReportEstrattiContoPrint
-''' and ReportEstrattiContoPdfExport create it, and the COM-MI layouts that derive from it, by class name; each names its
-''' .rpt after its class.
+''' and ReportEstrattiContoPdfExport create it by class name.
 ''' </summary>
 Public Class ReportEstrattiContoRP
     Inherits CrystalDecisions.CrystalReports.Engine.ReportClass
@@ -12,7 +11,7 @@ Public Class ReportEstrattiContoRP
 
     Public Overrides Property ResourceName() As String
         Get
-            Return Me.GetType.Name & ".rpt"
+            Return "ReportEstrattiContoRP.rpt"
         End Get
         Set
             'Do nothing
