@@ -12,6 +12,7 @@ command -v sqlite3 >/dev/null 2>&1 || need="$need sqlite3"
 command -v xvfb-run >/dev/null 2>&1 || need="$need xvfb xauth"
 command -v gcc >/dev/null 2>&1 || need="$need gcc libc6-dev"
 command -v socat >/dev/null 2>&1 || need="$need socat"
+[ -d /usr/share/fonts/truetype/liberation ] || need="$need fonts-liberation"   # Arial's metrics, which the forms are drawn for
 if [ -n "$need" ]; then apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need; fi
 
 data="${RP_DATA:-$HOME/RilevazionePresenze}"
