@@ -298,7 +298,8 @@ Public Class DataJobsTests
         Dim queue As New Queue(Of String)(entries)
         dialogs.Handle = Function(d)
                              Dim p = TryCast(d, Presenze.Rilevazione.frmRichiestaPassword)
-                             If p Is Nothing OrElse queue.Count = 0 Then Return p IsNot Nothing
+                             ' a dialog already answered may still show while it closes (AutoCloseFormTimer's DoEvents)
+                             If p Is Nothing OrElse queue.Count = 0 OrElse p.ButtonClicked <> DialogResult.None Then Return p IsNot Nothing
                              Dim entry = queue.Dequeue()
                              If entry IsNot Nothing Then p.Tastiera.TestoDigitato = entry
                              Find(Of Button)(p, If(entry Is Nothing, "cmdAnnulla", "cmdOk")).PerformClick()
