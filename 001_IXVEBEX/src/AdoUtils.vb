@@ -43,8 +43,8 @@ Public Class AdoUtils
     ''' <remarks></remarks>
     <CLSCompliant(False)> _
     Public Shared Function ExecSqlScalar(ByVal Sql As String, ByVal pConn As Connection, Optional ByVal ReturnedValueIfNull As Object = "") As Object
+        Dim rs As Recordset = Nothing
         Try
-            Dim rs As Recordset
             Dim ret As Object
 
             rs = pConn.Execute(Sql)
@@ -63,6 +63,7 @@ Public Class AdoUtils
             ErrorLog.Log(ex, False, "SQL=" & Sql, True, True)
             Throw
         Finally
+            AdoUtils.CloseAndDisposeAdoRecordset(rs)
         End Try
     End Function
 
@@ -101,8 +102,8 @@ Public Class AdoUtils
     ''' <remarks></remarks>
     <CLSCompliant(False)> _
     Public Shared Function LoadDataTable(ByVal pAdoDbConn As Connection, ByVal Sql As String) As DataTable
+        Dim rs As Recordset = Nothing
         Try
-            Dim rs As Recordset
             Dim dt As DataTable
 
             rs = pAdoDbConn.Execute(Sql)
@@ -116,6 +117,7 @@ Public Class AdoUtils
             ErrorLog.Log("Errore LoadDataTable", ex, False, "Sql='" & Sql & "'", True, True, False)
             Throw
         Finally
+            AdoUtils.CloseAndDisposeAdoRecordset(rs)
         End Try
     End Function
 
