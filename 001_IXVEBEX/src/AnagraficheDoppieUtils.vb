@@ -24,8 +24,8 @@ Public Class AnagraficheDoppieUtils
     End Sub
 
     ''' <summary>
-    ''' Each query builds an IDPersona-to-row-count table. A failing query is logged and stops
-    ''' loading, so every table after it stays Nothing and IsOrphanRecord then fails. The queries
+    ''' Each query builds an IDPersona-to-row-count table. A failing query is logged and the
+    ''' error is passed on to the caller. The queries
     ''' use Access SQL syntax.
     ''' </summary>
     Public Sub Init()
@@ -87,6 +87,7 @@ Public Class AnagraficheDoppieUtils
 
         Catch ex As Exception
             ReallyCommonCommand.Log(ex, False, "", True, True)
+            Throw
         End Try
     End Sub
 
