@@ -30,6 +30,9 @@ Public Class AutoCloseFormTimer
         End Get
         Set(ByVal Value As Form)
             Try
+                If Not IsNothing(m_ParentForm) Then
+                    RemoveHandler m_ParentForm.Closing, AddressOf FormClosingHandler
+                End If
                 m_ParentForm = Value
                 If Not IsNothing(m_ParentForm) Then
                     ' Any close of the form, automatic or not, runs FormClosingHandler and stops
