@@ -109,7 +109,7 @@ Public Class Crypto
         Dim stream As New System.IO.MemoryStream
 
         'The algorithm we will use
-        Dim m As Rijndael = Rijndael.Create()
+        Using m As Rijndael = Rijndael.Create()
 
         'Set the padding because we do not want the default padding otherwise we have to always pass in the same length data to decrypt
         m.Padding = PaddingMode.ISO10126
@@ -119,11 +119,15 @@ Public Class Crypto
         m.IV = pIV
 
         'The stream to read the decrypted bytes - decrypt during the write stage
-        Dim cs As New CryptoStream(stream, m.CreateDecryptor(), CryptoStreamMode.Write)
+        Using decryptor As ICryptoTransform = m.CreateDecryptor()
+        Using cs As New CryptoStream(stream, decryptor, CryptoStreamMode.Write)
 
         'Write the bytes to be decrypted to the CryptoStream
         cs.Write(pEncryptedData, 0, pEncryptedData.Length)
         cs.Close()
+        End Using
+        End Using
+        End Using
 
         Return (stream.ToArray())
     End Function
