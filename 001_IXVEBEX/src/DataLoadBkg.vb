@@ -69,6 +69,15 @@ Public Class DataLoadBkg
 
         End Function
 
+        ' The loaded flags are left out, so a table already loaded still matches when it is added
+        ' again.
+        Public Overrides Function Equals(obj As Object) As Boolean
+            If Not TypeOf obj Is MultiDataConfig Then Return False
+            Dim other As MultiDataConfig = CType(obj, MultiDataConfig)
+            Return DestDataset Is other.DestDataset AndAlso String.Equals(DestTableName, other.DestTableName) AndAlso UsedDataAdapter Is other.UsedDataAdapter AndAlso
+                String.Equals(SqlCommandText, other.SqlCommandText) AndAlso SqlCommandType = other.SqlCommandType AndAlso String.Equals(DefaultSortingFields, other.DefaultSortingFields)
+        End Function
+
     End Structure
 
     Private p_DbConnection As OleDbConnection
@@ -208,9 +217,8 @@ Public Class DataLoadBkg
             df.flgDataLoaded = False
             df.flgSchemaLoaded = False
 
-            ' Structures compare field by field, with references compared by instance, so an entry
-            ' counts as a duplicate only when it names the same dataset, table name, adapter
-            ' object, command and sorting fields.
+            ' Equals compares references by instance, so an entry counts as a duplicate only when
+            ' it names the same dataset, table name, adapter object, command and sorting fields.
             If Not MultiDataConfig_List.Contains(df) Then
                 MultiDataConfig_List.Add(df)
                 ' Any new table invalidates both global flags, so LoadAllSchema must run again
@@ -286,6 +294,7 @@ Public Class DataLoadBkg
                 End If
 
                 df.flgSchemaLoaded = True
+                MultiDataConfig_List(i) = df
 
             Next i
             ' Set only after every table succeeded; a failure part-way leaves it False and
@@ -385,6 +394,7 @@ Public Class DataLoadBkg
                 df = CType(MultiDataConfig_List(i), MultiDataConfig)
                 DataUtils.LoadData(df.DestDataset, df.DestTableName, df.UsedDataAdapter, df.DefaultSortingFields, p_ClearTableRowsBeforeFill)
                 df.flgDataLoaded = True
+                MultiDataConfig_List(i) = df
 
             Next i
             p_flgGlobalDataLoaded = True
@@ -434,6 +444,7 @@ Public Class DataLoadBkg
                 df = CType(MultiDataConfig_List(i), MultiDataConfig)
                 DataUtils.LoadData(df.DestDataset, df.DestTableName, df.UsedDataAdapter, df.DefaultSortingFields, p_ClearTableRowsBeforeFill)
                 df.flgDataLoaded = True
+                MultiDataConfig_List(i) = df
 
             Next i
             p_flgGlobalDataLoaded = True

@@ -268,4 +268,20 @@ Public Class JetOnSqliteTests
         Assert.Equal(4, dt.Rows.Count)
         Assert.True(IsDBNull(dt.Rows(3)("flgIn")))
     End Sub
+
+    <Fact>
+    Public Sub DataLoadBkg_MarksEachTableLoaded_AndTakesTheSameTableOnce()
+        Insert(10, 540, New Date(2026, 3, 5), True)
+        Dim ds As DataSet = Nothing
+        Dim da As OleDbDataAdapter = Nothing
+        Using loader As New DataLoadBkg(conn, True, True, False)
+            For i As Integer = 1 To 2
+                loader.AddTableToLoad(ds, "Extra", da, "SELECT * FROM EdizionePresenzeExtra")
+                loader.LoadAllSchemaAndDataTables()
+            Next
+            Assert.Equal(1, loader.TableDefNumber)
+            Assert.True(loader.GetTableDef(0).flgDataLoaded)
+            Assert.Equal(1, ds.Tables("Extra").Rows.Count)
+        End Using
+    End Sub
 End Class
