@@ -1091,12 +1091,13 @@ Public Class DataUtils
         ' arguments.
         Dim MyTmpDT As DataTable
         Dim MyTmpDA As OleDbDataAdapter
+        Dim OutStreamWriter As StreamWriter = Nothing
 
 
         Try
             ' True appends to an existing file instead of overwriting it, so running this twice
             ' leaves both sets of commands in the file.
-            Dim OutStreamWriter As StreamWriter = New StreamWriter(OutputFileName, True)
+            OutStreamWriter = New StreamWriter(OutputFileName, True)
 
             ' An empty insert or delete select falls back to the update select. Each select may
             ' list a different set of columns, and each generated command follows its own select.
@@ -1156,6 +1157,7 @@ Public Class DataUtils
             OutStreamWriter.Close()
         Catch ex As Exception
             ErrorLog.Log("Errore GenerateVbCodeForOleDbCommandsFromSelect", ex)
+            If Not IsNothing(OutStreamWriter) Then OutStreamWriter.Close()
 
             Throw
         End Try
@@ -1197,9 +1199,9 @@ Public Class DataUtils
             LoadSchema(DbConn, MyTmpDT, MyTmpDA, SelectSQL4Update, True)
             Dim MyOleDbCmdBuilder4UpdateInsDel As OleDbCommandBuilder = SetUpStandardCommandBuilder(MyTmpDA, True)
 
-            ' The command object itself now serves DestDataAdapter; the temporary builder and
-            ' adapter that produced it are disposed just below.
-            DestDataAdapter.UpdateCommand = MyTmpDA.UpdateCommand
+            ' A copy of the command now serves DestDataAdapter; the temporary builder and
+            ' adapter that produced the original are disposed just below.
+            DestDataAdapter.UpdateCommand = MyTmpDA.UpdateCommand.Clone()
 
             MyOleDbCmdBuilder4UpdateInsDel.Dispose()
             MyTmpDA.Dispose()
@@ -1212,7 +1214,7 @@ Public Class DataUtils
             LoadSchema(DbConn, MyTmpDT, MyTmpDA, SelectSQL4Insert, True)
             Dim MyOleDbCmdBuilder4InsInsDel As OleDbCommandBuilder = SetUpStandardCommandBuilder(MyTmpDA, True)
 
-            DestDataAdapter.InsertCommand = MyTmpDA.InsertCommand
+            DestDataAdapter.InsertCommand = MyTmpDA.InsertCommand.Clone()
 
             MyOleDbCmdBuilder4InsInsDel.Dispose()
             MyTmpDA.Dispose()
@@ -1225,7 +1227,7 @@ Public Class DataUtils
             LoadSchema(DbConn, MyTmpDT, MyTmpDA, SelectSQL4Delete, True)
             Dim MyOleDbCmdBuilder4DelInsDel As OleDbCommandBuilder = SetUpStandardCommandBuilder(MyTmpDA, True)
 
-            DestDataAdapter.DeleteCommand = MyTmpDA.DeleteCommand
+            DestDataAdapter.DeleteCommand = MyTmpDA.DeleteCommand.Clone()
 
             MyOleDbCmdBuilder4DelInsDel.Dispose()
             MyTmpDA.Dispose()
@@ -2188,9 +2190,9 @@ Public Class DataUtils
                     ' Single quotes inside text keys are doubled, so L'Aquila becomes 'L''Aquila'.
                     PartialRetValue += " ( " & SchemaTable.PrimaryKey(i).ColumnName & " = '" & row(SchemaTable.PrimaryKey(i).ColumnName).ToString().Replace("'", "''") & "' )  AND  "
                 ElseIf SchemaTable.PrimaryKey(i).DataType Is GetType(DateTime) Then
-                    ' Dates go between # signs using the value's ToString(), so their format
-                    ' follows the current culture.
-                    PartialRetValue += " ( " & SchemaTable.PrimaryKey(i).ColumnName & " = #" & row(SchemaTable.PrimaryKey(i).ColumnName).ToString() & "# )  AND  "
+                    ' Dates go between # signs in the invariant month-first format the filter
+                    ' parser expects.
+                    PartialRetValue += " ( " & SchemaTable.PrimaryKey(i).ColumnName & " = #" & CType(row(SchemaTable.PrimaryKey(i).ColumnName), DateTime).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# )  AND  "
                 Else
                     PartialRetValue += " ( " & SchemaTable.PrimaryKey(i).ColumnName & " = " & row(SchemaTable.PrimaryKey(i).ColumnName).ToString() & " )  AND  "
                 End If
@@ -2710,7 +2712,7 @@ Public Class DataUtils
             If (Not GloRet) Then
 
                 ' This call tries clsPeople again before querying PersonaAlbi.
-                dtPrimaIscr = GetDataPrimaIscrizioneProfessionista(IDPersona, conn, dataPrimaIscr)
+                dtPrimaIscr = GetDataPrimaIscrizioneProfessionista(IDPersona, conn, dataPrimaIscr, pTrans)
                 If (IsNothing(dtPrimaIscr)) Then
                     Return (-1)
                 Else
@@ -2758,7 +2760,7 @@ Public Class DataUtils
             End If
 
             If (Not GloRet) Then
-                dtPrimaIscr = GetDataPrimaIscrizionePraticante(IDPersona, conn, dataPrimaIscr)
+                dtPrimaIscr = GetDataPrimaIscrizionePraticante(IDPersona, conn, dataPrimaIscr, pTrans)
                 If (IsNothing(dtPrimaIscr)) Then
                     Return (-1)
                 Else
@@ -3238,7 +3240,7 @@ Public Class DataUtils
                     GloRet = False
                     Provider = "Microsoft.ACE.OLEDB.12.0"
                     Version = "Excel 8.0"
-                    CurrentSQLDBConnection.ConnectionString = "Provider=" & Provider & ";Data Source=" & pXlsFile & ";Extended Properties=" + Chr(34) & Version & ";HDR=YES" & IMEX & Chr(34)
+                    CurrentSQLDBConnection.ConnectionString = "Provider=" & Provider & ";Data Source=" & pXlsFile & ";Extended Properties=" + Chr(34) & Version & ";HDR=YES" & IMEX & Chr(34) & If(ConnectionStringExtraParameters = "", "", ";" & ConnectionStringExtraParameters)
 
                     Try
                         CurrentSQLDBConnection.Open()
@@ -3250,7 +3252,7 @@ Public Class DataUtils
                         GloRet = False
                         Provider = "Microsoft.ACE.OLEDB.16.0"
                         Version = "Excel 8.0"
-                        CurrentSQLDBConnection.ConnectionString = "Provider=" & Provider & ";Data Source=" & pXlsFile & ";Extended Properties=" + Chr(34) & Version & ";HDR=YES" & IMEX & Chr(34)
+                        CurrentSQLDBConnection.ConnectionString = "Provider=" & Provider & ";Data Source=" & pXlsFile & ";Extended Properties=" + Chr(34) & Version & ";HDR=YES" & IMEX & Chr(34) & If(ConnectionStringExtraParameters = "", "", ";" & ConnectionStringExtraParameters)
                     End If
 
 
@@ -3512,6 +3514,7 @@ Public Class DataUtils
         Dim da As OleDbDataAdapter
         Dim dt As DataTable
 
+        Try
         ' Without a sheet name, the sheets are tried in the order the provider lists them, and the
         ' first one with a non-null row is returned. When all are empty, the last one tried comes
         ' back with no rows.
@@ -3548,6 +3551,10 @@ Public Class DataUtils
         For i As Integer = 0 To dt.Columns.Count - 1
             dt.Columns(i).ColumnName = Utils.StringFilter(dt.Columns(i).ColumnName, Utils.FilterType.RemoveWhiteSpace)
         Next
+        Catch ex As Exception
+            CloseAndDisposeOleDbConnection(cn)
+            Throw
+        End Try
 
         dt.AcceptChanges()
         ' The table keeps its rows after its connection is closed and disposed.
