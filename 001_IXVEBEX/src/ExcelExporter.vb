@@ -176,6 +176,7 @@ Public Class ExcelExporter
         Dim ex2 As Exception = Nothing
         Dim dbExcel As New OleDbConnection
         Dim cmdExcel As New OleDbCommand
+        m_errorStatus = enErrorType.NoError
 
         Try
             'Controllo che non ci sia una tabella nulla, che non abbia dati o senza colonne
@@ -206,6 +207,7 @@ Public Class ExcelExporter
                     ' Cancelling the dialog is not treated as a failure: the method returns True
                     ' and errorStatus is UserAborted.
                     ExportToExcel = True
+                    fSave.Dispose()
                     Exit Function
                 End If
                 fSave.Dispose()
@@ -361,7 +363,7 @@ Public Class ExcelExporter
                                 Case GetType(Integer)
                                     colValues = colValues & " " & CInt(Utils.NullToZero(dataRowArray(i)(k), 0)) & " , "
                                 Case GetType(Single)
-                                    colValues = colValues & " " & CSng(Utils.NullToZero(dataRowArray(i)(k), 0)) & " , "
+                                    colValues = colValues & " " & CSng(Utils.NullToZero(dataRowArray(i)(k), 0)).ToString.Replace(",", ".") & " , "
                                 Case GetType(Double)
                                     ' The culture-formatted number has its decimal comma turned
                                     ' into a dot, so 3,5 is sent as the SQL literal 3.5.
@@ -407,6 +409,10 @@ Public Class ExcelExporter
 
                 Next
 
+            Else
+                m_errorStatus = enErrorType.GeneralError
+                ExportToExcel = False
+                Exit Function
             End If
 
             dbExcel.Close()
@@ -437,6 +443,7 @@ Public Class ExcelExporter
     End Function
 
     Public Function ExportToExcelUltraGrid() As Boolean
+        m_errorStatus = enErrorType.NoError
         Try
 
             'Controllo che non ci sia una tabella nulla, che non abbia dati o senza colonne
@@ -465,6 +472,7 @@ Public Class ExcelExporter
                     End If
                     m_errorStatus = enErrorType.UserAborted
                     ExportToExcelUltraGrid = True
+                    fSave.Dispose()
                     Exit Function
                 End If
                 fSave.Dispose()
@@ -548,6 +556,7 @@ Public Class ExcelExporter
 
 #Region "Gestione MERGE LAYOUT su UltraGrid"
     Private Sub UltraGridExcelExporter_ExportStarted(sender As Object, e As ExportStartedEventArgs) Handles UltraGridExcelExporter.ExportStarted
+        htMergedColRowEsportate.Clear()
         ' Listed columns get VisiblePosition 0, 1, 2 and so on in list order, with widths sized to
         ' the visible rows. Every name must be a column key of band 0.
         If Not IsNothing(columnsNameOrderUGrid) AndAlso columnsNameOrderUGrid.Count > 0 Then

@@ -193,6 +193,22 @@ Public Class InfragisticsTests
     End Sub
 
     <Fact>
+    Public Sub ExcelExporter_GridExportedTwiceKeepsTheMergedValuesInTheSecondFile()
+        Dim g = ShownGrid(People())
+        g.DisplayLayout.Bands(0).Columns("Nome").MergedCellStyle = UltraWinGrid.MergedCellStyle.Always
+        Dim file As String = Path.Combine(Path.GetTempPath(), "ixvebex-" & Guid.NewGuid.ToString("N") & ".xls")
+        Dim ex As New ExcelExporter(g, "Presenze", False, False, True, False, fileName:=file)
+        ex.GetMergeKey = Function(r) CStr(r.Cells("ID").Value)
+        Assert.True(ex.ExportToExcelUltraGrid())
+        Assert.True(ex.ExportToExcelUltraGrid())
+        Using fs As New FileStream(file, FileMode.Open, FileAccess.Read)
+            Dim sh = NPOI.SS.UserModel.WorkbookFactory.Create(fs).GetSheet("Presenze")
+            Assert.Equal("Rossi", sh.GetRow(1).GetCell(0).StringCellValue)
+        End Using
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
     Public Sub ExcelExporter_EmptyGridIsNotExported()
         Dim g = ShownGrid(People().Clone())
         Dim ex As New ExcelExporter(g, "Dati", False, False, True, False, fileName:=Path.GetTempFileName())

@@ -201,6 +201,28 @@ Public Class JetOnSqliteTests
     End Sub
 
     <Fact>
+    Public Sub ExcelExporter_SingleWithAFractionUnderItalianCultureKeepsItsRow()
+        Dim xls As String = Path.Combine(Path.GetTempPath(), "jet-" & Guid.NewGuid.ToString("N") & ".xls")
+        Dim dt As New DataTable
+        dt.Columns.Add("Nome", GetType(String))
+        dt.Columns.Add("Ore", GetType(Single))
+        dt.Rows.Add("Rossi", 2.5F)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Dim exporter As New ExcelExporter(dt, "", "", "Presenze", False, False, True, False, fileName:=xls)
+            Assert.True(exporter.ExportToExcel())
+            Assert.Equal(ExcelExporter.enErrorType.NoError, exporter.errorStatus)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Dim back As DataTable = DataUtils.LoadDatatableFromExcel(xls)
+        Assert.Equal(1, back.Rows.Count)
+        Assert.Equal(2.5, CDbl(back.Rows(0)("Ore")))
+        File.Delete(xls)
+    End Sub
+
+    <Fact>
     Public Sub JetIntegerKeys_ReadAsInt32_RelateAndLookUp()
         Using db As New TrainingDatabase
             Dim ds As New DataSet
