@@ -57,6 +57,9 @@ Public Module ExtensionMethods
         'cerco Da
         idx = pList.BinarySearch(pDa, pComparer)
         If idx >= 0 Then
+            Do While idx > 0 AndAlso pComparer.Compare(pList(idx - 1), pDa) = 0
+                idx -= 1
+            Loop
             DaTrovato = idx
         Else
             idx = Not (idx)
@@ -71,6 +74,9 @@ Public Module ExtensionMethods
         'cerco a
         idx = pList.BinarySearch(pA, pComparer)
         If idx >= 0 Then
+            Do While idx < pList.Count - 1 AndAlso pComparer.Compare(pList(idx + 1), pA) = 0
+                idx += 1
+            Loop
             ATrovato = idx
         Else
             idx = Not (idx)
