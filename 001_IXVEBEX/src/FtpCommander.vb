@@ -199,7 +199,7 @@ Public Function FileExist(ByVal pRemoteFileName As String _
                                , ByVal pMaxRetryNumber As Integer _
                                ) As enBoolean
 
-        Dim mResult As enBoolean
+        Dim mResult As enBoolean = enBoolean.eError
         Dim mRetryCount As Integer = pMaxRetryNumber
 
         Try
