@@ -359,7 +359,7 @@ Public Class GeneratoreSQLVerificheVincoliCrediti
                     "         IIF([EsenzioneTotaleGruppo], 0, [_QVCredVinc12-VerificaVincoliTriennio].CreditiMancantiRispettoAlTriennioInGenerale) AS CredMancantiRispettoAlTriennioInGenerale, " & _
                     "         IIF([EsenzioneTotaleGruppo], 0, [_QVCredVinc12-VerificaVincoliTriennio].CredObblMancantiRispettoAlVincolo) AS CredObblMancantiRispettoAlTriennio, " & _
                     "         [_QVCredVinc12-VerificaVincoliTriennio].OkVincoloCreditiComputabiliGruppo AS CreditiComputabiliGruppoOk, " & _
-                    "         Null AS CreditiObbligatoriGruppoOk, " & _
+                    "         [_QVCredVinc12-VerificaVincoliTriennio].OkVincoloCreditiObbligatoriGruppo AS CreditiObbligatoriGruppoOk, " & _
                     "         [_QVCredVinc12-VerificaVincoliTriennio].OkVincoloGruppo, " & _
                     "         [_QVCredVinc12-VerificaVincoliTriennio].OKTUTTO " & _
                     " FROM (" & SqlsVincolo3Anni2 & ") AS [_QVCredVinc12-VerificaVincoliTriennio] "

@@ -284,4 +284,12 @@ Public Class CreditComputationTests
         Assert.Equal(68, CDbl(person("CreditiComputabiliPerVerifica")))
         Assert.Equal(6, CDbl(person("CredMancantiRispettoAlTriennioInGenerale")))
     End Sub
+
+    <Fact>
+    Public Sub ConstraintsQuery_GroupRowCarriesItsMandatoryCreditsCheck()
+        Dim p = ArchitectWithCreditsOf2017To2019()
+        Dim rows As DataTable = DataUtils.LoadDataTable(db.Connection, GeneratoreSQLVerificheVincoliCrediti.MakeQueryControlliTriennio(2, False, True, p))
+        Assert.False(CBool(rows.Rows(3)("CreditiObbligatoriOk")))         ' 8 mandatory of 12
+        Assert.True(CBool(rows.Rows(1)("CreditiObbligatoriOk")))          ' 2018: 4 mandatory
+    End Sub
 End Class
