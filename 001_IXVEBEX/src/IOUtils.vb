@@ -14,10 +14,11 @@ Public Class IOUtils
                 MessageBox.Show("Errore: Il file  " + FilePath + "  non esiste!")
                 Return Nothing
             End If
-            Dim sr As StreamReader = File.OpenText(FilePath)
-            Dim str As String = sr.ReadToEnd()
-            sr.Close()
-            Return str
+            Using sr As StreamReader = File.OpenText(FilePath)
+                Dim str As String = sr.ReadToEnd()
+                sr.Close()
+                Return str
+            End Using
         Catch ex As Exception
             Call ErrorLog.Log("Errore nella lettura del file  " + FilePath, ex, False, "", True, True, False)
             Return Nothing
@@ -44,9 +45,10 @@ Public Class IOUtils
                     Return False
                 End If
             End If
-            Dim sw As StreamWriter = File.CreateText(FilePath)
-            sw.Write(FileContent)
-            sw.Close()
+            Using sw As StreamWriter = File.CreateText(FilePath)
+                sw.Write(FileContent)
+                sw.Close()
+            End Using
 
             Return True
         Catch ex As Exception
