@@ -71,7 +71,7 @@ Public Module ISIStampe
     End Function
     <CLSCompliant(False)>
     Public Function ApriStampaWordMailMerge(ByVal NomeStampa As String, DatiFileTitle As String, ByVal Modo As TipoAperturaStampa, Optional ByVal UserID As String = "") As Document
-        Dim appWord As New interop_Office97_Word.Application
+        Dim appWord As interop_Office97_Word.Application = Nothing
         Dim Doc As Document = Nothing
         Dim NomeFile As String = GetNomeStampa(NomeStampa, Modo)
         If Not File.Exists(NomeFile) Then
@@ -84,6 +84,7 @@ Public Module ISIStampe
         End If
         Try
 
+            appWord = New interop_Office97_Word.Application
             appWord.Visible = True
             Doc = appWord.Documents.Open(NomeFile, True, Modo <> TipoAperturaStampa.ModificaStampa)
             appWord.ActiveWindow.View.Type = WdViewType.wdNormalView
@@ -155,6 +156,9 @@ Public Module ISIStampe
             End If
             ' Kept so App_DocumentBeforeClose can recognise this document when Word closes it.
             WordMailMerge2Doc = Doc
+            If UnlinkDataSourceBeforeClosingIfOpenedInEditingMode AndAlso Modo = TipoAperturaStampa.ModificaStampa Then
+                AddHandler appWord.DocumentBeforeClose, AddressOf App_DocumentBeforeClose
+            End If
 
         Catch ex As Exception
             ErrorLog.Log("ApriStampaWordMailMerge2", ex, False, "NomeStampa=" & NomeStampa & " DatiFileName" & DatiFileName & " Modo" & Modo.ToString, True, True, False)
@@ -172,7 +176,7 @@ Public Module ISIStampe
         ' Only the document from ApriStampaWordMailMerge2 is handled, matched by folder and file
         ' name. Documents opened read-only, which is every mode but ModificaStampa, are left
         ' untouched.
-        If WordMailMerge2Doc.Path = Doc.Path And WordMailMerge2Doc.Name = Doc.Name Then
+        If WordMailMerge2Doc IsNot Nothing AndAlso (WordMailMerge2Doc.Path = Doc.Path And WordMailMerge2Doc.Name = Doc.Name) Then
             If Doc.ReadOnly Then
                 Exit Sub
             End If
@@ -214,7 +218,7 @@ Public Module ISIStampe
 
         Finally
             ' Runs on every path, so the Word instance created here never outlives the call.
-            If Not IsNothing(doc) Then doc.Close()
+            If Not IsNothing(doc) Then doc.Close(WdSaveOptions.wdDoNotSaveChanges)
             If Not IsNothing(app) Then app.Quit()
         End Try
 
@@ -302,7 +306,7 @@ Public Module ISIStampe
             Case TipoAperturaStampa.ModificaStampa
                 ' The first edit copies the default template into the personal folder, so edits
                 ' never touch the default. An existing personal copy is never overwritten.
-                If Not File.Exists(g.docPersPath & NomeStampa) Then
+                If Not File.Exists(g.docPersPath & NomeStampa) AndAlso File.Exists(g.docPath & NomeStampa) Then
                     File.Copy(g.docPath & NomeStampa, g.docPersPath & NomeStampa, False)
                 End If
                 NomeFileStampa = g.docPersPath & NomeStampa

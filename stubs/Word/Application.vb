@@ -10,6 +10,8 @@ Public Class Application
     ''' <summary>The document opened or added last by any instance: what the user would be looking at (for tests).</summary>
     Friend Shared Latest As Document
     Public Property Visible As Boolean
+    ''' <summary>Raised as a document of this instance closes; Cancel keeps it open.</summary>
+    Public Event DocumentBeforeClose(Doc As Document, ByRef Cancel As Boolean)
     Public Property WindowState As WdWindowState
 
     Public ReadOnly Property Documents As Documents
@@ -31,6 +33,12 @@ Public Class Application
             Return Open(Open.Count - 1).ActiveWindow
         End Get
     End Property
+
+    Friend Function CancelsClose(d As Document) As Boolean
+        Dim cancel As Boolean = False
+        RaiseEvent DocumentBeforeClose(d, cancel)
+        Return cancel
+    End Function
 
     Public Sub Quit(Optional SaveChanges As Object = Nothing)
         For Each d In Open.ToArray()

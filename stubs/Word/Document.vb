@@ -114,6 +114,7 @@ Public Class Document
     End Sub
 
     Public Sub Close(Optional SaveChanges As Object = Nothing)
+        If App.CancelsClose(Me) Then Exit Sub
         App.Open.Remove(Me)
     End Sub
 

@@ -28,6 +28,10 @@ Public Enum WdSaveFormat
     wdFormatDocument
 End Enum
 
+Public Enum WdSaveOptions
+    wdDoNotSaveChanges = 0
+End Enum
+
 Public Enum WdTableFieldSeparator
     wdSeparateByTabs
 End Enum
