@@ -200,8 +200,9 @@ Public Class ReportEstrattiContoPdfExport
 
     Protected Overrides Sub MakeSingleReport()
 
+        Dim cr As crRPT.ReportDocument = Nothing
         Try
-            Dim cr As crRPT.ReportDocument = GetReportDocument()
+            cr = GetReportDocument()
             If Not IsNothing(p_OverrideReportFont) Then
                 ReportUtils.SetFont(cr, p_OverrideReportFont)
             End If
@@ -217,6 +218,11 @@ Public Class ReportEstrattiContoPdfExport
         Catch ex As Exception
             OnStopReport(Me, ex)
             ErrorLog.Log("Errore HandleDataLoadedThreadPrincipale", ex)
+        Finally
+            If cr IsNot Nothing Then
+                cr.Close()
+                cr.Dispose()
+            End If
         End Try
 
     End Sub
@@ -224,12 +230,12 @@ Public Class ReportEstrattiContoPdfExport
     '20200305 SOLO PER EXPORTTOPDF 
     Protected Overrides Sub MakeMultiReport(ByVal item4Print As Integer)
 
+        Dim cr As crRPT.ReportDocument = Nothing
         Try
             Dim rowCnt As Integer
             Dim tb As DataTable 'Table da controllare su ogni area.
             Dim pIx, dtIx, ix As Integer 'Persona da controllare
             Dim PersonaDaConservare As Boolean
-            Dim cr As crRPT.ReportDocument
             Dim parzdsReport As DataSet
 
             '01 Nel dataset globale, elimino le persone che non riguardano la chiamata attuale dalle righe.
@@ -330,6 +336,11 @@ Public Class ReportEstrattiContoPdfExport
         Catch ex As Exception
             OnStopReport(Me, ex)
             ErrorLog.Log("Errore HandleDataLoadedThreadPrincipale", ex)
+        Finally
+            If cr IsNot Nothing Then
+                cr.Close()
+                cr.Dispose()
+            End If
         End Try
     End Sub
 

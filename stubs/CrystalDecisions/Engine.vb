@@ -62,6 +62,12 @@ Namespace CrystalReports.Engine
             p_FileName = filename
         End Sub
 
+        ''' <summary>Lets go of the data source and the layout file.</summary>
+        Public Sub Close()
+            SetDataSource(Nothing)
+            p_FileName = ""
+        End Sub
+
         Public Sub SetDataSource(ByVal dataSet As DataSet)
             DataSource = dataSet
             p_Database.Tables.List.Clear()
