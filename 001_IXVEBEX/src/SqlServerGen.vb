@@ -53,9 +53,8 @@ Public Class SqlServerGen
 
     Public Shared Function Dec2Sql(pDecimal As Object) As String
         If Not IsDBNull(pDecimal) AndAlso IsNumeric(pDecimal) Then
-            ' In cultures that use a decimal comma, the comma is replaced so that SQL Server reads
-            ' a point.
-            Return " " & CDec(pDecimal).ToString("0.0").Replace(",", ".") & " "
+            ' The invariant culture writes a point, as SQL Server reads it, in any culture.
+            Return " " & CDec(pDecimal).ToString(System.Globalization.CultureInfo.InvariantCulture) & " "
         Else
             Return " NULL "
         End If
