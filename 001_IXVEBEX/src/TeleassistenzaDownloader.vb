@@ -96,11 +96,13 @@ Public Class TeleassistenzaDownloader
 
     Private Sub SaveBinaryFile(ByVal FilePath As String, ByVal FileContent() As Byte)
         Try
-            Dim Bin As FileStream = File.Create(FilePath)
-            Bin.Write(FileContent, 0, FileContent.Length)
-            Bin.Close()
+            Using Bin As FileStream = File.Create(FilePath)
+                Bin.Write(FileContent, 0, FileContent.Length)
+                Bin.Close()
+            End Using
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            ' Shown once, by the caller, which then launches nothing.
+            Throw
         End Try
 
     End Sub
