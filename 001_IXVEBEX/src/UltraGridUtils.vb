@@ -25,8 +25,10 @@ Public Class UltraGridUtils
                 uGrid.SuspendRowSynchronization()
             End If
 
-            'Cancellazione delle righe tramite Array.Clear
-            Array.Clear(uGrid.Rows.All, 0, uGrid.Rows.All.Length)
+            'Cancellazione delle righe una per una, dall'ultima alla prima
+            For i As Integer = uGrid.Rows.Count - 1 To 0 Step -1
+                uGrid.Rows(i).Delete(False)
+            Next
 
         Catch ex As Exception
             ErrorLog.Log("Errore UltraGridUtils.DeleteAllRow", ex, False, "", False, True, False)
@@ -132,6 +134,7 @@ Public Class UltraGridUtils
             For i As Integer = 0 To toR - 1
                 ' Each cell's own resolved font is used when it has one, otherwise the control's
                 ' font. Cells with a larger or bold font therefore widen the column.
+                uApp = New Infragistics.Win.AppearanceData()
                 control.Rows(i).Cells(ColumnIndex).ResolveAppearance(uApp)
                 If uApp.HasFontData Then
                     ' Values go straight to ToString here, so a cell holding Nothing throws. The
@@ -144,6 +147,7 @@ Public Class UltraGridUtils
 
             If alsoHeader Then
                 ' Header sizing always reads band 0, whatever band the rows belong to.
+                uApp = New Infragistics.Win.AppearanceData()
                 control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnIndex).Header.ResolveAppearance(uApp)
                 If uApp.HasFontData Then
                     ' MelteRo.kWidth is added once, after taking the larger of the widest cell and
@@ -195,6 +199,7 @@ Public Class UltraGridUtils
             ' Disposed on both paths, as in the index overload.
             g = Graphics.FromHwnd(control.Handle)
             For i As Integer = 0 To toR - 1
+                uApp = New Infragistics.Win.AppearanceData()
                 control.Rows(i).Cells(ColumnName).ResolveAppearance(uApp)
                 If uApp.HasFontData Then
                     Mx = Math.Max(Mx, MeasureGraphicsString(Utils.NullToString(control.Rows(i).Cells(ColumnName).Value, "").ToString, g, uApp.FontData))
@@ -205,6 +210,7 @@ Public Class UltraGridUtils
 
             If alsoHeader Then
                 ' Header sizing reads band 0 only.
+                uApp = New Infragistics.Win.AppearanceData()
                 control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.ResolveAppearance(uApp)
                 If uApp.HasFontData Then
                     Mx = MelteRo.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.Caption, g, uApp.FontData))
@@ -1331,7 +1337,7 @@ Public Class UltraGridUtils
 
             Next
             If columnOrder.Trim <> "" Then
-                columnOrder.Remove(columnOrder.Length - 1, 1)
+                columnOrder = columnOrder.Remove(columnOrder.Length - 1, 1)
             End If
 
             For loc_i As Integer = pDefaultColumnOrder.GetLowerBound(0) To pDefaultColumnOrder.GetUpperBound(0)
@@ -1339,7 +1345,7 @@ Public Class UltraGridUtils
             Next
             ' An empty default list leaves defaultOrder empty and makes this Remove throw, so at
             ' least one default name is required.
-            defaultOrder.Remove(defaultOrder.Length - 1, 1)
+            defaultOrder = defaultOrder.Remove(defaultOrder.Length - 1, 1)
 
             columnOrderAsINDB = ""
             columnOrderAsINDB = DravolixConfig.GetFormOptionMemoValue(pConn, "", pFormName, "UltragridColumnOrder", "", False)
@@ -1398,7 +1404,7 @@ Public Class UltraGridUtils
 
             Next
             If columnOrder.Trim <> "" Then
-                columnOrder.Remove(columnOrder.Length - 1, 1)
+                columnOrder = columnOrder.Remove(columnOrder.Length - 1, 1)
             End If
 
             For Each Col As String In pDefaultColumnOrder
@@ -1406,7 +1412,7 @@ Public Class UltraGridUtils
             Next
             ' An empty default list makes this Remove throw, so at least one default name is
             ' required.
-            defaultOrder.Remove(defaultOrder.Length - 1, 1)
+            defaultOrder = defaultOrder.Remove(defaultOrder.Length - 1, 1)
 
             columnOrderAsINDB = ""
             columnOrderAsINDB = DravolixConfig.GetFormOptionMemoValue(pConn, "", pFormName, "UltragridColumnOrder", "", False)

@@ -170,6 +170,12 @@ Namespace Global.Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        ''' <summary>Deletes the row's data row; the grid follows its bound list.</summary>
+        Public Function Delete(displayPrompt As Boolean) As Boolean
+            DataRow.Delete()
+            Return True
+        End Function
+
         Public Property Selected As Boolean
             Get
                 Return Grid.IsRowSelected(Me)
