@@ -248,17 +248,17 @@ Public Class TokenManager
         Next
 
         ' A trailing separator yields a final empty token, so "a;" splits back to "a" and "".
-        ' The input must not be empty: with no characters this check reads index -1 and
-        ' throws.
+        ' An empty input yields one empty token, the same as the chain of a single empty
+        ' token.
         If myToken.Length > 0 Then
             ' sono arrivato alla fine e devo aggiungere l'ultimo token
             mylist.Add(myToken.ToString)
-        ElseIf myToken.Length = 0 AndAlso myTokenString(myTokenString.Length - 1) = pTokenSeparator Then
+        ElseIf myToken.Length = 0 AndAlso (myTokenString.Length = 0 OrElse myTokenString(myTokenString.Length - 1) = pTokenSeparator) Then
             ' l'ultimo carattere è un separatore
             mylist.Add(myToken.ToString)
         End If
 
-        ' For any non-empty input, the list holds at least one token.
+        ' The list always holds at least one token.
         ReDim myTokenArray(mylist.Count - 1)
         For i = 0 To mylist.Count - 1
             ' rimuove l'escape dell'escaper ed effettua il TRIM, se specificato nell'input della funzione
@@ -558,6 +558,7 @@ Friend Class UtilExcelExporter
 
 
         Try
+            m_errorStatus = enErrorType.NoError
 
             ' A table with columns but no rows still produces a sheet with only the header
             ' row.
@@ -582,6 +583,7 @@ Friend Class UtilExcelExporter
                     fileName = ""
                     If showMessageBox Then MessageBox.Show("Esportazione annullata dall'utente.", "", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                     m_errorStatus = enErrorType.UserAborted
+                    sd.Dispose()
                     ' Cancelling counts as a normal outcome: the method returns True with
                     ' UserAborted.
                     Return True
@@ -745,9 +747,9 @@ Friend Class UtilExcelExporter
                                 Case myFieldType Is GetType(Date)
                                     If Not convertDateTimeColumnToString Then
                                         ' Without conversion, the value goes into a Date
-                                        ' column as a #...# literal built from VB's default
-                                        ' Date-to-String conversion.
-                                        newValue = newValue & " #" & CDate(selRows(i)(j)) & "# , "
+                                        ' column as a #...# literal built in month-first
+                                        ' invariant form, whatever the current culture.
+                                        newValue = newValue & " #" & CDate(selRows(i)(j)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# , "
                                     Else
                                         Dim MyDateToStr As Date = CDate(selRows(i)(j))
                                         ' Time is kept only when hour, minute or second is
@@ -795,11 +797,11 @@ Friend Class UtilExcelExporter
                     Next
 
                     ' elimina le virgole finali (concatenazione)
+                    If newFieldList = "" Then Continue For
                     newFieldList = newFieldList.Substring(0, newFieldList.Length - 2)
                     ' Both lists end in " , ", and dropping the last two characters leaves a
                     ' space: " [A] ,  [B] , " becomes " [A] ,  [B] ". A row whose exported
-                    ' cells are all empty leaves both lists empty. The Substring then throws,
-                    ' which ends the whole export in the outer handler with GeneralError.
+                    ' cells are all empty leaves both lists empty and is skipped above.
                     newValue = newValue.Substring(0, newValue.Length - 2)
 
                     Try
@@ -815,13 +817,16 @@ Friend Class UtilExcelExporter
 
                 Next
 
+            Else
+                m_errorStatus = enErrorType.GeneralError
+                Return False
             End If
 
             ' close connection
             cnSS.Close()
 
-            ' This method never resets m_errorStatus, so the status checked here also reflects
-            ' earlier calls on the same instance.
+            ' m_errorStatus is reset at the start of each call, so the status checked here
+            ' reflects this call only.
             If m_errorStatus = enErrorType.NoError Then
                 If showMessageBox Then MessageBox.Show("Esportazione terminata con successo. Dati esportati nel file " & fileName & ".", "", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             Else
