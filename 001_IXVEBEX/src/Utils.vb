@@ -438,6 +438,7 @@ Public Class Utils
             ' An absent row and a failure both return "".
             If dt.Rows.Count > 0 Then versioneFormazione = dt.Rows(0)("Valore").ToString
 
+            If ConnOpen Then myConn.Close()
             Return versioneFormazione
 
         Catch ex As Exception
@@ -740,17 +741,16 @@ Public Class Utils
 
         'From: http://support.microsoft.com/kb/816573/it
         l1.Font = c.Font
-        ' Selecting each item to read its text raises SelectedIndexChanged per item and leaves the
-        ' last item selected.
-        c.SelectedIndex = x
-        l1.Text = c.Text
+        ' Each item's display text is read without changing the current selection.
+        l1.Text = c.GetItemText(c.Items(x))
 
         Dim g As Graphics = Nothing
         g = l1.CreateGraphics()
 
-        If maxwidth < g.MeasureString(l1.Text, l1.Font).Width Then
+        If maxwidth < g.MeasureString(l1.Text, l1.Font).Width + vScrollBarSize Then
           maxwidth = g.MeasureString(l1.Text, l1.Font).Width + vScrollBarSize
         End If
+        g.Dispose()
       Next
 
       Dim nMaxWidth As Integer = Convert.ToInt32(maxwidth)
@@ -761,6 +761,7 @@ Public Class Utils
       End If
 
     End If
+    l1.Dispose()
 
 
   End Sub
@@ -1174,10 +1175,12 @@ Public Class Utils
         End If
         C(I) = Chr(iValue)
         If pDontUse_0OIL_Chars Then
-          ' Replacements: "0" becomes "A", "I" becomes "H", "J" becomes "K", "L" becomes "M".
+          ' Replacements: "0" becomes "A", "O" becomes "P", "I" becomes "H", "J" becomes "K", "L" becomes "M".
           Select Case C(I)
             Case "0"
               C(I) = "A"
+            Case "O"
+              C(I) = "P"
             Case "I"
               C(I) = "H"
             Case "J"

@@ -52,6 +52,19 @@ Public Class LibraryBasicsTests
     End Sub
 
     <Fact>
+    Public Sub Utils_AdjustComboBoxWidth_KeepsTheChosenItem()
+        Using c As New Windows.Forms.ComboBox
+            c.Items.AddRange({"uno", "una voce molto più lunga delle altre", "tre"})
+            c.SelectedIndex = 0
+            Dim changes As Integer = 0
+            AddHandler c.SelectedIndexChanged, Sub() changes += 1
+            Utils.AdjustComboBoxWidth(c)
+            Assert.Equal(0, c.SelectedIndex)
+            Assert.Equal(0, changes)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ISIRegistry_WhatTheDatabaseChooserWritesIsWhatTheStartReads()
         Assert.True(ISIRegistry.SetISIKey(ISIRegistry.Chiavi.Rilevazione_Presenze, ISIRegistry.vociReg.AlboDatabasePath, "/tmp/albo/"))
         Assert.Equal("/tmp/albo/", ISIRegistry.GetISIKey(ISIRegistry.Chiavi.Cartelle, ISIRegistry.vociReg.AlboDbPath))
