@@ -73,6 +73,7 @@ Public Module ISIRegistry
 		End If
 
 		Select Case Tipo
+			Case vociReg.dbNum : vreg = "dbNum"
 			Case vociReg.executionMode : vreg = "executionMode"
 			Case vociReg.dbFileTitle : vreg = "dbFileTitle"
 			Case vociReg.dbPath : vreg = "dbPath"
@@ -116,6 +117,7 @@ Public Module ISIRegistry
 			End Try
 		End If
 		Select Case Tipo
+			Case vociReg.dbNum : RKey.SetValue("dbNum", Valore)
 			Case vociReg.executionMode : RKey.SetValue("executionMode", Valore)
 			Case vociReg.dbFileTitle : RKey.SetValue("dbFileTitle", Valore)
 			Case vociReg.dbPath : RKey.SetValue("dbPath", Valore)
