@@ -84,9 +84,9 @@ Public Class WebUtils
 		' over a file that could not be removed.
 		If System.IO.File.Exists(pFilePath) Then Throw New Exception("Impossibile eliminare il file " & pFilePath)
 
-		Dim stream As System.IO.FileStream = System.IO.File.Create(pFilePath)
-		stream.Write(pFileContent, 0, pFileContent.Length)
-		stream.Close()
+		Using stream As System.IO.FileStream = System.IO.File.Create(pFilePath)
+			stream.Write(pFileContent, 0, pFileContent.Length)
+		End Using
 	End Sub
 
 #End Region
