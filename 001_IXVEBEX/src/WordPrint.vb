@@ -409,7 +409,9 @@ Public Class WordPrint
                         File.Copy(g.docPath & WordPrintFileName, g.docPersPath & WordPrintFileName, False)
                     End If
                     Return g.docPersPath & WordPrintFileName
-                ' LoadWordFileFullPathName and any other value return "". The caller then fails on
+                Case WordPrintLoadMode.LoadWordFileFullPathName
+                    Return WordPrintFileName
+                ' Any other value returns "". The caller then fails on
                 ' File.Exists and logs "La stampa '' non esiste.".
                 Case Else
                     Return ""
