@@ -386,7 +386,7 @@ Partial Public Class clsComputeCredits_GEM_2015
 
                     For Each Drw As DataRow In dsLoadData.Tables("Accrediti").Rows
                         'calcolo accreditati annuali
-                        If CDate(Drw("DataEvento")).Year = vincoloperiodo.Anno Then
+                        If Not IsDBNull(Drw("DataEvento")) AndAlso CDate(Drw("DataEvento")).Year = vincoloperiodo.Anno Then
                             ' The year label is set from the first matching row. If there is no
                             ' such row, the year entry has no Periodo.
                             If lDati.Periodo = Nothing Then
