@@ -555,10 +555,10 @@ Public MustInherit Class clsComputeCredits
             Dim flgEs As Boolean = False
 
             For Each objRow As DataRow In dsLoadData.Tables("PersoneEsenzioni").Rows
-                ' Only the start and end years are compared, so an exemption that begins before
-                ' year and ends after it does not match. Or evaluates both sides, so a null in
-                ' either date column throws, and the result is False.
-                If CDate(objRow("DataInizioEsenzione")).Year = year Or CDate(objRow("DataFineEsenzione")).Year = year Then
+                ' An exemption matches when year lies between its start and end years. And
+                ' evaluates both sides, so a null in either date column throws, and the result
+                ' is False.
+                If CDate(objRow("DataInizioEsenzione")).Year <= year And CDate(objRow("DataFineEsenzione")).Year >= year Then
                     flgEs = True
                     Exit For
                 End If
@@ -918,13 +918,13 @@ Public MustInherit Class clsComputeCredits
 #Region "Load Functions"
     Protected Overridable Function GetSqlToLoadPersonData() As String
         Try
-            ' In this SQL, DateDiff('yyyy') counts calendar-year boundaries crossed, not completed
-            ' years, so Eta is the current year minus the birth year. Someone who turns 65 later
-            ' this year already has Eta 65 and Over65 True. The Cognome filter drops rows named
+            ' In this SQL, DateDiff('yyyy') counts calendar-year boundaries crossed, and one is
+            ' taken off while this year's birthday is still ahead, so Eta is completed years and
+            ' Over65 follows it. The Cognome filter drops rows named
             ' '(Nuovo)', which leaves Persone empty for them.
             Dim objSqlStr As String = "SELECT Persone.Nome, Persone.Cognome, Persone.CodiceFiscale, Persone.DataNascita, " & _
-                                            "DateDiff('yyyy',Persone.[DataNascita],Now()) AS Eta, " & _
-                                            "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())>=65,True,False) As Over65, " & _
+                                            "DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0) AS Eta, " & _
+                                            "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0)>=65,True,False) As Over65, " & _
                                             "Persone.Sesso, Persone.AppellativoEsteso, " & _
                                             "Persone.TitoloOnEsteso, " & _
                                             "L_SezioneSettore.Nome AS TitoloProfessionale, " & _

@@ -1530,12 +1530,12 @@ Public Class clsComputeCredits_COM_2016
         Try
 
             ' Eta and Over65 are computed against today's date rather than the checked period,
-            ' using DateDiff by calendar year and a fixed 65. The derived query joins only the
+            ' in completed years and with a fixed 65. The derived query joins only the
             ' permanent-disability category, so IDCategoria is non-null only for those persons.
             ' Rows whose surname is '(Nuovo)' are excluded.
             sqlReport = "SELECT Persone.Nome, Persone.Cognome, query_invalidita.IDCategoria, Persone.CodiceFiscale, Persone.DataNascita, " & _
-                        "DateDiff('yyyy',Persone.[DataNascita],Now()) AS Eta, " & _
-                        "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())>=65,True,False) As Over65, " & _
+                        "DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0) AS Eta, " & _
+                        "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0)>=65,True,False) As Over65, " & _
                           "Persone.Sesso, Persone.AppellativoEsteso, Persone.TitoloOnEsteso, L_SezioneSettore.Nome AS TitoloProfessionale, p_IndirizziPersonePredefiniti.Presso, " & _
                                         "p_IndirizziPersonePredefiniti.Indirizzo, p_IndirizziPersonePredefiniti.Comune, " & _
                                         "p_IndirizziPersonePredefiniti.Localita, p_IndirizziPersonePredefiniti.Prov, " & _

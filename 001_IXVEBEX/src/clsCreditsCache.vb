@@ -822,8 +822,8 @@ Public Class clsCreditsCache
     Private Function GetSqlToLoadPersonData_COM() As String
         Try
             Return "SELECT Persone.IDPersona, Persone.Nome, Persone.Cognome, " &
-                    "query_invalidita.IDCategoria, Persone.CodiceFiscale, Persone.DataNascita, DateDiff('yyyy',Persone.[DataNascita],Now()) AS Eta, " &
-                    "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())>=65,True,False) AS Over65, Persone.Sesso, Persone.AppellativoEsteso, " &
+                    "query_invalidita.IDCategoria, Persone.CodiceFiscale, Persone.DataNascita, DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0) AS Eta, " &
+                    "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0)>=65,True,False) AS Over65, Persone.Sesso, Persone.AppellativoEsteso, " &
                     "Persone.TitoloOnEsteso, L_SezioneSettore.Nome AS TitoloProfessionale, p_IndirizziPersonePredefiniti.Presso, " &
                     "p_IndirizziPersonePredefiniti.Indirizzo, p_IndirizziPersonePredefiniti.Comune, p_IndirizziPersonePredefiniti.Localita, " &
                     "p_IndirizziPersonePredefiniti.Prov, p_IndirizziPersonePredefiniti.CAP, p_IndirizziPersonePredefiniti.CodStato, " &
@@ -1052,12 +1052,12 @@ Public Class clsCreditsCache
     Private Function GetSqlToLoadPersonData() As String
         Try
 
-            ' DateDiff('yyyy') counts calendar year boundaries, not birthdays, so someone born in
-            ' December has Eta 1 the following January. Over65 uses the same count.
+            ' DateDiff('yyyy') counts calendar year boundaries, so one is taken off while this
+            ' year's birthday is still ahead: Eta is completed years, and Over65 uses the same count.
             Return "SELECT Persone.IDPersona, Persone.Nome, Persone.Cognome, " & _
                     "Persone.CodiceFiscale, Persone.DataNascita, " & _
-                    "DateDiff('yyyy',Persone.[DataNascita],Now()) AS Eta, " & _
-                    "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())>=65,True,False) As Over65, " & _
+                    "DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0) AS Eta, " & _
+                    "IIf(DateDiff('yyyy',Persone.[DataNascita],Now())-IIf(Format(Persone.[DataNascita],'mmdd')>Format(Now(),'mmdd'),1,0)>=65,True,False) As Over65, " & _
                     "Persone.Sesso, Persone.AppellativoEsteso, Persone.TitoloOnEsteso, " & _
                     "L_SezioneSettore.Nome AS TitoloProfessionale, " & _
                     "p_IndirizziPersonePredefiniti.Presso, p_IndirizziPersonePredefiniti.Indirizzo, p_IndirizziPersonePredefiniti.Comune, " & _

@@ -139,6 +139,18 @@ Public Class CreditComputationTests
     End Sub
 
     <Fact>
+    Public Sub Accountant_Regulation1_AYearInsideAnExemptionAddsNothingComputable()
+        Dim p = db.AddPerson("COM")
+        db.AddCredit(p, #3/3/2021#, 100)
+        db.AddCredit(p, #5/5/2022#, 80)
+        db.AddExemption(p, #7/1/2020#, #6/30/2022#, 20)
+        Dim c = Compute("COM", p, 2020, 2022, group:=10, regulation:=1)
+
+        Assert.Equal(18, c.TotCreditiPeriodo)
+        Assert.Equal(0, c.TotCreditiComputabili)            ' 2021 lies inside the exemption, 2022 is its last year
+    End Sub
+
+    <Fact>
     Public Sub Accountant_Regulation2_MefGroupCapped_ExemptedDaysLeftOut_Over65ReducedMinimum()
         Dim p = db.AddPerson("COM", #4/10/1955#)
         db.AddCredit(p, #3/3/2023#, 100, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoA)
