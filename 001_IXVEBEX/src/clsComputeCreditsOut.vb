@@ -763,9 +763,9 @@ Public MustInherit Class clsComputeCreditsOut
                 ' Only an exact "M" takes the first branch. Any other value, including lower case
                 ' or empty, takes the Else branch.
                 If cComputeCredits.Sesso.Equals("M") Then
-                    artTitle = "La" + cComputeCredits.Appellativo + " " + cComputeCredits.Titolo
-                Else
                     artTitle = "Il" + cComputeCredits.Appellativo + " " + cComputeCredits.Titolo
+                Else
+                    artTitle = "La" + cComputeCredits.Appellativo + " " + cComputeCredits.Titolo
                 End If
             ElseIf cComputeCredits.Appellativo.Equals("Spettabile") Then
                 ' Only an exact "M" takes the first branch. Any other value, including lower case

@@ -82,6 +82,17 @@ Public Class StatementOutputTests
     End Sub
 
     <Fact>
+    Public Sub GentileAndMale_TakesTheMasculineArticle()
+        Dim p = db.AddPerson("ING")
+        db.Exec("UPDATE Persone SET AppellativoEsteso = 'Gentile' WHERE IDPersona = ?", p)
+        db.AddCredit(p, #3/15/2021#, 120)
+        Dim print As New clsECPrint(form, p, db.Connection, temp, #1/1/2021#, #12/31/2022#, "prova")
+        print.PrintEC()
+
+        Assert.StartsWith("Il", Statements().PersoneEC.Single().ArticoloTitoloCompleto)
+    End Sub
+
+    <Fact>
     Public Sub PrintedStatement_StartsTheJobManager()
         g.exePath = Path.GetDirectoryName(GetType(TrainingDatabase).Assembly.Location) & Path.DirectorySeparatorChar
         File.Delete(g.exePath & "FpcJobManager.log")
