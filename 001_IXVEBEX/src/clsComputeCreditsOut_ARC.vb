@@ -685,9 +685,7 @@ Public Class clsComputeCreditsOut_ARC
             DatiRigaConteggiListaRiassuntivaEC = Nothing
 
         Catch ex As Exception
-            ' Unlike the other steps, errors here are logged and not rethrown. The remaining steps
-            ' still run and the summary may be partial.
-            ReallyCommonCommand.Log(ex, False, "", True, True)
+            Throw
         End Try
     End Sub
 
@@ -1318,7 +1316,7 @@ Public Class clsComputeCreditsOut_ARC
                     DatiRigaDettaglioCreditiAnnullatiEC.DataEvento = CType(riga("DataEvento"), DateTime)
                     DatiRigaDettaglioCreditiAnnullatiEC.TipoEvento = Utils.NullToString(riga("TipoEdizione"), "")
                     DatiRigaDettaglioCreditiAnnullatiEC.TipoAnnullamento = Utils.NullToString(riga("NomeAnnullamento"), "")
-                    DatiRigaDettaglioCreditiAnnullatiEC.Descrizione = CType(riga("TitoloEdizione"), String)
+                    DatiRigaDettaglioCreditiAnnullatiEC.Descrizione = Utils.NullToString(riga("TitoloEdizione"), "")
                     ' NumCrediti is held in tenths.
                     DatiRigaDettaglioCreditiAnnullatiEC.Crediti = CType(riga("NumCrediti"), Double) / 10
                     DatiRigaDettaglioCreditiAnnullatiEC.flgCreditiObbligatori = CType(riga("flgCreditiSpecifici"), Boolean)
