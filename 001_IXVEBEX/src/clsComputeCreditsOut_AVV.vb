@@ -102,8 +102,6 @@ Public Class clsComputeCreditsOut_AVV
 
         Me.InitSystemDataManagement()
 
-        Me.p_ContinueToOuting = True
-
     End Sub
 
 
@@ -586,9 +584,9 @@ Public Class clsComputeCreditsOut_AVV
                     If rowAccredito("flgAutocertificato") Then
                         DatiStruct.ConteggioCreditiAutocertificati += CDbl(rowAccredito("NumCrediti")) / 10
                     End If
-                End If
 
-                annoVar = CDate(rowAccredito("DataEvento")).Year
+                    annoVar = CDate(rowAccredito("DataEvento")).Year
+                End If
             Next
 
 
@@ -750,9 +748,9 @@ Public Class clsComputeCreditsOut_AVV
                             ConteggioCreditiObbligatori += CDbl(rowAccredito("NumCrediti")) / 10
                         End If
                     End If
-                End If
 
-                AnnoVar = CDate(rowAccredito("DataEvento")).Year
+                    AnnoVar = CDate(rowAccredito("DataEvento")).Year
+                End If
             Next
 
             ' The loop never closes the last year, so its ordinary line and special-type lines are
@@ -947,6 +945,7 @@ Public Class clsComputeCreditsOut_AVV
                         Array.Clear(ConteggioCreditiObbligatoriParziali, 0, ConteggioCreditiObbligatoriParziali.Length)
                         Array.Clear(ConteggioCreditiComputabiliParziali, 0, ConteggioCreditiComputabiliParziali.Length)
                     End If
+                    AnnoVar = CDate(rowAccredito("DataEvento")).Year
 
                     DettaglioCreditiCertificatiEvParticolari.DataEvento = rowAccredito("DataEvento")
                     DettaglioCreditiCertificatiEvParticolari.TipoEventoParticolare = Me.cComputeCredits.GetDescrizioneEvFormParticolare(rowAccredito("IDEvFormParticolare"))
@@ -1156,6 +1155,7 @@ Public Class clsComputeCreditsOut_AVV
                         Array.Clear(ConteggioCreditiObbligatoriParziali, 0, ConteggioCreditiObbligatoriParziali.Length)
                         Array.Clear(ConteggioCreditiComputabiliParziali, 0, ConteggioCreditiComputabiliParziali.Length)
                     End If
+                    AnnoVar = CDate(rowAccredito("DataEvento")).Year
 
                     DettaglioCreditiAutocertificatiEvParticolari.DataEvento = rowAccredito("DataEvento")
                     DettaglioCreditiAutocertificatiEvParticolari.TipoEventoParticolare = Me.cComputeCredits.GetDescrizioneEvFormParticolare(rowAccredito("IDEvFormParticolare"))
