@@ -1541,7 +1541,7 @@ Public Class clsComputeCreditsOut_COM
                             DatiEcDettaglioCreditiMaster.TotCreditiObbligatori = 0
                             DatiEcDettaglioCreditiMaster.flgTotali = False
 
-                            p_DatiEcDettaglioCreditiMaster.Add(DatiEcDettaglioCreditiMaster)
+                            If totCreditiLocale > 0 Then p_DatiEcDettaglioCreditiMaster.Add(DatiEcDettaglioCreditiMaster)
 
                             totCreditiLocale = 0
                             DatiEcDettaglioCreditiMaster.CleanData()
@@ -1635,7 +1635,7 @@ Public Class clsComputeCreditsOut_COM
                     DatiEcDettaglioCreditiAnnullati.DataEvento = CType((objRow!DataEvento), Date)
                     DatiEcDettaglioCreditiAnnullati.TipoEvento = Utils.NullToString(objRow!TipoEdizione, "")
                     DatiEcDettaglioCreditiAnnullati.TipoAnnullamento = Utils.NullToString(objRow!NomeAnnullamento, "")
-                    DatiEcDettaglioCreditiAnnullati.Descrizione = objRow!TitoloEdizione
+                    DatiEcDettaglioCreditiAnnullati.Descrizione = Utils.NullToString(objRow!TitoloEdizione, "")
                     DatiEcDettaglioCreditiAnnullati.Crediti = CDbl(objRow!NumCrediti) / 10
                     DatiEcDettaglioCreditiAnnullati.flgCreditiObbligatori = CType(objRow!flgCreditiSpecifici, Boolean)
 
