@@ -272,6 +272,7 @@ Public Class clsComputeCreditsOut_COM_2023
                     ' -- dopo invece vengono controllati prima gli abilitanti se carcaterizzanti, poi i NON_carcaterizzanti insieme
                     ' -- agli abilitanti NON caratterizzanti. 
                     ' -- Si intende in questa sede per caratterizzanti gli abilitanti DL 137. 
+                    Dim gruppoDGiaContato As Boolean = False
                     If clsComputeCredits2023.IsCFPAbilitantiCar(rEvento, CDate(rEvento("DataEvento")).Year) Then
                         ' Carried-over SAF rows are excluded from group A as well.
                         If Not clsComputeCredits2023.IsRiportoSAF(rEvento) Then
@@ -280,6 +281,7 @@ Public Class clsComputeCreditsOut_COM_2023
                             If clsComputeCredits2023.CheckCFPAbilitanti(rEvento, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper()) Then
                                 If CDate(rEvento("DataEvento")).Year >= 2024 Then
                                     sumCFPGruppoD += CDbl(rEvento("NumCrediti")) / 10
+                                    gruppoDGiaContato = True
                                 End If
 
                             End If
@@ -319,6 +321,7 @@ Public Class clsComputeCreditsOut_COM_2023
                                 ElseIf clsComputeCredits2023.CheckCFPAbilitanti(rEvento, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper) Then
                                     If CDate(rEvento("DataEvento")).Year >= 2024 Then
                                         sumCFPGruppoD += CDbl(rEvento("NumCrediti")) / 10
+                                        gruppoDGiaContato = True
                                     End If
                                 End If
                                 ' Non-MEF rows are added to this total here in full. MEF rows join
@@ -328,7 +331,7 @@ Public Class clsComputeCreditsOut_COM_2023
                         End If
                     End If
 
-                    If CDate(rEvento("DataEvento")).Year >= 2024 AndAlso clsComputeCredits2023.CheckCFPAbilitanti(rEvento, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper) Then
+                    If Not gruppoDGiaContato AndAlso CDate(rEvento("DataEvento")).Year >= 2024 AndAlso clsComputeCredits2023.CheckCFPAbilitanti(rEvento, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper) Then
                         sumCFPGruppoD += CDbl(rEvento("NumCrediti")) / 10
                     End If
                 End If
