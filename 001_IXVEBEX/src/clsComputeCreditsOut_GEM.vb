@@ -571,8 +571,9 @@ Public Class clsComputeCreditsOut_GEM
 
             ' Only approved, not cancelled, not disabled rows with positive credits are counted.
             ' flgAnnullato, flgDisabilitato, NumCrediti and DataEvento are cast without a DBNull
-            ' check, and And evaluates every operand. So a null in any of them throws
-            ' InvalidCastException, even when DataApprovazione is null.
+            ' check, and And evaluates every operand. So a null in any of the first three throws
+            ' InvalidCastException, even when DataApprovazione is null; a null DataEvento throws
+            ' on a counted row.
             For Each theCycle In cComputeCredits.TabellaAccrediti.Rows
 
                 '--------------------------------------------
@@ -646,10 +647,10 @@ Public Class clsComputeCreditsOut_GEM
                     If CType(theCycle.Item("flgAutocertificato"), Boolean) Then
                         ecConteggiAnnuali.ConteggioCreditiAutocertificati += CType(theCycle.Item("NumCrediti"), Integer) / 10
                     End If
-                End If
 
-                ' actYear follows every row, counted or not.
-                actYear = CType(theCycle.Item("DataEvento"), DateTime).Year
+                    ' actYear follows every counted row.
+                    actYear = CType(theCycle.Item("DataEvento"), DateTime).Year
+                End If
 
             Next
 
@@ -695,13 +696,13 @@ Public Class clsComputeCreditsOut_GEM
         Dim totCreditiSenPart As Double
         Dim totCreditiCertSenPart As Double
         Dim totCreditiAutocertSenPart As Double
-        ' These arrays hold indices 0 to numEvFormParticolari - 1. IDEvFormParticolare must fall
+        ' These arrays hold indices 0 to numEvFormParticolari. IDEvFormParticolare must fall
         ' in that range, or the += below throws IndexOutOfRangeException. Index 0 is never filled
         ' or printed, since only IDs above 0 are summed and the output loops start at 1. With
-        ' numEvFormParticolari = 0 the arrays are empty.
-        Dim totCreditiPerTipologie(cComputeCredits.numEvFormParticolari - 1) As Double
-        Dim totCreditiCertPerTipologie(cComputeCredits.numEvFormParticolari - 1) As Double
-        Dim totCreditiAutocertPerTipologie(cComputeCredits.numEvFormParticolari - 1) As Double
+        ' numEvFormParticolari = 0 the arrays hold only the unused index 0.
+        Dim totCreditiPerTipologie(cComputeCredits.numEvFormParticolari) As Double
+        Dim totCreditiCertPerTipologie(cComputeCredits.numEvFormParticolari) As Double
+        Dim totCreditiAutocertPerTipologie(cComputeCredits.numEvFormParticolari) As Double
         Dim ecConteggiListaRiassuntiva As DatiEcConteggiListaRiassuntivaStruct
 
         Try
@@ -826,10 +827,9 @@ Public Class clsComputeCreditsOut_GEM
 
                     End If
 
+                    ' actYear follows every counted row.
+                    actYear = CType(theCycle.Item("DataEvento"), DateTime).Year
                 End If
-
-                ' actYear follows every row, counted or not.
-                actYear = CType(theCycle.Item("DataEvento"), DateTime).Year
 
             Next
 
@@ -1448,9 +1448,8 @@ Public Class clsComputeCreditsOut_GEM
 
                     ecDettaglioCreditiAnnullati.TipoAnnullamento = NullToString(theCycle.Item("NomeAnnullamento"), "")
 
-                    ' Cast directly rather than through NullToString, so a null TitoloEdizione
-                    ' throws here.
-                    ecDettaglioCreditiAnnullati.Descrizione = CType(theCycle.Item("TitoloEdizione"), String)
+                    ' A null TitoloEdizione gives an empty description.
+                    ecDettaglioCreditiAnnullati.Descrizione = NullToString(theCycle.Item("TitoloEdizione"), "")
 
                     ecDettaglioCreditiAnnullati.Crediti = CType(theCycle.Item("NumCrediti"), Double) / 10
 
