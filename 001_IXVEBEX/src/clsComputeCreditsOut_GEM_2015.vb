@@ -1125,9 +1125,8 @@ Public Class clsComputeCreditsOut_GEM_2015
                     dati.DataEvento = CDate(row("DataEvento"))
                     dati.TipoEvento = NullToString(row("TipoEdizione"), "")
                     dati.TipoAnnullamento = NullToString(row("NomeAnnullamento"), "")
-                    ' Unlike the other sections, TitoloEdizione is read with CStr, so a cancelled
-                    ' row with a null title throws InvalidCastException.
-                    dati.Descrizione = CStr(row("TitoloEdizione"))
+                    ' As in the other sections, a null TitoloEdizione becomes an empty string.
+                    dati.Descrizione = NullToString(row("TitoloEdizione"), "")
                     dati.Crediti = CDbl(row("NumCrediti")) / 10
                     dati.flgCreditiObbligatori = CBool(row("flgCreditiSpecifici"))
 
