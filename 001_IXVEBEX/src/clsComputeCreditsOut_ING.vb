@@ -495,8 +495,7 @@ Public Class clsComputeCreditsOut_ING
                 ' A year is closed when the event year of a counted row differs from previusYear,
                 ' so TabellaAccrediti must come grouped by year in event-date order. And does not
                 ' short-circuit here. flgAnnullato and flgDisabilitato are cast with CBool on
-                ' every row and must never be DBNull. DataEvento is read on every row at the end
-                ' of the loop.
+                ' every row and must never be DBNull. DataEvento is read on every counted row.
                 If Not CBool(tmpDataTebellaRow("flgAnnullato")) And
                     Not CBool(tmpDataTebellaRow("flgDisabilitato")) And
                     Not IsDBNull(tmpDataTebellaRow("NumCrediti")) And
@@ -596,8 +595,8 @@ Public Class clsComputeCreditsOut_ING
                     If CBool(tmpDataTebellaRow("flgAutocertificato")) Then
                         iComunicazioneRow.ConteggioCreditiAutocertificati += CInt(tmpDataTebellaRow("NumCrediti")) / 10
                     End If
+                    previusYear = CDate(tmpDataTebellaRow("DataEvento")).Year
                 End If
-                previusYear = CDate(tmpDataTebellaRow("DataEvento")).Year
             Next
 
             'completo il conteggio dell'ultimo anno
@@ -677,7 +676,7 @@ Public Class clsComputeCreditsOut_ING
             For Each tmpDataTebellaRow In cComputeCredits.TabellaAccrediti.Rows
                 ' Same preconditions as in ConteggiAnnualiInternal. Rows must be grouped by event
                 ' year. The flags must be non-null on every row, because And evaluates every
-                ' operand. DataEvento is read on every row.
+                ' operand. DataEvento is read on every counted row.
                 If Not CBool(tmpDataTebellaRow("flgAnnullato")) And
                     Not CBool(tmpDataTebellaRow("flgDisabilitato")) And
                     Not IsDBNull(tmpDataTebellaRow("NumCrediti")) And
@@ -797,8 +796,8 @@ Public Class clsComputeCreditsOut_ING
                             conteggioCreditiObbligatoriExtraEventi += CDbl(tmpDataTebellaRow("NumCrediti")) / 10
                         End If
                     End If
+                    previusYear = CDate(tmpDataTebellaRow("DataEvento")).Year
                 End If
-                previusYear = CDate(tmpDataTebellaRow("DataEvento")).Year
 
             Next
 
@@ -1357,7 +1356,7 @@ Public Class clsComputeCreditsOut_ING
                     dettaglioCreditiAnnullati.DataEvento = tmpDataTebellaRow("DataEvento")
                     dettaglioCreditiAnnullati.TipoEvento = NullToString(tmpDataTebellaRow("TipoEdizione"), "")
                     dettaglioCreditiAnnullati.TipoAnnullamento = NullToString(tmpDataTebellaRow("NomeAnnullamento"), "")
-                    dettaglioCreditiAnnullati.Descrizione = tmpDataTebellaRow("TitoloEdizione")
+                    dettaglioCreditiAnnullati.Descrizione = NullToString(tmpDataTebellaRow("TitoloEdizione"), "")
                     dettaglioCreditiAnnullati.Crediti = CDbl(tmpDataTebellaRow("NumCrediti")) / 10
                     dettaglioCreditiAnnullati.flgCreditiObbligatori = tmpDataTebellaRow("flgCreditiSpecifici")
 

@@ -82,6 +82,34 @@ Public Class StatementOutputTests
     End Sub
 
     <Fact>
+    Public Sub Engineer_CancelledCreditWithoutATitle_IsListedAndTheStatementMade()
+        Dim p = db.AddPerson("ING")
+        db.AddCredit(p, #3/15/2021#, 120)
+        db.AddCredit(p, #12/1/2021#, 60, cancelled:=True)
+        db.Exec("UPDATE Accrediti SET TitoloEdizione = NULL WHERE IDPersona = ? AND flgAnnullato <> 0", p)
+        Dim print As New clsECPrint(form, p, db.Connection, temp, #1/1/2021#, #12/31/2022#, "prova")
+        print.PrintEC()
+
+        Dim ds = Statements()
+        Assert.Equal(1, ds.PersoneEC.Count)
+        Assert.Equal(6, ds.DatiEcDettaglioCreditiAnnullati.Single().Crediti)
+    End Sub
+
+    <Fact>
+    Public Sub Engineer_ACancelledFirstCreditOfAYear_StillOpensThatYear()
+        Dim p = db.AddPerson("ING")
+        db.AddCredit(p, #3/15/2021#, 120)
+        db.AddCredit(p, #1/10/2022#, 50, cancelled:=True)
+        db.AddCredit(p, #2/20/2022#, 80)
+        Dim print As New clsECPrint(form, p, db.Connection, temp, #1/1/2021#, #12/31/2022#, "prova")
+        print.PrintEC()
+
+        Dim years = Statements().DatiEcConteggiAnnuali
+        Assert.Equal(12, years.Single(Function(r) r.Anno = "2021").ConteggioCreditiTotali)
+        Assert.Equal(8, years.Single(Function(r) r.Anno = "2022").ConteggioCreditiTotali)
+    End Sub
+
+    <Fact>
     Public Sub GentileAndMale_TakesTheMasculineArticle()
         Dim p = db.AddPerson("ING")
         db.Exec("UPDATE Persone SET AppellativoEsteso = 'Gentile' WHERE IDPersona = ?", p)
