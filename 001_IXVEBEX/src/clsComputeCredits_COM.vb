@@ -245,9 +245,9 @@ Public Class clsComputeCredits_COM
                     totCreditiEsentati = totCreditiEsentati + Me.GetCreditiEsentatiPerAnno(vincSingloAnno.Anno)
                     Dim i As Integer
                     For i = 0 To dsLoadData.Tables("Accrediti").Rows.Count - 1
-                        ' DataEvento is converted here, before the null test below, so every
-                        ' Accrediti row needs a date or this conversion throws.
-                        If CDate(dsLoadData.Tables("Accrediti").Rows(i).Item("DataEvento")).Year = vincSingloAnno.Anno Then
+                        ' DataEvento is converted here only when it is not null. Rows without a
+                        ' date belong to no year and are skipped.
+                        If Not IsDBNull(dsLoadData.Tables("Accrediti").Rows(i).Item("DataEvento")) AndAlso CDate(dsLoadData.Tables("Accrediti").Rows(i).Item("DataEvento")).Year = vincSingloAnno.Anno Then
                             If currDatiVerifiche.Periodo = Nothing Then
                                 currDatiVerifiche.Periodo = vincSingloAnno.Anno.ToString
                             End If
