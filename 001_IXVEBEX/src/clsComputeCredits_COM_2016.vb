@@ -779,7 +779,7 @@ Public Class clsComputeCredits_COM_2016
                     ' Every loaded row is scanned once per year, and only rows dated in this year
                     ' are used.
                     For Each vRow As DataRow In dsLoadData.Tables("Accrediti").Rows
-                        If CDate(vRow("DataEvento")).Year = vPeriodo.Anno Then
+                        If Not IsDBNull(vRow("DataEvento")) AndAlso CDate(vRow("DataEvento")).Year = vPeriodo.Anno Then
 
 
                             ' Periodo is set from the first row of the year. A year with no rows
@@ -1292,6 +1292,7 @@ Public Class clsComputeCredits_COM_2016
 
             Call ReallyCommonCommand.Log(ex, False, "", True, True)
             GetNumMinCFPPeriodo = -1
+            Throw
 
         End Try
 
