@@ -157,6 +157,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
     'Sezione "crediti nell'anno"
     Try
       Dim myCompetencyYear As Integer = -1    'Anno della singola competenza (indica SE è cambiato l'anno solare)
+      Dim myMEFCompetencyYear As Integer = -1    'Anno della competenza per i limiti MEF
       'Calcolo numero crediti per formazione obbligatoria
       Dim totCreditiForm As Double = 0
       Dim myCreditiFormParticolariAnnoCorrente As Double = 0
@@ -168,6 +169,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
       '
       Dim myFlgAbilAccertato As Boolean
       Dim myFlgContabilita As Boolean
+      Dim myFlgGruppoDContato As Boolean
       '
       'Crediti addebitati per l'abilitazione RLG_MaterieGruppoA (Gruppo A)
       Dim myCreditiACar As Double = 0
@@ -308,6 +310,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
           'MATERIE CARATTERIZZANTI (GRUPPO A)
           myFlgAbilAccertato = False
           myFlgContabilita = False
+          myFlgGruppoDContato = False
           ' SAF carry-over rows are kept out of every subject group, and they never reach the
           ' not-useful total either.
           If IsCFPAbilitantiCar(myDRAcc, CDate(myDRAcc("DataEvento")).Year) AndAlso Not IsRiportoSAF(myDRAcc) Then
@@ -321,6 +324,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
             If CheckCFPAbilitanti(myDRAcc, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper) Then
               If CDate(myDRAcc("DataEvento")).Year >= 2024 Then
                 cfpD += CDbl(myDRAcc("NumCrediti")) / 10.0
+                myFlgGruppoDContato = True
               End If
             End If
             '
@@ -330,57 +334,57 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
           If IsCFPAbilitantiNonCar(myDRAcc, CDate(myDRAcc("DataEvento")).Year) AndAlso Not IsRiportoSAF(myDRAcc) Then
             '
             'Cambio di anno: applicazione dei limiti MEF sull'anno precedente
-            If CDate(myDRAcc("DataEvento")).Year <> myCompetencyYear AndAlso p_MEF_year_to_subject_group_code.ContainsKey(myCompetencyYear) Then
+            If CDate(myDRAcc("DataEvento")).Year <> myMEFCompetencyYear AndAlso p_MEF_year_to_subject_group_code.ContainsKey(myMEFCompetencyYear) Then
               For Each myGroupKey As String In myGroupedMEFSubjectAccumulator.Keys
                 'CFP Utili
-                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfp >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey) Then
-                  cfpMEF_Accumulator += p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey)
+                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfp >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey) Then
+                  cfpMEF_Accumulator += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey)
                 Else
                   cfpMEF_Accumulator += myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfp
                 End If
                 'CFP B
-                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpGroupB >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey) Then
-                  cfpB += p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey)
+                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpGroupB >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey) Then
+                  cfpB += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey)
                 Else
                   cfpB += myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpGroupB
                 End If
                 'CFP C
-                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpGroupC >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey) Then
-                  cfpC += p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey)
+                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpGroupC >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey) Then
+                  cfpC += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey)
                 Else
                   cfpC += myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpGroupC
                 End If
                 'CFP Non Car.
-                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey) Then
-                  cfpNonCar += p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey)
+                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey) Then
+                  cfpNonCar += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey)
                 Else
                   cfpNonCar += myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpNonCar
                 End If
                 'CFP Non Car. Oblig.
-                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpNonCarObl >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey) Then
-                  cfpNonCarObbl += p_MEF_year_to_subject_group_code(myCompetencyYear)(myGroupKey)
+                If myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpNonCarObl >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey) Then
+                  cfpNonCarObbl += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myGroupKey)
                 Else
                   cfpNonCarObbl += myGroupedMEFSubjectAccumulator.Item(myGroupKey).sumCfpNonCarObl
                 End If
               Next
               'Accumulo crediti gruppi B6, C3, C4
               If myGroupedMEFSubjectAccumulator.ContainsKey(ISIConstants.GRUPPO_MEF_B6) Then
-                If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_B6).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_B6) Then
-                  p_TotCfpMefB6 += p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_B6)
+                If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_B6).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_B6) Then
+                  p_TotCfpMefB6 += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_B6)
                 Else
                   p_TotCfpMefB6 += myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_B6).sumCfpNonCar
                 End If
               End If
               If myGroupedMEFSubjectAccumulator.ContainsKey(ISIConstants.GRUPPO_MEF_C3) Then
-                If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C3).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C3) Then
-                  p_TotCfpMefC3 += p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C3)
+                If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C3).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C3) Then
+                  p_TotCfpMefC3 += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C3)
                 Else
                   p_TotCfpMefC3 += myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C3).sumCfpNonCar
                 End If
               End If
               If myGroupedMEFSubjectAccumulator.ContainsKey(ISIConstants.GRUPPO_MEF_C4) Then
-                If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C4).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C4) Then
-                  p_TotCfpMefC4 += p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C4)
+                If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C4).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C4) Then
+                  p_TotCfpMefC4 += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C4)
                 Else
                   p_TotCfpMefC4 += myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C4).sumCfpNonCar
                 End If
@@ -390,6 +394,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
               myGroupedMEFSubjectAccumulator = New Generic.Dictionary(Of String, dataForMEFSubjStruct)
               '
             End If
+            myMEFCompetencyYear = CDate(myDRAcc("DataEvento")).Year
 
             'Materie con limite MEF
             If IsCfpMefWithLimit(myDRAcc, myKey) Then
@@ -422,6 +427,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
               ElseIf CheckCFPAbilitanti(myDRAcc, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper) Then
                 If CDate(myDRAcc("DataEvento")).Year >= 2024 Then
                   cfpD += CDbl(myDRAcc("NumCrediti")) / 10.0
+                  myFlgGruppoDContato = True
                 End If
               End If
               ' Without a MEF limit the row counts in full.
@@ -436,7 +442,7 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
             myFlgContabilita = True
           End If
 
-          If CDate(myDRAcc("DataEvento")).Year >= 2024 Then
+          If CDate(myDRAcc("DataEvento")).Year >= 2024 AndAlso Not myFlgGruppoDContato Then
             If CheckCFPAbilitanti(myDRAcc, CodTipoAbilitazione.cAbilRLG_MaterieGruppoD.ToUpper) Then
               cfpD += CDbl(myDRAcc("NumCrediti")) / 10.0
             End If
@@ -465,57 +471,57 @@ Public Class clsComputeCredits_COM_2023 : Inherits clsComputeCredits_COM_2020
       Next
 
       'Per ogni gruppo controllo i limite per i gruppi MEF, solo se l'anno di competenza prevede gruppi MEF
-      If p_MEF_year_to_subject_group_code.ContainsKey(myCompetencyYear) Then
+      If p_MEF_year_to_subject_group_code.ContainsKey(myMEFCompetencyYear) Then
         For Each myLastKey As String In myGroupedMEFSubjectAccumulator.Keys
           'CFP Utili
-          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfp >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey) Then
-            cfpMEF_Accumulator += p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey)
+          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfp >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey) Then
+            cfpMEF_Accumulator += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey)
           Else
             cfpMEF_Accumulator += myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfp
           End If
           'CFP B
-          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpGroupB >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey) Then
-            cfpB += p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey)
+          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpGroupB >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey) Then
+            cfpB += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey)
           Else
             cfpB += myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpGroupB
           End If
           'CFP C
-          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpGroupC >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey) Then
-            cfpC += p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey)
+          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpGroupC >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey) Then
+            cfpC += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey)
           Else
             cfpC += myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpGroupC
           End If
           'CFP Non Car.
-          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey) Then
-            cfpNonCar += p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey)
+          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey) Then
+            cfpNonCar += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey)
           Else
             cfpNonCar += myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpNonCar
           End If
           'CFP Non Car. Obblg
-          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpNonCarObl >= p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey) Then
-            cfpNonCarObbl += p_MEF_year_to_subject_group_code(myCompetencyYear)(myLastKey)
+          If myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpNonCarObl >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey) Then
+            cfpNonCarObbl += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(myLastKey)
           Else
             cfpNonCarObbl += myGroupedMEFSubjectAccumulator.Item(myLastKey).sumCfpNonCarObl
           End If
         Next
         'Accumulo crediti gruppi B6, C3, C4
         If myGroupedMEFSubjectAccumulator.ContainsKey(ISIConstants.GRUPPO_MEF_B6) Then
-          If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_B6).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_B6) Then
-            p_TotCfpMefB6 += p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_B6)
+          If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_B6).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_B6) Then
+            p_TotCfpMefB6 += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_B6)
           Else
             p_TotCfpMefB6 += myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_B6).sumCfpNonCar
           End If
         End If
         If myGroupedMEFSubjectAccumulator.ContainsKey(ISIConstants.GRUPPO_MEF_C3) Then
-          If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C3).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C3) Then
-            p_TotCfpMefC3 += p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C3)
+          If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C3).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C3) Then
+            p_TotCfpMefC3 += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C3)
           Else
             p_TotCfpMefC3 += myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C3).sumCfpNonCar
           End If
         End If
         If myGroupedMEFSubjectAccumulator.ContainsKey(ISIConstants.GRUPPO_MEF_C4) Then
-          If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C4).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C4) Then
-            p_TotCfpMefC4 += p_MEF_year_to_subject_group_code(myCompetencyYear)(ISIConstants.GRUPPO_MEF_C4)
+          If myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C4).sumCfpNonCar >= p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C4) Then
+            p_TotCfpMefC4 += p_MEF_year_to_subject_group_code(myMEFCompetencyYear)(ISIConstants.GRUPPO_MEF_C4)
           Else
             p_TotCfpMefC4 += myGroupedMEFSubjectAccumulator.Item(ISIConstants.GRUPPO_MEF_C4).sumCfpNonCar
           End If

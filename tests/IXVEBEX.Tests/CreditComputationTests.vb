@@ -151,6 +151,19 @@ Public Class CreditComputationTests
     End Sub
 
     <Fact>
+    Public Sub Accountant_Regulation2_MefGroupCappedInEachYear_GroupDCountedOnce()
+        Dim p = db.AddPerson("COM")
+        db.AddCredit(p, #3/3/2023#, 60, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoB, subject:="B.6.1")
+        db.AddCredit(p, #3/3/2024#, 30, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoB, subject:="B.6.1")
+        db.AddCredit(p, #5/5/2024#, 30, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoB, subject:="B.6.1")
+        db.AddCredit(p, #6/6/2024#, 50, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoD)
+        Dim c = DirectCast(Compute("COM", p, 2023, 2025, group:=11, regulation:=2), clsComputeCredits_COM_2023)
+
+        Assert.Equal(8, c.totCfpMefB6)                      ' 6 in B6 in 2023 and 6 in 2024, capped at 4 a year
+        Assert.Equal(5, c.totCreditiAbilRLG_MaterieGruppoD)
+    End Sub
+
+    <Fact>
     Public Sub Accountant_Regulation2_MefGroupCapped_ExemptedDaysLeftOut_Over65ReducedMinimum()
         Dim p = db.AddPerson("COM", #4/10/1955#)
         db.AddCredit(p, #3/3/2023#, 100, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoA)
