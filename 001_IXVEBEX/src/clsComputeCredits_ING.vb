@@ -118,7 +118,11 @@ Public Class clsComputeCredits_ING
                 GetExemptionsCreditsData(IDPersonaReport, DtEsenzioni, dsLoadData.Tables("PersoneEsenzioni"))
 
             Else
-                dsLoadData.Tables.Add(New DataTable("PersoneEsenzioni"))
+                If Not (IsNothing(dsLoadData.Tables("PersoneEsenzioni"))) Then
+                    dsLoadData.Tables("PersoneEsenzioni").Clear()
+                Else
+                    dsLoadData.Tables.Add(New DataTable("PersoneEsenzioni"))
+                End If
                 p_CreditsCache.GetExemptionsCreditsData(IDPersonaReport, dsLoadData.Tables("PersoneEsenzioni"))
             End If
 
@@ -313,7 +317,7 @@ Public Class clsComputeCredits_ING
                 sumCreditiEsentati += Me.GetCreditiEsentatiPerAnno(yy)
                 sumCreditiEsentatiObblPeriodo += GetCreditiEsentatiPerAnnoSpecifici(yy)
                 For Each dr As DataRow In dsLoadData.Tables("Accrediti").Rows
-                    If CType(dr("DataEvento"), Date).Year = yy Then
+                    If Not IsDBNull(dr("DataEvento")) AndAlso CType(dr("DataEvento"), Date).Year = yy Then
                         'compute sum of credits
                         If Not IsDBNull(dr("DataEvento")) And (Not IsDBNull(dr("flgAnnullato")) AndAlso Not CBool(dr("flgAnnullato"))) And (Not IsDBNull(dr("flgDisabilitato")) AndAlso Not CBool(dr("flgDisabilitato"))) And
                             Not IsDBNull(dr("NumCrediti")) And Not IsDBNull(dr("DataApprovazione")) Then
