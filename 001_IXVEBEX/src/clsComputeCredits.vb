@@ -645,12 +645,12 @@ Public MustInherit Class clsComputeCredits
                     Dim creditiSpalmati As Double = CDbl(objRow("NumCreditiEsentati"))
                     Dim giorniIniziali As TimeSpan = CDate(objRow("DataFineEsenzione")).Subtract(CDate(objRow("DataInizioEsenzione")))
                     Dim giorniCalcolati As TimeSpan = tmpTo.Subtract(tmpFrom)
-                    ' The exemption covers the whole year. The year span is 31/12 minus 01/01, so
-                    ' 364 days, or 365 in a leap year, and the exemption span has no day added.
-                    ' Example: 30 credits over an exemption whose end minus start is 1095 days
-                    ' give 30 / 1095 × 364 ≈ 9.97, rounded to 10. Rounding is to whole credits
-                    ' with ties to even, so 2.5 gives 2 and 3.5 gives 4.
-                    encPeriod = Math.Round(creditiSpalmati / giorniIniziali.TotalDays * giorniCalcolati.TotalDays, 0, MidpointRounding.ToEven)
+                    ' The exemption covers the whole year. Like the branches below, both spans
+                    ' add 1 to count both ends, so the year has 365 days, or 366 in a leap year.
+                    ' Example: 30 credits over an exemption of 1096 days give 30 / 1096 × 365
+                    ' ≈ 9.99, rounded to 10. Rounding is to whole credits with ties to even, so
+                    ' 2.5 gives 2 and 3.5 gives 4.
+                    encPeriod = Math.Round(creditiSpalmati / (giorniIniziali.TotalDays + 1) * (giorniCalcolati.TotalDays + 1), 0, MidpointRounding.ToEven)
                     encEsPeriod += encPeriod
                     sbDescription.Append(objRow("DescrizioneEsenzione").ToString & " - ")
                 ElseIf (CDate(objRow("DataInizioEsenzione")) >= dFrom And CDate(objRow("DataInizioEsenzione")) <= dTo) And CDate(objRow("DataFineEsenzione")) >= dTo Then
@@ -723,7 +723,7 @@ Public MustInherit Class clsComputeCredits
                     Dim creditiSpalmati As Double = CDbl(objRow("NumCreditiEsentatiMatObl"))
                     Dim giorniIniziali As TimeSpan = CDate(objRow("DataFineEsenzione")).Subtract(CDate(objRow("DataInizioEsenzione")))
                     Dim giorniCalcolati As TimeSpan = tmpTo.Subtract(tmpFrom)
-                    encPeriod = Math.Round(creditiSpalmati / giorniIniziali.TotalDays * giorniCalcolati.TotalDays, 0, MidpointRounding.ToEven)
+                    encPeriod = Math.Round(creditiSpalmati / (giorniIniziali.TotalDays + 1) * (giorniCalcolati.TotalDays + 1), 0, MidpointRounding.ToEven)
                     encEsPeriod += encPeriod
                 ElseIf (CDate(objRow("DataInizioEsenzione")) >= dFrom And CDate(objRow("DataInizioEsenzione")) <= dTo) And CDate(objRow("DataFineEsenzione")) >= dTo Then
                     tmpFrom = CDate(objRow("DataInizioEsenzione"))
@@ -818,16 +818,16 @@ Public MustInherit Class clsComputeCredits
                         Dim giorniIniziali As TimeSpan = CDate(objRow("DataFineEsenzione")).Subtract(CDate(objRow("DataInizioEsenzione")))
                         Dim giorniCalcolati As TimeSpan = tmpTo.Subtract(tmpFrom)
 
-                        ' Here the exemption covers the whole period. Credits per day use the
-                        ' plain day difference of the exemption, without adding one, and the
-                        ' result is rounded to one decimal, not to whole credits as in the yearly
-                        ' functions. Example: 30 credits over 1095 days and a period spanning 364
-                        ' days give ≈ 9.97, stored as 10.0.
-                        Dim creditiPeriod As Double = creditiSpalmati / giorniIniziali.TotalDays
-                        Dim creditiObblPeriod As Double = creditiObblSpalmati / giorniIniziali.TotalDays
+                        ' Here the exemption covers the whole period. Like the branches below,
+                        ' both day differences add one to count both ends, and the result is
+                        ' rounded to one decimal, not to whole credits as in the yearly
+                        ' functions. Example: 30 credits over 1096 days and a period of 365 days
+                        ' give ≈ 9.99, stored as 10.0.
+                        Dim creditiPeriod As Double = creditiSpalmati / (giorniIniziali.TotalDays + 1)
+                        Dim creditiObblPeriod As Double = creditiObblSpalmati / (giorniIniziali.TotalDays + 1)
 
-                        newCFP = Math.Round(creditiPeriod * giorniCalcolati.TotalDays, 1, MidpointRounding.ToEven)
-                        newCFPObbl = Math.Round(creditiObblPeriod * giorniCalcolati.TotalDays, 1, MidpointRounding.ToEven)
+                        newCFP = Math.Round(creditiPeriod * (giorniCalcolati.TotalDays + 1), 1, MidpointRounding.ToEven)
+                        newCFPObbl = Math.Round(creditiObblPeriod * (giorniCalcolati.TotalDays + 1), 1, MidpointRounding.ToEven)
                         flgCalc = True
                         newRow.Item("CFPCalc") = newCFP
                         newRow.Item("CFPOblCalc") = newCFPObbl

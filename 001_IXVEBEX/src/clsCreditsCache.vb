@@ -98,6 +98,7 @@ Public Class clsCreditsCache
 
 
     Private Shared clsCreditsCacheInstance As clsCreditsCache = Nothing
+    Private myAccreditationEventsPropagator As IAccreditationEventsPropagator = Nothing
     ''' <summary>
     ''' Only the connection string is passed on. The cache opens its own OleDbConnection and does
     ''' not use Conn afterwards.
@@ -141,6 +142,10 @@ Public Class clsCreditsCache
                 Return clsCreditsCacheInstance
             End If
         Else
+            If Not IsNothing(clsCreditsCacheInstance) AndAlso Not IsNothing(clsCreditsCacheInstance.myAccreditationEventsPropagator) Then
+                RemoveHandler clsCreditsCacheInstance.myAccreditationEventsPropagator.AccreditationEvent, AddressOf clsCreditsCacheInstance.ManageEventsAccreditation
+                clsCreditsCacheInstance.myAccreditationEventsPropagator = Nothing
+            End If
             clsCreditsCacheInstance = Nothing
             clsCreditsCacheInstance = New clsCreditsCache(stConn, parMyAccreditationEventsPropagator)
             clsCreditsCacheInstance.RefreshData()
@@ -162,6 +167,7 @@ Public Class clsCreditsCache
 
             If Not IsNothing(parMyAccreditationEventsPropagator) Then
                 AddHandler parMyAccreditationEventsPropagator.AccreditationEvent, AddressOf ManageEventsAccreditation
+                myAccreditationEventsPropagator = parMyAccreditationEventsPropagator
             End If
         End If
     End Sub
@@ -188,9 +194,11 @@ Public Class clsCreditsCache
     ''' </summary>
     Public Sub RefreshCacheCreditsIfNeeded_AndNobodyIsUsingData()
         Static stRes As Integer
+        Dim stAcquired As Boolean = False
 
         Try
             If Interlocked.CompareExchange(stRes, 1, 0) = 0 Then
+                stAcquired = True
                 IsPortaleUpdating()
                 Try
                     If conn.State <> ConnectionState.Open Then
@@ -207,7 +215,9 @@ Public Class clsCreditsCache
         Catch ex As Exception
             ReallyCommonCommand.Log(ex, False, "", True, False)
         Finally
-            stRes = 0
+            If stAcquired Then
+                stRes = 0
+            End If
         End Try
     End Sub
 
@@ -558,19 +568,19 @@ Public Class clsCreditsCache
                         CFPCalc = ISIVarie.NullToDouble(RigaPersonaEsenzione.Item("NumCreditiEsentati"), 0)
                         Dim CFPOblCalcConv As Double = ISIVarie.NullToDouble(RigaPersonaEsenzione.Item("NumCreditiEsentatiMatObl"), 0)
 
-                        ' This branch is for an exemption that spans the whole range. It divides
-                        ' plain day differences, while the two branches below add 1 to count both
-                        ' ends. Example: 30 credits, an exemption 364 days long and a range 180
-                        ' days long give 30 / 364 × 180 ≈ 14.84, stored as 14.8.
+                        ' This branch is for an exemption that spans the whole range. Like the two
+                        ' branches below, it adds 1 to the day differences to count both
+                        ' ends. Example: 30 credits, an exemption of 365 days and a range of 181
+                        ' days, both counted inclusively, give 30 / 365 × 181 ≈ 14.88, stored as 14.9.
                         DifFinIni = CDate(RigaPersonaEsenzione.Item("DataFineEsenzione")).Subtract(CDate(RigaPersonaEsenzione.Item("DataInizioEsenzione")))
                         DifFinCurrent = Me.DataStop.Subtract(Me.DataStart)
-                        'nuovi conteggi con la data di inizio e data fine -1
-                        CFPCalcGiorno = CFPCalc / DifFinIni.TotalDays
-                        Dim CFPOblCalcGiornoConv As Double = CFPOblCalcConv / DifFinIni.TotalDays
+                        'nuovi conteggi con la data di inizio e data fine +1
+                        CFPCalcGiorno = CFPCalc / (DifFinIni.TotalDays + 1)
+                        Dim CFPOblCalcGiornoConv As Double = CFPOblCalcConv / (DifFinIni.TotalDays + 1)
 
                         'moltiplicazione dei giorni per i crediti al giorno
-                        CFPCalc = Math.Round(CFPCalcGiorno * DifFinCurrent.TotalDays, 1, MidpointRounding.ToEven)
-                        CFPOblCalc = Math.Round(CFPOblCalcGiornoConv * DifFinCurrent.TotalDays, 1, MidpointRounding.ToEven)
+                        CFPCalc = Math.Round(CFPCalcGiorno * (DifFinCurrent.TotalDays + 1), 1, MidpointRounding.ToEven)
+                        CFPOblCalc = Math.Round(CFPOblCalcGiornoConv * (DifFinCurrent.TotalDays + 1), 1, MidpointRounding.ToEven)
 
                         FlgCalc = True
 
@@ -876,7 +886,7 @@ Public Class clsCreditsCache
     End Sub
 
     ''' <summary>
-    ''' Picks the table set from the order type returned by FpcConfig, and ASS uses the GEM set. Up
+    ''' Picks the table set from the order type returned by FpcConfig, and ASS and CDL use the GEM set. Up
     ''' to 14 attempts are made. An attempt fails if it throws or if Persone and Accrediti both come
     ''' back empty. The pause between attempts is 2 to 7 s, so giving up can take about 13 × 7 s ≈
     ''' 91 s.
@@ -894,6 +904,7 @@ Public Class clsCreditsCache
                     ElseIf FpcConfig.GetCodTipoOrdine(conn, False, Nothing) = "AVV" Then
                         LoadData_AVV()
                     ElseIf FpcConfig.GetCodTipoOrdine(conn, False, Nothing) = "CDL" Then
+                        LoadData_GEM()
                     ElseIf FpcConfig.GetCodTipoOrdine(conn, False, Nothing) = "COM" Then
                         LoadData_COM()
                     ElseIf FpcConfig.GetCodTipoOrdine(conn, False, Nothing) = "GEM" Then
@@ -1002,8 +1013,8 @@ Public Class clsCreditsCache
     End Function
 
     ''' <summary>
-    ''' Unlike GetSqlToLoadCredits, this query has no condition requiring DataEvento and
-    ''' DataApprovazione, so rows lacking either can enter the cache through UpdateCFPSinglePerson.
+    ''' Like GetSqlToLoadCredits, this query requires DataEvento and DataApprovazione, so rows
+    ''' lacking either do not enter the cache through UpdateCFPSinglePerson.
     ''' </summary>
     Private Function GetSqlToLoadCreditsSinglePerson(idPersona As Integer) As String
         Try
@@ -1040,6 +1051,7 @@ Public Class clsCreditsCache
                         "LEFT JOIN LC_AccreditiTipiAnnullamenti " & _
                         "ON Accrediti.TipoAnnullamento = LC_AccreditiTipiAnnullamenti.IDAnnullamento " & _
                 "WHERE (Accrediti.IDPersona = " & idPersona.ToString & " ) " & _
+                " AND ((Not (Accrediti.DataEvento) Is Null)) AND ((Not (Accrediti.DataApprovazione) Is Null)) " & _
                 "ORDER BY Accrediti.DataEvento"
 
         Catch ex As Exception
