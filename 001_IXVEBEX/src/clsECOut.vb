@@ -89,7 +89,6 @@ Public MustInherit Class clsECOut
 		Set(ByVal Value As Array)
 			If Not IsNothing(Value) Then
 				If Not IsNothing(p_arrayIDPersonaReport) Then
-					Array.Clear(p_arrayIDPersonaReport, 0, p_arrayIDPersonaReport.Length)
 					p_arrayIDPersonaReport = Nothing
 				End If
 				' The copy is typed Int32, so Array.Copy throws if Value holds elements that
