@@ -96,19 +96,21 @@ Public Class clsPeople
             Else
                 ' The first shared instance is loaded before it is returned, so the first caller
                 ' never sees an empty cache.
-                clsPeopleInstance = New clsPeople(stConn, parAddNullName)
+                Dim loadedPeople As clsPeople = New clsPeople(stConn, parAddNullName)
                 'L'inizializzazione deve essere sincrona perche il baco con i decimali ** Esiste anche qua
-                clsPeopleInstance.RefreshData()
+                loadedPeople.RefreshData()
+                clsPeopleInstance = loadedPeople
             End If
             Return clsPeopleInstance
         Else
             ' With autoReloadTimer off, every call builds and loads a new instance and replaces
             ' the shared one, so each call pays for a full query.
             clsPeopleInstance = Nothing
-            clsPeopleInstance = New clsPeople(stConn, parAddNullName)
+            Dim reloadedPeople As clsPeople = New clsPeople(stConn, parAddNullName)
             'L'inizializzazione deve essere sincrona perche il baco con i decimali ** Esiste anche qua
-            clsPeopleInstance.RefreshData()
-            Return clsPeopleInstance
+            reloadedPeople.RefreshData()
+            clsPeopleInstance = reloadedPeople
+            Return reloadedPeople
 
         End If
     End Function
@@ -153,10 +155,12 @@ Public Class clsPeople
     '*******************************************************************************
     Public Sub RefreshCacheIfNeeded_AndNobodyIsUsingData()
         Static nRefreshCacheIfNeeded As Integer = 0
+        Dim guardAcquired As Boolean = False
         Try
             ' Only one caller at a time runs the change check. Callers that find the guard at 1
             ' return at once, without waiting and without reloading.
             If 0 = System.Threading.Interlocked.CompareExchange(nRefreshCacheIfNeeded, 1, 0) Then
+                guardAcquired = True
                 g.IsPortaleUpdating.Invoke()
                 Try
                     If (connection.State <> ConnectionState.Open) Then connection.Open()
@@ -172,7 +176,7 @@ Public Class clsPeople
             ' Errors are logged and not rethrown, so a failed check leaves the cache as it was.
             ReallyCommonCommand.Log(ex, False, "", True, False)
         Finally
-            nRefreshCacheIfNeeded = 0
+            If guardAcquired Then nRefreshCacheIfNeeded = 0
         End Try
     End Sub
 
@@ -185,6 +189,8 @@ Public Class clsPeople
             g.IsPortaleUpdating.Invoke()
             ' This sets dataLoading to 1 only if it was 0. A result of 0 means this caller owns
             ' the load; any other value means a load is already running.
+            ' While a getter is reading the cache no reload starts; the next check tries again.
+            If dataUsing <> 0 Then Return
             statoLoading = System.Threading.Interlocked.CompareExchange(dataLoading, 1, 0)
         End SyncLock
         If statoLoading = 0 Then
