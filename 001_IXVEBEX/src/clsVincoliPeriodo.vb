@@ -75,9 +75,8 @@ Public Class clsVincoliPeriodo
     End Sub
 
     ''' <summary>
-    ''' Errors are only logged and never reach the caller. After a failed or empty load the
-    ''' properties may keep earlier values or be partly updated, so callers cannot tell whether the
-    ''' load worked.
+    ''' Errors are logged and then passed on to the caller. After a failed or empty load the
+    ''' properties may keep earlier values or be partly updated.
     ''' </summary>
     Public Sub LoadData(ByVal LoadDataMode As loadDataMode)
         Try
@@ -96,6 +95,7 @@ Public Class clsVincoliPeriodo
             LoadDataInternal(GetSQLLoadData(LoadDataMode))
         Catch ex As Exception
             ErrorLog.Log(ex, False, "", True, True)
+            Throw
         End Try
     End Sub
 
@@ -109,7 +109,7 @@ Public Class clsVincoliPeriodo
 
             ' Only the first returned row is used. The query has no ORDER BY, so when several
             ' rules share a year the chosen one is not fixed. With no rows, Rows(0) throws and the
-            ' exception is only logged.
+            ' exception is logged and passed on.
             p_IDVincoloPeriodo = CInt(results.Rows(0)("IDVincolo"))
             p_IDVincoloGruppoPeriodi = CInt(results.Rows(0)("IDVincoloGruppoAnni"))
             p_NumMinCrediti = CDbl(results.Rows(0)("NumMinCrediti"))
@@ -122,6 +122,7 @@ Public Class clsVincoliPeriodo
             results = Nothing
         Catch ex As Exception
             ErrorLog.Log(ex, False, "", True, True)
+            Throw
         End Try
     End Sub
 
@@ -143,7 +144,7 @@ Public Class clsVincoliPeriodo
             GetSQLLoadData = sql.ToString
         Catch ex As Exception
             ErrorLog.Log(ex, False, "", True, True)
-            ' An empty query makes the following Fill fail, and that failure is also only logged.
+            ' An empty query makes the following Fill fail, and that failure is logged and passed on.
             GetSQLLoadData = ""
         End Try
     End Function
