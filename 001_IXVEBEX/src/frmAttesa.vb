@@ -27,6 +27,7 @@ Public Class frmAttesa
     ''' <remarks></remarks>
     Public Shared Sub Instance(Optional ByVal parWaitMessage As String = "")
         'NB:  PRIMA PREGO ATTENDERE ! SE non settata da codice la picturebox di attesa rimane bianca perchè non trova la immagine di caricamento
+        If Not IsNothing(p_frmAttesa) Then Exit Sub
         If IsNothing(p_frmAttesa) Then p_frmAttesa = New frmAttesa
         myTrhead = New System.Threading.Thread(New System.Threading.ThreadStart(Sub() ShowFormAttesa(parWaitMessage)))
         myTrhead.IsBackground = True
@@ -35,8 +36,12 @@ Public Class frmAttesa
 
     Private Shared myTrhead As System.Threading.Thread
     Public Shared Sub CloseFormAttesa()
-        If Not IsNothing(p_frmAttesa) Then
-            p_frmAttesa.Invoke(New CloseDelegate(AddressOf CloseFormInternal))
+        Dim f As frmAttesa = p_frmAttesa
+        If Not IsNothing(f) Then
+            Do While Not f.IsHandleCreated AndAlso myTrhead IsNot Nothing AndAlso myTrhead.IsAlive
+                System.Threading.Thread.Sleep(10)
+            Loop
+            If f.IsHandleCreated Then f.Invoke(New CloseDelegate(AddressOf CloseFormInternal))
         End If
     End Sub
 
