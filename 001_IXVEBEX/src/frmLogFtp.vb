@@ -59,7 +59,7 @@ Public Class frmLogFtp
         Try
             ' Cleared so that later messages are dropped instead of being invoked on a closed
             ' form.
-            mFrmLogFtp = Nothing
+            If mFrmLogFtp Is Me Then mFrmLogFtp = Nothing
         Catch ex As Exception
             ReallyCommonCommand.Log(ex, False, "", True, True)
         End Try
