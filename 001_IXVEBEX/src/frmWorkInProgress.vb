@@ -3,6 +3,7 @@ Imports Infragistics.Win.Misc
 
 Public Class frmWorkInProgress
     Private Shared myTrhead As System.Threading.Thread
+    Private Shared formReady As New System.Threading.ManualResetEvent(False)
     Public Shared waitForm As frmWorkInProgress
 
     Private p_defaultCaption As String = "Elaborazione in corso..."
@@ -79,10 +80,13 @@ Public Class frmWorkInProgress
     ''' </summary>
     Public Shared Sub InstanceWaitScreen(Optional ByVal parStrMessage As String = "", Optional parBtnStopProcessingVisible As Boolean = False)
         If IsNothing(waitForm) Then
+            formReady.Reset()
             myTrhead = New System.Threading.Thread(Sub() ShowForm(parStrMessage, parBtnStopProcessingVisible))
             ' A background thread does not keep the process alive at exit.
             myTrhead.IsBackground = True
             myTrhead.Start()
+            ' Waits until the form and its window handle exist, so later calls see waitForm.
+            formReady.WaitOne()
         End If
     End Sub
 
@@ -104,6 +108,9 @@ Public Class frmWorkInProgress
         ' An empty message leaves the label blank; the caption stays the default.
         waitForm.lblAction.Text = parStrMessage
         waitForm.uBtnStopProcessing.Visible = parBtnStopProcessingVisible
+        ' Creates the window handle on this thread so Invoke can reach the form.
+        Dim h As IntPtr = waitForm.Handle
+        formReady.Set()
         ' Blocks until the form closes, then the thread ends.
         Application.Run(waitForm)
     End Sub
