@@ -58,9 +58,9 @@ Public Module modPlannedTasksUtilsConstants
             Dim builderParameters As System.Text.StringBuilder = New System.Text.StringBuilder
 
             builderParameters.Append("/Create")
-            builderParameters.Append(" /RU " + oParam.userName) ' user credentials
-            builderParameters.Append(" /RP " + oParam.userPassword) ' user credentials
-            builderParameters.Append(" /TN " + oParam.taskName)
+            builderParameters.Append(" /RU " + QuoteArg(oParam.userName)) ' user credentials
+            builderParameters.Append(" /RP " + QuoteArg(oParam.userPassword)) ' user credentials
+            builderParameters.Append(" /TN " + QuoteArg(oParam.taskName))
 
             If oParam.runOnlyOnce Then
                 builderParameters.Append(" /SC ONCE") ' and so on ...)
@@ -119,7 +119,7 @@ Public Module modPlannedTasksUtilsConstants
                 processPlannedTaskDelete.StartInfo.StandardErrorEncoding = System.Text.Encoding.GetEncoding(850)
                 processPlannedTaskDelete.StartInfo.StandardOutputEncoding = System.Text.Encoding.GetEncoding(850)
                 processPlannedTaskDelete.StartInfo.Arguments = "/Delete" &
-                                                               " /TN " + oParam.taskName &
+                                                               " /TN " + QuoteArg(oParam.taskName) &
                                                                " /F"
                 processPlannedTaskDelete.Start()
 
@@ -158,7 +158,7 @@ Public Module modPlannedTasksUtilsConstants
             Dim builderParameters As System.Text.StringBuilder = New System.Text.StringBuilder
 
             builderParameters.Append("/Delete")
-            builderParameters.Append(" /TN " + parTaskName)
+            builderParameters.Append(" /TN " + QuoteArg(parTaskName))
             builderParameters.Append(" /F /HRESULT") 'and so on (maybe after add / F )
 
 
@@ -200,7 +200,7 @@ Public Module modPlannedTasksUtilsConstants
             Dim builderParameters As System.Text.StringBuilder = New System.Text.StringBuilder
 
             builderParameters.Append("/Query")
-            builderParameters.Append(" /TN " + parTaskName)
+            builderParameters.Append(" /TN " + QuoteArg(parTaskName))
             builderParameters.Append(" /HRESULT")
 
             processPlannedTask.StartInfo.Arguments = builderParameters.ToString
@@ -224,6 +224,12 @@ Public Module modPlannedTasksUtilsConstants
             Return False
         Finally
         End Try
+    End Function
+    Private Function QuoteArg(ByVal value As String) As String
+        If value Is Nothing Then value = String.Empty
+        Dim escaped As String = System.Text.RegularExpressions.Regex.Replace(value, "(\\*)""", "$1$1\""")
+        escaped = System.Text.RegularExpressions.Regex.Replace(escaped, "(\\+)$", "$1$1")
+        Return """" & escaped & """"
     End Function
 #End Region
 End Module
