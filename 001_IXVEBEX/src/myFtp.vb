@@ -39,7 +39,7 @@ Public Class myFtp
       ' When the transfer is switched off this returns True, so callers carry on as if it
       ' succeeded. The existence check below has not run yet, so a missing file is not reported
       ' while FTP is disabled.
-      If Not CBool(wrk) Then
+      If wrk = "" OrElse Not CBool(wrk) Then
         Return True '(se ho cancellato il param o lo metto a False l'upload e' disabilitato)
       End If
       '
@@ -215,7 +215,7 @@ Public Class myFtp
       Dim wrk As String = SQLUtils.ExecSqlScalar("SELECT valore FROM Z_Opzioni WHERE Gruppo='Formazione' AND Nome='XmlFtpEnabled'", DBConnection, "", Nothing, False, True)
       ' Same rule as upload: when FTP is disabled the download counts as done, and no local file
       ' is produced.
-      If Not CBool(wrk) Then
+      If wrk = "" OrElse Not CBool(wrk) Then
         Return True '(se ho cancellato il param o lo metto a False il download e' disabilitato)
       End If
       '
@@ -422,7 +422,7 @@ Public Class myFtp
       Dim wrk As String = SQLUtils.ExecSqlScalar("SELECT valore FROM Z_Opzioni WHERE Gruppo='Formazione' AND Nome='XmlFtpEnabled'", DBConnection, "", Nothing, False, True)
       ' Delete follows the same XmlFtpEnabled switch as download. When FTP is disabled, nothing is
       ' removed and True is returned.
-      If Not CBool(wrk) Then
+      If wrk = "" OrElse Not CBool(wrk) Then
         Return True '(se ho cancellato il param o lo metto a False il download e' disabilitato)
       End If
       '

@@ -119,6 +119,20 @@ Public Class FtpTests
     End Sub
 
     <Fact>
+    Public Sub ISIupload_ISIdownload_ISIdelete_WithoutTheEnableSettingAreSwitchedOff()
+        Dim name As String = "off-" & Guid.NewGuid.ToString("N") & ".bin"
+        Dim sent As String = LocalFile(name)
+        Using db As New TrainingDatabase
+            Settings(db, "/")
+            db.Exec("DELETE FROM Z_Opzioni WHERE Nome = ?", "XmlFtpEnabled")
+            Assert.True(myFtp.ISIupload(db.Connection, sent, False))
+            Assert.True(myFtp.ISIdownload(db.Connection, name, sent & ".back", False))
+            Assert.True(myFtp.ISIdelete(db.Connection, name))
+            Assert.False(File.Exists(sent & ".back"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FtpConfig_ShowsTheXmlFtpSettingsAndSavesTheEditedValueWhenClosed()
         Using db As New TrainingDatabase
             Settings(db, "/in")
