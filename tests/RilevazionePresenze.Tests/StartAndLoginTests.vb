@@ -38,6 +38,21 @@ Public Class StartAndLoginTests
         Assert.True(CheckLogin("admin", "admin"))
     End Sub
 
+    <Fact>
+    Public Sub Login_FailedByADuplicatedUser_IsNotGrantedWhenTheFormCloses()
+        loginLibrary.ImportaSoloTabellaUtenti_SeDbRemotoDisponibile()
+        TestDatabases.RunScript(g.PresenzeDbFileName, "INSERT INTO U_Utenti (NomeUtente, HashedPassword, DataPassword, flgDisabilitato) SELECT NomeUtente, HashedPassword, DataPassword, flgDisabilitato FROM U_Utenti WHERE NomeUtente = 'admin'")
+        Using f As New frmLoginFormazione(Principale.PresenzeDbISIConn.getOleDbConnection)
+            f.Show()
+            f.Controls.Find("txtUserName", True).Single().Text = "admin"
+            f.Controls.Find("txtPassword", True).Single().Text = "admin"
+            Dim ex = Assert.ThrowsAny(Of Exception)(Sub() DirectCast(f.Controls.Find("btnConfirm", True).Single(), System.Windows.Forms.Button).PerformClick())
+            Assert.Contains("duplicato", ex.Message)
+            DirectCast(f.Controls.Find("btnCancel", True).Single(), System.Windows.Forms.Button).PerformClick()
+            Assert.False(f.loginOK)
+        End Using
+    End Sub
+
     ''' <summary>Runs start.sh's check on a registry key's folder: true when it keeps the database path.</summary>
     Private Shared Function StartScriptSeesThePath(ByVal keyFolder As String) As Boolean
         Using bash = Process.Start(New ProcessStartInfo("bash") With {.RedirectStandardInput = True, .UseShellExecute = False, .WorkingDirectory = TestDatabases.Root})

@@ -310,6 +310,7 @@ Public Class frmLoginFormazione
 
             Me.Close()
         Catch ex As Exception
+            check = False
             loginOK = False
             Throw
         Finally
