@@ -185,7 +185,7 @@ Public Class ISIRS232SingolaTraccia
                     readValue = ""
                     ' A partial line with no CR/LF before the timeout is discarded here.
                     strTratta = ""
-                    currentTraccia = 1
+                    currentTraccia = tracce.Count + 1
                     ' Each Read(1) blocks for up to the port timeout, so a stop request is
                     ' noticed within about one timeout.
                     Do While 1 And Not intFineStringhe And TerminaThread = 0
