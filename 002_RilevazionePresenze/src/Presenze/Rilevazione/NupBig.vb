@@ -31,7 +31,9 @@ Public Class NupBig
             Valore = txtValore.Text
             If Valore < 0 Then
                 Valore = 0
+                ' Setting the text re-enters this handler, which raises NupTextChanged.
                 txtValore.Text = "0"
+                Exit Sub
             End If
         Catch ex As Exception
             MessageBox.Show("Valore non valido")
