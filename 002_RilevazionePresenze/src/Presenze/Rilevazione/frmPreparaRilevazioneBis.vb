@@ -849,12 +849,13 @@ Public Class frmPreparaRilevazioneBis
                         If reader.NamespaceURI <> "http://www.w3.org/2000/xmlns/" Then
                             Dim v As String = reader.Value
                             Dim p As Integer = v.IndexOf(":"c)
-                            ' Only values of the form "prefix:name" are checked; p > 0 ignores
-                            ' values with no colon or a leading one. If the prefix is not
+                            ' Values of the form "prefix:name" are checked against the prefix,
+                            ' and values with no colon against the default namespace; p <> 0
+                            ' ignores values with a leading colon. If the prefix is not
                             ' declared, LookupNamespace gives Nothing and the value is not
                             ' checked.
-                            If p > 0 Then
-                                Dim ns As String = reader.LookupNamespace(v.Substring(0, p))
+                            If p <> 0 Then
+                                Dim ns As String = reader.LookupNamespace(If(p > 0, v.Substring(0, p), ""))
                                 Dim localName As String = v.Substring(p + 1)
                                 Dim b As Integer = localName.IndexOf("["c)
                                 ' Strips an array bound, so "a1:Foo[2]" is checked as type "Foo".
