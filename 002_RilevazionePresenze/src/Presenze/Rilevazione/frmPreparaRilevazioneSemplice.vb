@@ -284,6 +284,7 @@ Public Class frmPreparaRilevazioneSemplice
                 partType = frmRilevatore.enTipoPartecipante.Non_Iscritto
             Else
                 MsgBox("Selezionare la tipologia di partecipanti ammessi alla lezione.", MsgBoxStyle.Information)
+                pannello.Dispose()
                 Exit Sub
             End If
             pannello.LezioneAbilitataAdd(idEdizione, idLezione, partType)
