@@ -22,18 +22,17 @@ Namespace Presenze.Rilevazione
             Try
                 Dim Rows() As System.Data.DataRow
                 SyncLock TableBadges
-                    ' Rows(0) is read without checking the length. An unknown badge number makes
-                    ' it throw, the Catch logs the call, and the method returns False.
+                    ' An unknown badge number gives no rows, and the matricola table is tried.
                     Rows = TableBadges.Select("Numero = " & NumeroBadge.ToString)
                 End SyncLock
                 RetIDPersona = -1
                 RetIDPersonaFound = False
-                If Rows(0).Item("IDPersona") IsNot Nothing AndAlso Rows(0).Item("IDPersona").GetType IsNot GetType(System.DBNull) AndAlso Not Rows(0).Item("IDPersona").ToString = "" Then
+                If Rows.Length > 0 AndAlso Rows(0).Item("IDPersona") IsNot Nothing AndAlso Rows(0).Item("IDPersona").GetType IsNot GetType(System.DBNull) AndAlso Not Rows(0).Item("IDPersona").ToString = "" Then
                     RetIDPersona = CInt(Rows(0).Item("IDPersona"))
                     RetIDPersonaFound = True
                 Else
-                    ' Only when the badge row has no usable IDPersona is the same badge number
-                    ' looked up in TableCdMatrIDpersona.
+                    ' Only when there is no badge row or it has no usable IDPersona is the same
+                    ' badge number looked up in TableCdMatrIDpersona.
                     Dim rowsIDPersona() As DataRow
                     SyncLock TableCdMatrIDpersona
                         rowsIDPersona = TableCdMatrIDpersona.Select("Numero = " & NumeroBadge.ToString)
@@ -48,7 +47,7 @@ Namespace Presenze.Rilevazione
                 Else
                     NomeImmagineIDPersona = ""
                 End If
-                If Rows(0).Item("cd_matr") IsNot Nothing AndAlso Rows(0).Item("cd_matr").GetType IsNot GetType(System.DBNull) AndAlso Not Rows(0).Item("cd_matr").ToString = "" Then
+                If Rows.Length > 0 AndAlso Rows(0).Item("cd_matr") IsNot Nothing AndAlso Rows(0).Item("cd_matr").GetType IsNot GetType(System.DBNull) AndAlso Not Rows(0).Item("cd_matr").ToString = "" Then
                     NomeImmagineCodiceMatricola = "C" & Rows(0).Item("cd_matr").ToString & ".jpg"
                 Else
                     NomeImmagineCodiceMatricola = ""
@@ -609,7 +608,10 @@ Namespace Presenze.Rilevazione
             Try
                 If ImpostaEbloccaOraAdesso Then
                     'Imposta ORA
-                    htAdesso.Item(Thread.CurrentThread.GetHashCode) = (Date.Now.Hour * 60) + Date.Now.Minute
+                    Dim OraCorrente As Date = Date.Now
+                    SyncLock htAdesso
+                        htAdesso.Item(Thread.CurrentThread.GetHashCode) = (OraCorrente.Hour * 60) + OraCorrente.Minute
+                    End SyncLock
                 End If
 
                 Dim Adesso As Integer = CInt(htAdesso.Item(Thread.CurrentThread.GetHashCode))
