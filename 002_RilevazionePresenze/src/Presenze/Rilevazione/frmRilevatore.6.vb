@@ -762,7 +762,7 @@ Partial Public Class frmRilevatore
             ' The result is still False.
             Try
                 UI.pnlMsg = "ERRORE nella generazione dello StatoPersona!"
-                UI.pnlMsgColore = System.Drawing.Color.FromArgb(0, 255, 0, 0)
+                UI.pnlMsgColore = System.Drawing.Color.FromArgb(255, 255, 0, 0)
             Catch exUI As Exception
                 'Classic Error...
             End Try
