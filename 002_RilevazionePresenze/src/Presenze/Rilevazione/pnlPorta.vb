@@ -275,6 +275,7 @@ Partial Public Class pnlPorta
                 Else
                     Dim ThumbHeight As Integer
                     Dim ThumbWidth As Integer
+                    Dim OldFoto As Image = pbFoto.Image
                     ' VB "/" divides in floating point, and assigning the result to an Integer
                     ' rounds to the nearest even value. Example: 158×85 gives 2 > 1, so
                     ' ThumbHeight = 85 / 2 = 42.5 → 42 and the thumbnail is 79×42. For 79×170,
@@ -287,6 +288,9 @@ Partial Public Class pnlPorta
                     Else
                         ThumbWidth = Value.Width / (Value.Height / FotoHeight)
                         pbFoto.Image = Value.GetThumbnailImage(ThumbWidth, 85, Nothing, Nothing)
+                    End If
+                    If Not IsNothing(OldFoto) AndAlso OldFoto IsNot Value Then
+                        OldFoto.Dispose()
                     End If
                     pnlFoto.Visible = True
                 End If
