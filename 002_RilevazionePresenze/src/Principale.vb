@@ -137,6 +137,10 @@ Module Principale
 
             Else
                 MsgBox("Database locale non trovato!", MsgBoxStyle.Exclamation)
+                PresenzeDbISIConn = New ISIADOLibs.ISIConn(ISIADOLibs.ISIConn.enConnectionType.OLEDb, _
+                                           ISIADOLibs.ISIConn.enConnectionPolicy.EntireApplication, _
+                                           GetDbConnectionString(g.enDbTypes.PresenzeDb), _
+                                           ISIADOLibs.ISIConn.enUpdatePolicy.immediate, 10)
             End If
 
             AggiornaTabellaUtenti()
