@@ -110,17 +110,17 @@ Public Class SerialPortReader
 
     Private Sub SerialDataReceived(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs)
         ' Protegge dalla rientranza
-        Static alreadyInEvent As Boolean = False
+        Static alreadyInEvent As Integer = 0
 
         ' A DataReceived raised while a read loop is running is ignored. The loop that is already
         ' running picks up those bytes.
-        If alreadyInEvent Then
+        If Threading.Interlocked.CompareExchange(alreadyInEvent, 1, 0) <> 0 Then
             If IsDebugCompiled() Then
             End If
         Else
 
             '
-            alreadyInEvent = True
+            ' Il flag e' gia' impostato atomicamente dal controllo iniziale
             '
             Try
                 ' The blink is queued first so it shows while the rest of the reading is still
@@ -157,7 +157,7 @@ Public Class SerialPortReader
             Finally
                 ' The flag is reset in Finally so that a failed read does not block all later
                 ' events.
-                alreadyInEvent = False
+                Threading.Interlocked.Exchange(alreadyInEvent, 0)
             End Try
         End If
 
