@@ -11,7 +11,7 @@ Partial Public Class SerialPortReaderMifare1k
     Private myBMU01 As BMU01
     Private trdMifare1k As Thread
     ''' <summary>
-    ''' Shared by all instances. A stop on any reader ends every running loop, and a new loop clears
+    ''' Shared by all instances. A stop on any reader ends every running loop, and each start clears
     ''' it for all of them.
     ''' </summary>
     Private Shared pStopPresenceDetection As Boolean
@@ -38,6 +38,9 @@ Partial Public Class SerialPortReaderMifare1k
             If ISIBadge.ReadMifare1k(False) Then
                 If myBMU01.ConnectPortAndDevice(Me.comPortNumber, 9600) = 0 Then
 
+                    ' Cleared before the thread starts so a stop from an earlier session does not end
+                    ' this loop at once.
+                    pStopPresenceDetection = False
                     trdMifare1k = New Thread(AddressOf ThreadMifare1kTask)
                     trdMifare1k.IsBackground = True
                     trdMifare1k.Start()
@@ -53,10 +56,10 @@ Partial Public Class SerialPortReaderMifare1k
     Public Overrides Sub FineRicezione()
         Try
             If Not IsNothing(myBMU01) Then
-                ' The flag is raised first, and the short pause gives the loop a chance to see it
-                ' before the port is closed under it.
+                ' The flag is raised first, and the reading thread is waited for before the port
+                ' is closed.
                 pStopPresenceDetection = True
-                System.Threading.Thread.Sleep(50)
+                If Not IsNothing(trdMifare1k) Then trdMifare1k.Join()
                 myBMU01.DisconnectPortAndDevice()
             End If
         Catch ex As Exception
@@ -93,12 +96,11 @@ Partial Public Class SerialPortReaderMifare1k
     ''' </summary>
     Public Sub UseReadData(ByVal pReadDataString As Object)
         Try
-            Static sParsedData As New Hashtable
+            Dim sParsedData As New Hashtable
 
             Dim lSingleBadgeStringRead As String
             lSingleBadgeStringRead = pReadDataString.ToString.Trim
-            ' The reading is always stored under key 0, so the table must be empty before each add
-            ' or Add throws on the duplicate key.
+            ' The reading is always stored under key 0, in a table of its own for each reading.
             If Not sParsedData.ContainsValue(lSingleBadgeStringRead) Then sParsedData.Add(0, lSingleBadgeStringRead)
 
             Try
@@ -135,9 +137,6 @@ Partial Public Class SerialPortReaderMifare1k
 
         myBMU01.BMU01LedLight(myBMU01.icDev, 3)
 
-        ' Cleared at thread start so a stop from an earlier session does not end this loop at
-        ' once.
-        pStopPresenceDetection = False
         Dim blk_sector_curr As Byte
         Dim blk_addr_curr As Byte
         Dim DeviceAddress As Byte
@@ -213,6 +212,10 @@ Partial Public Class SerialPortReaderMifare1k
                             ' The absolute block is sector * 4 + block within sector. For example,
                             ' sector 1 block 0 gives block 4, and sector 0 block 1 gives block 1.
                             intStatus = myBMU01.Read_MifareOneS50(myBMU01.icDev, (blk_sector_curr * 4) + blk_addr_curr, pRead, DeviceAddress)
+                            If intStatus <> 0 Then
+                                myBMU01.OperationKO(myBMU01.icDev)
+                                Exit Try
+                            End If
                             ' One block is 16 bytes, so only the first 16 bytes of the 256-byte
                             ' buffer are decoded.
                             vData = System.Array.CreateInstance(GetType(Byte), 4 * 4)
