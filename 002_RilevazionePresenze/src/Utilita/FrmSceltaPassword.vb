@@ -30,7 +30,7 @@ Public Class frmSceltaPassword
                 .Close()
                 nuovaPassword = .PasswordDigitata
             Else
-                frmRichiestaPasswordFrm.Close()
+                .Close()
                 Exit Sub
             End If
         End With
