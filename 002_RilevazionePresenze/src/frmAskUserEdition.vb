@@ -168,13 +168,16 @@ Public Class frmAskUserEdition
     Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
         Try
             TimerCambiaSfondo.Enabled = False
-            QI.flgAction = Presenze.Rilevazione.frmRilevatore.UIAction.uiUpdatePanel
-            QI.LezioniAgibili = Nothing
-            QI.pnlTitolo = "Strisciata annullata!"
-            QI.pnlDesc = QI.NomePersona & " Ha annullato la strisciata!" & vbCrLf & "ORE " & Now.ToLongTimeString
+            ' With an empty list the cancel message was already queued by init.
+            If lst.Items.Count > 0 Then
+                QI.flgAction = Presenze.Rilevazione.frmRilevatore.UIAction.uiUpdatePanel
+                QI.LezioniAgibili = Nothing
+                QI.pnlTitolo = "Strisciata annullata!"
+                QI.pnlDesc = QI.NomePersona & " Ha annullato la strisciata!" & vbCrLf & "ORE " & Now.ToLongTimeString
 
-            QI.LogMessage = QI.NomePersona & " Strisciata Annullata Dall'Utente!"
-            QueuePointer.Enqueue(QI)
+                QI.LogMessage = QI.NomePersona & " Strisciata Annullata Dall'Utente!"
+                QueuePointer.Enqueue(QI)
+            End If
 
             abilitaChiusura = True
             Me.Close()
