@@ -44,6 +44,7 @@ Public Class frmEsportazione
         Dim fmOpenDbPathTest As New frmOpenDbPathTest
         ' The dialog is modal, so loading does not start until it is closed.
         fmOpenDbPathTest.ShowDialog()
+        fmOpenDbPathTest.Dispose()
         ' InitData must come before LoadDataEdizioni, which reuses daEdizioni and the SQL set
         ' there.
         Me.InitData()
@@ -134,15 +135,14 @@ Public Class frmEsportazione
 
             daEdizioni.SelectCommand.CommandText = stSQLlistaEventiFiltrata
             IXVEBEX.DataUtils.LoadData(dtEdizioni, daEdizioni, "", True)
-
-            Me.ugEventi.EndUpdate()
-            Me.ugEventi.ResumeRowSynchronization()
-            Me.ugEventi.Rows.Refresh(RefreshRow.ReloadData)
         Catch ex As Exception
             ErrorLog.Log("Errore LoadDataEdizioni ", ex, False, "", True, True, False)
         Finally
             Try
                 Me.Cursor = Cursors.Default
+                Me.ugEventi.EndUpdate()
+                Me.ugEventi.ResumeRowSynchronization()
+                Me.ugEventi.Rows.Refresh(RefreshRow.ReloadData)
             Catch exFinally As Exception
                 ErrorLog.Log("Errore LoadDataEdizioni Finally", exFinally, False, "", True, True, False)
             End Try
@@ -187,15 +187,14 @@ Public Class frmEsportazione
             End If
 
             IXVEBEX.DataUtils.DataTableSetColumnsReadOnlyFlag(dtLezioni, True)
-
-            Me.ugLezioni.EndUpdate()
-            Me.ugLezioni.ResumeRowSynchronization()
-            Me.ugLezioni.Rows.Refresh(RefreshRow.ReloadData)
         Catch ex As Exception
             ErrorLog.Log("Errore LoadDataLezioni ", ex, False, "", True, True, False)
         Finally
             Try
                 Me.Cursor = Cursors.Default
+                Me.ugLezioni.EndUpdate()
+                Me.ugLezioni.ResumeRowSynchronization()
+                Me.ugLezioni.Rows.Refresh(RefreshRow.ReloadData)
             Catch exFinally As Exception
                 ErrorLog.Log("Errore LoadDataLezioni Finally", exFinally, False, "", True, True, False)
             End Try
@@ -484,6 +483,9 @@ Public Class frmEsportazione
                 ' ESPORTAZIONE LEZIONE ESPORTATA (SE NECESSARIO)
                 '****************************************************************************
 
+                'CHIUDO TRANSAZIONE DATABASE
+                ChiudiTransazione(Trans, True)
+
                 sSQL = "SELECT COUNT(*) FROM Z_LezioniEsportate WHERE IDEdizione = " & IDEdizione & " AND IDLezione = " & IDLezione
                 iCntPres = CInt(Principale.PresenzeDbISIConn.ISIExecuteScalar(sSQL, ISIConn.enDBExceptionBehavior.ThrowException, Nothing).result) ' Nel database locale
 
@@ -497,12 +499,9 @@ Public Class frmEsportazione
                     sSQL = "INSERT INTO Z_LezioniEsportate (IDEdizione,IDLEzione,DataEsportazione) VALUES (" & IDEdizione & "," & IDLezione & "," & strDataImp & ")"
                 End If
                 ' This goes to the local database outside Trans, so the rollback in the Catch
-                ' below does not undo it. It is the last write before the commit, so any earlier
-                ' failure skips it.
+                ' below does not undo it. It runs only after the commit has succeeded, so any
+                ' earlier failure skips it.
                 Principale.PresenzeDbISIConn.ISIExecuteNonQuery(sSQL, ISIConn.enDBExceptionBehavior.ThrowException, True, Nothing)
-
-                'CHIUDO TRANSAZIONE DATABASE
-                ChiudiTransazione(Trans, True)
             Catch exIntTrans As Exception
                 ' Trans may still be Nothing if the failure came before ApriTransazione;
                 ' ChiudiTransazione catches that case too. The rethrow goes to the outer Catch,
@@ -532,9 +531,8 @@ Public Class frmEsportazione
     End Sub
 
     ''' <summary>
-    ''' Commits or rolls back trans. Any exception, including one from a Nothing trans, is only
-    ''' written to the console and not rethrown, so callers carry on as if the transaction had
-    ''' closed.
+    ''' Commits or rolls back trans. A failed rollback, including one from a Nothing trans, is only
+    ''' written to the console and not rethrown. A failed commit is written and then rethrown.
     ''' </summary>
     Private Sub ChiudiTransazione(ByVal trans As IDbTransaction, ByVal commit As Boolean)
         Try
@@ -545,6 +543,7 @@ Public Class frmEsportazione
             End If
         Catch exTrans As Exception
             Console.WriteLine("Eccezione in ChiudiTransazione: messaggio: " & exTrans.Message)
+            If commit Then Throw
         End Try
     End Sub
 
