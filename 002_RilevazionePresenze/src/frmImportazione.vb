@@ -43,6 +43,7 @@ Public Class frmImportazione
         ' is not checked here.
         Dim Frm As New frmOpenDbPathTest()
         Frm.ShowDialog()
+        Frm.Dispose()
         RemoteDbConn = New OleDb.OleDbConnection( _
                        Principale.GetDbConnectionString(g.enDbTypes.AlboDb))
         RemoteDbConn.Open()
@@ -174,6 +175,7 @@ Public Class frmImportazione
 
     Private Sub Importa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Importa.Click
         Dim ok_anag_iscr As Boolean = True
+        Dim daoAperto As Boolean = False
         Dim StrLogerrore As New System.Text.StringBuilder("")
 
         Try
@@ -191,13 +193,14 @@ Public Class frmImportazione
                 Return
             End If
 
+            mustDeletePrecData = False
             If CBool(uGrid.ActiveRow.Cells("GiaImportata").Value) Then
                 Dim frm As New frmImportOption()
                 frm.StartPosition = FormStartPosition.CenterScreen
                 frm.ShowDialog()
 
                 ' This is set only when the edition was imported before. Otherwise the field keeps
-                ' its False from Init or the value from an earlier click on this form.
+                ' the False set at the start of this click.
                 mustDeletePrecData = frm.overwriteData
 
                 If frm.cancelImport Then
@@ -258,6 +261,7 @@ Public Class frmImportazione
             '--------------------------------------------------
             Try
                 Principale.PresenzeDbDAOConn = Principale.PresenzeDbDAOEngine.OpenDatabase(LocalDbPath, False, False, ";pwd=<password>")
+                daoAperto = True
             Catch ex As Exception
                 IXVEBEX.ErrorLog.Log("Errore apertura connessione DAO al database LOCALE", ex, False, "", True, True, False)
                 CloseDAOconnections()
@@ -482,6 +486,7 @@ Public Class frmImportazione
 
         Catch ex As Exception
             IXVEBEX.ErrorLog.Log("Errore nell'importazione dei dati", ex, False, "", True, True, False)
+            If daoAperto Then CloseDAOconnections()
 
         Finally
             ' Finally also runs after the early Returns above, so the button is always enabled
@@ -836,6 +841,7 @@ Public Class frmImportazione
     End Sub
 
     Private Sub frmImportazione_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        If RemoteDbConn IsNot Nothing Then RemoteDbConn.Dispose()
 
     End Sub
 

@@ -81,6 +81,31 @@ Public Class DataJobsTests
         Assert.Equal({"2"}, Rows("PresenzeDb", "SELECT IDEdizione FROM Z_EdizioniImportate"))
     End Sub
 
+    <Fact>
+    Public Sub ImportAgain_OverwriteNotConfirmed_ThenAnotherEdition_KeepsThatEditionsSwipes()
+        Import(1)
+        Swipes("EdizionePresenze", {1, 5, 540})                            ' lesson 5 is edition 2's, not imported yet
+        dialogs.Handle = Function(d)
+                             Dim o = TryCast(d, frmImportOption)
+                             If o Is Nothing Then Return False
+                             o.RadioButtonOverwrite.Checked = True
+                             o.btnOK.PerformClick()
+                             Return True
+                         End Function
+        Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
+            f.Show()
+            f.uosFiltro.Controls.OfType(Of RadioButton).Single(Function(r) r.Text = "Tutti").PerformClick()
+            Activate(f.uGrid, "IDEdizione", 1)
+            dialogs.Answer = DialogResult.No                                ' overwrite chosen, then not confirmed
+            f.Importa.PerformClick()
+            dialogs.Answer = DialogResult.Yes
+            Activate(f.uGrid, "IDEdizione", 2)
+            f.Importa.PerformClick()
+        End Using
+        Assert.Equal({"1|5|540"}, Rows("PresenzeDb", "SELECT IDPersona, IDLezione, Ora FROM EdizionePresenze"))
+        Assert.Equal({"1", "2"}, Rows("PresenzeDb", "SELECT IDEdizione FROM Z_EdizioniImportate ORDER BY 1"))
+    End Sub
+
     ''' <summary>Exports a lesson through frmEsportazione as its Esporta button does.</summary>
     Private Sub Export(ByVal idEdizione As Integer, ByVal idLezione As Integer)
         Using f As New frmEsportazione(Principale.PresenzeDbISIConn.getConnection)
