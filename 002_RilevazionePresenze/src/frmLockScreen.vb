@@ -107,6 +107,7 @@ Public Class frmLockScreen
                 Else
                     autorizzazioneOttenuta = False
                 End If
+                frm.Dispose()
             End If
             If autorizzazioneOttenuta = True Then
                 action = actionType.ShowMainMenu
@@ -143,6 +144,7 @@ Public Class frmLockScreen
                 Else
                     autorizzazioneOttenuta = False
                 End If
+                frm.Dispose()
             End If
             If autorizzazioneOttenuta = True Then
                 action = actionType.OpenPreparaRilevazione
@@ -177,6 +179,7 @@ Public Class frmLockScreen
                 Else
                     autorizzazioneOttenuta = False
                 End If
+                frm.Dispose()
             End If
             If autorizzazioneOttenuta = True Then
                 action = actionType.CloseApplication
