@@ -82,6 +82,7 @@ Public Class frmMostraPresenze2
                 frmSceltaLezione.Dispose()
                 Throw New Exception("Operazione Annullata dall'utente!")
             End If
+            frmSceltaLezione.Dispose()
         End If
 
         InitUgridPresenze()
@@ -306,6 +307,7 @@ Public Class frmMostraPresenze2
             uGridPresenze.Text = frmSceltaLezione.Desc
             InitUgridPresenze()
         End If
+        frmSceltaLezione.Dispose()
 
     End Sub
 
