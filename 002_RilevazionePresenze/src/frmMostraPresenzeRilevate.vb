@@ -67,6 +67,7 @@ Public Class frmMostraPresenzeRilevate
                 LezioneScelta.Close() : LezioneScelta.Dispose()
                 Throw New Exception("Operazione Annullata dall'utente!")
             End If
+            LezioneScelta.Dispose()
         End If
 
         InitData()
@@ -210,17 +211,16 @@ Public Class frmMostraPresenzeRilevate
             DataUtils.LoadData(dtPresenze, daPresenze, "Cognome, Nome", True)
 
 
-            ' These calls close the BeginUpdate and SuspendRowSynchronization above, so the grid
-            ' redraws only once after the reload.
-            ugPresenze.EndUpdate()
-            ugPresenze.ResumeRowSynchronization()
-            ugPresenze.Rows.Refresh(Infragistics.Win.UltraWinGrid.RefreshRow.ReloadData)
-
         Catch ex As Exception
             IXVEBEX.ErrorLog.Log("Errore LoadDataEdizioni ", ex, False, "", True, True, False)
         Finally
             Try
                 Me.Cursor = Cursors.Default
+                ' These calls close the BeginUpdate and SuspendRowSynchronization above, so the grid
+                ' redraws only once after the reload.
+                ugPresenze.EndUpdate()
+                ugPresenze.ResumeRowSynchronization()
+                ugPresenze.Rows.Refresh(Infragistics.Win.UltraWinGrid.RefreshRow.ReloadData)
             Catch ex As Exception
                 IXVEBEX.ErrorLog.Log("Errore LoadDataEdizioni Finally", ex, False, "", True, True, False)
             End Try
@@ -323,6 +323,7 @@ Public Class frmMostraPresenzeRilevate
             ugPresenze.Text = LezioneScelta.Desc
             LoadDataEdizioni()
         End If
+        LezioneScelta.Dispose()
     End Sub
 
     Private Sub Esci_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Esci.Click
