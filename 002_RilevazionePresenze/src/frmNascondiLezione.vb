@@ -152,15 +152,18 @@ Public Class frmNascondiLezione
                 .SuspendRowSynchronization()
             End With
 
-            ' carica dtEdizioni
-            daEdizioni.SelectCommand.CommandText = stSQLlistaEventiFiltrata
-            DataUtils.LoadData(dtEdizioni, daEdizioni, "", True)
+            Try
+                ' carica dtEdizioni
+                daEdizioni.SelectCommand.CommandText = stSQLlistaEventiFiltrata
+                DataUtils.LoadData(dtEdizioni, daEdizioni, "", True)
+            Finally
+                With ugEventi
+                    .EndUpdate()
+                    .ResumeRowSynchronization()
+                End With
+            End Try
 
-            With ugEventi
-                .EndUpdate()
-                .ResumeRowSynchronization()
-                .Rows.Refresh(RefreshRow.FireInitializeRow)
-            End With
+            ugEventi.Rows.Refresh(RefreshRow.FireInitializeRow)
 
         Catch ex As Exception
 
@@ -219,14 +222,6 @@ Public Class frmNascondiLezione
 
             DataTableSetColumnsReadOnlyFlag(dtLezioni, True)
 
-            With ugLezioni
-                .EndUpdate()
-                .ResumeRowSynchronization()
-                ' FireInitializeRow runs ugLezioni_InitializeRow again, so the colours follow the
-                ' reloaded flags.
-                .Rows.Refresh(RefreshRow.FireInitializeRow)
-            End With
-
         Catch ex As Exception
 
             ErrorLog.Log("Errore LoadDataLezioni ", ex)
@@ -235,6 +230,13 @@ Public Class frmNascondiLezione
             Try
                 ' This also resets the wait cursor that Esporta_Click sets before it calls here.
                 Me.Cursor = Cursors.Default
+                With ugLezioni
+                    .EndUpdate()
+                    .ResumeRowSynchronization()
+                    ' FireInitializeRow runs ugLezioni_InitializeRow again, so the colours follow the
+                    ' reloaded flags.
+                    .Rows.Refresh(RefreshRow.FireInitializeRow)
+                End With
             Catch ex As Exception
                 ErrorLog.Log("Errore LoadDataLezioni Finally", ex)
             End Try
@@ -310,7 +312,7 @@ Public Class frmNascondiLezione
                     ' This row is what hides the lesson. From now on the lesson shows as Esportata
                     ' and counts towards the edition's exported lessons.
                     SQL = "INSERT INTO Z_LezioniEsportate (IDEdizione,IDLEzione) VALUES (" & IDEdizione & "," & IDLezione & ")"
-                    Principale.PresenzeDbISIConn.ISIExecuteNonQuery(SQL, enDBExceptionBehavior.dbeDontRaiseException, True, Nothing)
+                    Principale.PresenzeDbISIConn.ISIExecuteNonQuery(SQL, enDBExceptionBehavior.dbeRaiseException, True, Nothing)
 
                 End If
 
