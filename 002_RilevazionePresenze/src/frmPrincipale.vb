@@ -155,6 +155,8 @@ Public Class frmPrincipale
                     tagFrmAttiva = ""
                     Dim frmVersione As New frmSplash
                     frmVersione.ShowDialog()
+                    frmVersione.Dispose()
+                    If Me.useLockScreen = True Then Me.AutoLockTimer.Enabled = True
                 Case "TestSeriali"
                     Me.oFrmAttiva = New RilevazionePresenze.fmrSerialPortTester
                 Case "NascondiLezioni"
@@ -252,6 +254,7 @@ Public Class frmPrincipale
         Me.eventsFrmAttivaEnabled = True
         If openAsDialog Then
             Me.oFrmAttiva.ShowDialog()
+            frm.Dispose()
         Else
             Me.oFrmAttiva.Show()
         End If
