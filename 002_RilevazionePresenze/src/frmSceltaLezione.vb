@@ -129,16 +129,17 @@ Public Class frmSceltaLezione
             ugEventi.SuspendRowSynchronization()
             daEdizioni.SelectCommand.CommandText = stSQLlistaEventiFiltrata
             DataUtils.LoadData(dtEdizioni, daEdizioni, "", True)
-            ugEventi.EndUpdate()
-            ugEventi.ResumeRowSynchronization()
-            ugEventi.Rows.Refresh(Infragistics.Win.UltraWinGrid.RefreshRow.ReloadData)
 
         Catch ex As Exception
             ErrorLog.Log("Errore LoadDataEdizioni ", ex, False, "", True, True, False)
         Finally
             Try
-                ' The cursor is reset here so it returns to normal even when the load fails.
+                ' The cursor and the grid are reset here so they return to normal even when the
+                ' load fails.
                 Me.Cursor = Cursors.Default
+                ugEventi.EndUpdate()
+                ugEventi.ResumeRowSynchronization()
+                ugEventi.Rows.Refresh(Infragistics.Win.UltraWinGrid.RefreshRow.ReloadData)
             Catch ex As Exception
                 ErrorLog.Log("Errore LoadDataEdizioni Finally", ex, False, "", True, True, False)
             End Try
@@ -185,15 +186,15 @@ Public Class frmSceltaLezione
 
 
             DataUtils.DataTableSetColumnsReadOnlyFlag(dtLezioni, True)
-            ugLezioni.EndUpdate()
-            ugLezioni.ResumeRowSynchronization()
-            ugLezioni.Rows.Refresh(Infragistics.Win.UltraWinGrid.RefreshRow.ReloadData)
 
         Catch ex As Exception
             ErrorLog.Log("Errore LoadDataLezioni ", ex, False, "", True, True, False)
         Finally
             Try
                 Me.Cursor = Cursors.Default
+                ugLezioni.EndUpdate()
+                ugLezioni.ResumeRowSynchronization()
+                ugLezioni.Rows.Refresh(Infragistics.Win.UltraWinGrid.RefreshRow.ReloadData)
             Catch ex As Exception
                 ErrorLog.Log("Errore LoadDataLezioni Finally", ex, False, "", True, True, False)
             End Try
@@ -236,9 +237,12 @@ Public Class frmSceltaLezione
             ' The outputs are written only after every check has passed. The form closes without a
             ' DialogResult, so callers read these fields. Desc has the form "Evento: <Titolo> -
             ' Lezione del <Data>  (<OraInizio>-<OraFine>)".
-            IDEdizione = ugEventi.ActiveRow.Cells("IDEdizione").Value
-            IDLezione = ugLezioni.ActiveRow.Cells("IDLezione").Value
-            Desc = "Evento: " & CStr(ugEventi.ActiveRow.Cells("Titolo").Value) & " - Lezione del " & CStr(ugLezioni.ActiveRow.Cells("Data").Value) & "  (" & CStr(ugLezioni.ActiveRow.Cells("OraInizio").Value) & "-" & CStr(ugLezioni.ActiveRow.Cells("OraFine").Value) & ")"
+            Dim idEd As Integer = ugEventi.ActiveRow.Cells("IDEdizione").Value
+            Dim idLez As Integer = ugLezioni.ActiveRow.Cells("IDLezione").Value
+            Dim stDesc As String = "Evento: " & CStr(ugEventi.ActiveRow.Cells("Titolo").Value) & " - Lezione del " & CStr(ugLezioni.ActiveRow.Cells("Data").Value) & "  (" & CStr(ugLezioni.ActiveRow.Cells("OraInizio").Value) & "-" & CStr(ugLezioni.ActiveRow.Cells("OraFine").Value) & ")"
+            IDEdizione = idEd
+            IDLezione = idLez
+            Desc = stDesc
 
 
             ' ControlBox is False, so this and Esci_Click are the ways the dialog closes.
