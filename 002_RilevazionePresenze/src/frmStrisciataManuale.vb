@@ -16,8 +16,9 @@ Public Class frmStrisciataManuale
 
 #Region "Init"
     ''' <summary>
-    ''' Only the first instance loads the shared table, whatever ForceDataReload says; later
-    ''' instances reuse it and reload only when ForceDataReload is True.
+    ''' Only the first instance, or the next one after a failed load, loads the shared table,
+    ''' whatever ForceDataReload says; later instances reuse it and reload only when ForceDataReload
+    ''' is True.
     ''' </summary>
     Public Sub New(ByVal conn As OleDb.OleDbConnection, Optional ByVal ForceDataReload As Boolean = False)
         MyBase.New()
@@ -35,22 +36,28 @@ Public Class frmStrisciataManuale
                 End SyncLock
 
                 SyncLock dbConn
-                    dtPersone = New DataTable
-                    daPersone = New OleDbDataAdapter
-                    IXVEBEX.DataUtils.LoadSchema(dbConn, dtPersone, daPersone, _
-                                              _
-                                              "SELECT Persone.IDPersona, Persone.Cognome, Persone.Nome, " & _
-                                              "Persone.Cognome & ' ' & Persone.Nome AS [Nome Completo] , " & _
-                                              "Persone.CodiceFiscale AS [Codice fiscale], " & _
-                                              "Q_CodStatoPersona.TipoOrdine & ' ' &  Q_CodStatoPersona.ComuneOrdine AS [Altro] " & _
-                                              "FROM Persone LEFT JOIN Q_CodStatoPersona " & _
-                                              "ON Persone.IDPersona = Q_CodStatoPersona.IDPersona", False)
+                    Try
+                        dtPersone = New DataTable
+                        daPersone = New OleDbDataAdapter
+                        IXVEBEX.DataUtils.LoadSchema(dbConn, dtPersone, daPersone, _
+                                                  _
+                                                  "SELECT Persone.IDPersona, Persone.Cognome, Persone.Nome, " & _
+                                                  "Persone.Cognome & ' ' & Persone.Nome AS [Nome Completo] , " & _
+                                                  "Persone.CodiceFiscale AS [Codice fiscale], " & _
+                                                  "Q_CodStatoPersona.TipoOrdine & ' ' &  Q_CodStatoPersona.ComuneOrdine AS [Altro] " & _
+                                                  "FROM Persone LEFT JOIN Q_CodStatoPersona " & _
+                                                  "ON Persone.IDPersona = Q_CodStatoPersona.IDPersona", False)
 
-                    IXVEBEX.DataUtils.LoadData(dtPersone, daPersone, "Nome Completo", False)
-                    IXVEBEX.DataUtils.DataTableSetColumnsReadOnlyFlag(dtPersone, True)
-                    dtPersone.DefaultView.AllowDelete = False
-                    dtPersone.DefaultView.AllowEdit = False
-                    dtPersone.DefaultView.AllowNew = False
+                        IXVEBEX.DataUtils.LoadData(dtPersone, daPersone, "Nome Completo", False)
+                        IXVEBEX.DataUtils.DataTableSetColumnsReadOnlyFlag(dtPersone, True)
+                        dtPersone.DefaultView.AllowDelete = False
+                        dtPersone.DefaultView.AllowEdit = False
+                        dtPersone.DefaultView.AllowNew = False
+                    Catch
+                        'caricamento non riuscito: la prossima istanza riprova
+                        dtPersone = Nothing
+                        Throw
+                    End Try
                 End SyncLock
             Else
                 'chiamate successive: ricarico solo i dati
