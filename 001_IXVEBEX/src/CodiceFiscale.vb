@@ -282,7 +282,7 @@ Public Class CodiceFiscale
                 Try
                     ' Any exception while checking the short form, such as a null input, makes the
                     ' result False.
-                    If Trim(pCodiceFiscale).Length = 7 AndAlso (JalnoTra.StringFilter(Trim(pCodiceFiscale), JalnoTra.FilterType.DistilDigit, "")).Length = 7 Then
+                    If Trim(pCodiceFiscale).Length = 7 AndAlso (Utils.StringFilter(Trim(pCodiceFiscale), Utils.FilterType.DistilDigit, "")).Length = 7 Then
                         Return True
                     End If
                 Catch ex As Exception

@@ -199,7 +199,7 @@ Public Class SqlServerGen
     Public Shared Sub AddUpdatePar(ByRef pSet As String, pPar As List(Of SqlClient.SqlParameter), _
                         pColumnName As String, pValue As String)
 
-        AddUpdatePar(pSet, pPar, pColumnName, SqlDbType.NVarChar, JalnoTra.NullToString(pValue, ""))
+        AddUpdatePar(pSet, pPar, pColumnName, SqlDbType.NVarChar, Utils.NullToString(pValue, ""))
 
     End Sub
 
@@ -261,7 +261,7 @@ Public Class SqlServerGen
     Public Shared Sub AddInsertPar(ByRef pColumnList As String, ByRef pValueList As String, pPar As List(Of SqlClient.SqlParameter), _
                         pColumnName As String, pValue As String)
 
-        AddInsertPar(pColumnList, pValueList, pPar, pColumnName, SqlDbType.NVarChar, JalnoTra.NullToString(pValue, ""))
+        AddInsertPar(pColumnList, pValueList, pPar, pColumnName, SqlDbType.NVarChar, Utils.NullToString(pValue, ""))
 
     End Sub
 

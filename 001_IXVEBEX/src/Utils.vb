@@ -1230,7 +1230,3 @@ End Class
 Public Class VELVOVOVarie
   Inherits Utils
 End Class
-
-Public Class JalnoTra
-  Inherits Utils
-End Class

@@ -48,7 +48,7 @@ Public Class LibraryBasicsTests
     Public Sub Utils_OtherNamesShareTheFilters()
         Assert.Equal("3", ISIVarie.StringFilter("COM 3", ISIVarie.FilterType.Numerico, ""))
         Assert.Equal("RSSMRA", Utils.StringFilter("RSSMRA80", Utils.FilterType.MantieniLettere, ""))
-        Assert.Equal("COM 3", JalnoTra.StringFilter("COM 3", JalnoTra.FilterType.AllAllowed, ""))
+        Assert.Equal("COM 3", Utils.StringFilter("COM 3", Utils.FilterType.AllAllowed, ""))
     End Sub
 
     <Fact>
