@@ -1,5 +1,5 @@
 ''' <summary>
-''' Costanti comuni della libreria. I file la chiamano anche VELVOVOConstants e MelteRo
+''' Costanti comuni della libreria. I file la chiamano anche VELVOVOConstants
 ''' (alias di progetto verso questo stesso modulo).
 ''' </summary>
 Public Module ISIConstants

@@ -122,7 +122,7 @@ Public Class UltraGridUtils
 
         Try
             ' The default of -1 measures every row. A value of 0 measures no cell, so only the
-            ' header and MelteRo.kWidth count. A value above Rows.Count makes Rows(i) throw, which
+            ' header and ISIConstants.kWidth count. A value above Rows.Count makes Rows(i) throw, which
             ' is logged and rethrown.
             If rows > -1 Then
                 toR = rows
@@ -150,14 +150,14 @@ Public Class UltraGridUtils
                 uApp = New Infragistics.Win.AppearanceData()
                 control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnIndex).Header.ResolveAppearance(uApp)
                 If uApp.HasFontData Then
-                    ' MelteRo.kWidth is added once, after taking the larger of the widest cell and
+                    ' ISIConstants.kWidth is added once, after taking the larger of the widest cell and
                     ' the header.
-                    Mx = MelteRo.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnIndex).Header.Caption, g, uApp.FontData))
+                    Mx = ISIConstants.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnIndex).Header.Caption, g, uApp.FontData))
                 Else
-                    Mx = MelteRo.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnIndex).Header.Caption, g, control.Font))
+                    Mx = ISIConstants.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnIndex).Header.Caption, g, control.Font))
                 End If
             Else
-                Mx = MelteRo.kWidth + Mx
+                Mx = ISIConstants.kWidth + Mx
             End If
 
             g.Dispose()
@@ -213,12 +213,12 @@ Public Class UltraGridUtils
                 uApp = New Infragistics.Win.AppearanceData()
                 control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.ResolveAppearance(uApp)
                 If uApp.HasFontData Then
-                    Mx = MelteRo.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.Caption, g, uApp.FontData))
+                    Mx = ISIConstants.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.Caption, g, uApp.FontData))
                 Else
-                    Mx = MelteRo.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.Caption, g, control.Font))
+                    Mx = ISIConstants.kWidth + Math.Max(Mx, MeasureGraphicsString(control.DisplayLayout.Bands.Item(0).Columns.Item(ColumnName).Header.Caption, g, control.Font))
                 End If
             Else
-                Mx = MelteRo.kWidth + Mx
+                Mx = ISIConstants.kWidth + Mx
             End If
 
             g.Dispose()

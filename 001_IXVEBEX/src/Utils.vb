@@ -384,7 +384,7 @@ Public Class Utils
             versionePortale = dt.Rows(0)("Valore")
 
             ' Any difference, higher or lower, counts as incompatible.
-            If MelteRo.webVersion <> versionePortale Then
+            If ISIConstants.webVersion <> versionePortale Then
                 Return esitoVerificaVersionePortale.enVersioneNonCompatibile
             Else
                 Return esitoVerificaVersionePortale.enVersioneCompatibile
