@@ -147,7 +147,7 @@ Partial Public Class frmRilevatore
     ''' behind it.
     ''' </summary>
     Public Class UIQueueData
-        ' frmRilevatore.4 names its UIQueueData variables uiAction, which hides the enum UIAction there.
+        ' frmRilevatore.Persons names its UIQueueData variables uiAction, which hides the enum UIAction there.
         Public Const uiShowError As UIAction = UIAction.uiShowError
         Public Const uiUpdatePanel As UIAction = UIAction.uiUpdatePanel
         Public Const uiAskUser As UIAction = UIAction.uiAskUser
