@@ -675,7 +675,7 @@ Public Class Utils
         dg.TableStyles(0).GridColumnStyles(c).Width = 0
       Else
         'NOTA: la larghezza dell'intestazione può ampliare i valori minimi delle colonne estendendosi sulla colonna successive, anche se è quella nascosta
-        LastLenght = CInt(CInt(g.MeasureString(dg.TableStyles(0).GridColumnStyles(c).HeaderText.ToString(), dg.Font).Width + 20))
+        LastLenght = CInt(g.MeasureString(dg.TableStyles(0).GridColumnStyles(c).HeaderText.ToString(), dg.Font).Width + 20)
         If LastLenght > ColWidth(c) Then
           ColWidth(c) = LastLenght
         End If
