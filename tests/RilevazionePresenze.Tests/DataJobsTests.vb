@@ -54,8 +54,8 @@ Public Class DataJobsTests
         Return grid.Rows.Cast(Of UltraGridRow).Select(Function(r) String.Join("|", keys.Select(Function(k) Convert.ToString(r.Cells(k).Value)))).ToList()
     End Function
 
-    ''' <summary>Imports an edition through frmImportazione as its Importa button does; overwrite answers frmImportOption.</summary>
-    Private Sub Import(ByVal idEdizione As Integer, Optional ByVal overwrite As Boolean = False)
+    ''' <summary>Answers frmImportOption, the choice offered for an edition imported before: overwrite or not.</summary>
+    Private Sub AnswerImportOption(ByVal overwrite As Boolean)
         dialogs.Handle = Function(d)
                              Dim o = TryCast(d, frmImportOption)
                              If o Is Nothing Then Return False
@@ -63,6 +63,11 @@ Public Class DataJobsTests
                              o.btnOK.PerformClick()
                              Return True
                          End Function
+    End Sub
+
+    ''' <summary>Imports an edition through frmImportazione as its Importa button does; overwrite answers frmImportOption.</summary>
+    Private Sub Import(ByVal idEdizione As Integer, Optional ByVal overwrite As Boolean = False)
+        AnswerImportOption(overwrite)
         Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
             f.Show()
             f.uosFiltro.Controls.OfType(Of RadioButton).Single(Function(r) r.Text = "Tutti").PerformClick()   ' also the editions already started
@@ -85,13 +90,7 @@ Public Class DataJobsTests
     Public Sub ImportAgain_OverwriteNotConfirmed_ThenAnotherEdition_KeepsThatEditionsSwipes()
         Import(1)
         Swipes("EdizionePresenze", {1, 5, 540})                            ' lesson 5 is edition 2's, not imported yet
-        dialogs.Handle = Function(d)
-                             Dim o = TryCast(d, frmImportOption)
-                             If o Is Nothing Then Return False
-                             o.RadioButtonOverwrite.Checked = True
-                             o.btnOK.PerformClick()
-                             Return True
-                         End Function
+        AnswerImportOption(True)
         Using f As New frmImportazione(Principale.PresenzeDbISIConn.getConnection, g.PresenzeDbFileName, g.AlboDbFileName)
             f.Show()
             f.uosFiltro.Controls.OfType(Of RadioButton).Single(Function(r) r.Text = "Tutti").PerformClick()
