@@ -126,7 +126,7 @@ Public Class clsComputeCreditsOut_AVV
 
             Me.ConteggiEsenzioni()
 
-            Me.cComputeCredits.ConteggiVerifiche()
+            Me.cComputeCredits.ConteggiVerifiche(Me.cComputeCredits.yearFrom)
         Catch ex As Exception
             Throw
         End Try
@@ -155,7 +155,7 @@ Public Class clsComputeCreditsOut_AVV
             End If
 
             If CBool(ECSection("DatiEcVerifiche")) Then
-                Me.cComputeCredits.ConteggiVerifiche()
+                Me.cComputeCredits.ConteggiVerifiche(Me.cComputeCredits.yearFrom)
             End If
 
             If CBool(ECSection("DatiEcDettaglioCreditiCertificati")) Then
@@ -364,7 +364,7 @@ Public Class clsComputeCreditsOut_AVV
             Me.daReportOutDettaglioCreditiAutocertificati.Update(Me.dsReportOut, "DatiEcDettaglioCreditiAutocertificati")
             Me.daReportOutDettaglioCreditiAutocertificatiEvParticolari.Update(Me.dsReportOut, "DatiEcDettaglioCreditiAutocertificatiEvParticolari")
 
-            Me.daReportOutConteggiAnnuali.Update(Me.dsReportOut, "DatiEcDettaglioCreditiAnnullati")
+            Me.daReportOutDettaglioCreditiAnnullati.Update(Me.dsReportOut, "DatiEcDettaglioCreditiAnnullati")
 
             Me.daReportOutConteggiVerifiche.Update(Me.dsReportOut, "DatiEcVerifiche")
 

@@ -151,6 +151,20 @@ Public Class StatementOutputTests
     End Sub
 
     <Fact>
+    Public Sub Lawyer_PrintedStatement_IsMadeAndListsTheCancelledCredits()
+        db.Exec("UPDATE Z_Ordini SET CodOrdine = 'AVV-BG', CodTipoOrdine = 'AVV'")
+        Dim p = db.AddPerson("AVV")
+        db.Exec("UPDATE Q_CodStatoPersona SET CodStatoPersona = 'PI' WHERE IDPersona = ?", p)
+        db.Exec("INSERT INTO PersonaAlbi (IDPersona, Ambito, Stato, DataPrimaIscrizione) VALUES (?, 'A', 'I', ?)", p, #1/10/2005#)
+        db.AddCredit(p, #3/1/2018#, 160)
+        db.AddCredit(p, #4/1/2018#, 40, cancelled:=True)
+        Dim print As New clsECPrint(form, p, db.Connection, temp, #1/1/2017#, #12/31/2019#, "prova", 2)
+        print.PrintEC()
+
+        Assert.Equal(4, Statements().DatiEcDettaglioCreditiAnnullati.Single().Crediti)
+    End Sub
+
+    <Fact>
     Public Sub Accountant_PublishedStatement_HoldsTheYearsAndTheGroupOfYears()
         db.Exec("UPDATE Z_Ordini SET CodOrdine = 'COM-RM', CodTipoOrdine = 'COM', ComuneOrdine = 'Roma'")
         Dim p = db.AddPerson("COM")
