@@ -406,7 +406,7 @@ Public MustInherit Class clsComputeCreditsOut
             ' statement through this value.
             rowConteggio("IDEC") = IDEC
             rowConteggio("IDPersona") = cComputeCredits.IDPersonaReport
-            rowConteggio("Periodo") = cComputeCredits.IDPersonaReport
+            rowConteggio("Periodo") = cComputeCredits.yearFrom.ToString & "-" & cComputeCredits.yearTo.ToString
             rowConteggio("ConteggioCreditiTotali") = cComputeCredits.TotCreditiPeriodo
             rowConteggio("ConteggioCreditiComputabili") = cComputeCredits.TotCreditiComputabili
             rowConteggio("ConteggioCreditiCertificati") = cComputeCredits.TotCreditiCertificati

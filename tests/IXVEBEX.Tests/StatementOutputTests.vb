@@ -70,6 +70,7 @@ Public Class StatementOutputTests
         Assert.Equal(p, person.IDPersona)
         Assert.Equal("Prova ING", person.NomeCompleto)
         Dim totals = ds.DatiEcConteggiComplessivi.Single()
+        Assert.Equal("2021-2022", totals.Periodo)
         Assert.Equal(35, totals.ConteggioCreditiTotali)
         Assert.Equal(30, totals.ConteggioCreditiComputabili)
         Assert.Equal(3, totals.ConteggioCreditiAutocertificati)
