@@ -1135,6 +1135,7 @@ Public Class clsComputeCredits_COM_2016
                     rowsValidoEsenzione = dsLoadData.Tables("PersoneEsenzioni").Select("IDEsenzione = " & ISIConstants.IDEsenzionePerMaternita_ODCEC.ToString)
 
                     If rowsValidoEsenzione.Length > 0 Then
+                        startDateEsenzione = rowsValidoEsenzione(0)("DataInizioEsenzione")
                         If Not IsNullOrNothing(startDateEsenzione) Then
                             If CDate(startDateEsenzione).Year + 2 >= parCurrYear Then
                                 limiteCreditiTemp = 30

@@ -151,6 +151,14 @@ Public Class CreditComputationTests
     End Sub
 
     <Fact>
+    Public Sub Accountant_FadWithoutBiometricsIn2016_AMaternityExemptionOfTheTwoYearsBeforeRaisesTheCap()
+        Dim p = db.AddPerson("COM")
+        db.AddExemption(p, #7/1/2015#, #6/30/2016#, 10, kind:=ISIConstants.IDEsenzionePerMaternita_ODCEC)
+        Dim c = Compute("COM", p, 2016, 2016, regulation:=2)
+        Assert.Equal(30.0, c.GetLimiteCreditiEvFormParticolari(ISIConstants.IDEvFormParticolareFADSenzaIdentificazioneBiometrica_ODCEC, 2016))
+    End Sub
+
+    <Fact>
     Public Sub Accountant_Regulation2_MefGroupCappedInEachYear_GroupDCountedOnce()
         Dim p = db.AddPerson("COM")
         db.AddCredit(p, #3/3/2023#, 60, qualification:=CodTipoAbilitazione.cAbilRLG_MaterieGruppoB, subject:="B.6.1")
