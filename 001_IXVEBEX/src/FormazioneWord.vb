@@ -315,7 +315,7 @@ Public Module FormazioneWord
 
                 Dim ListaDoveStampare As Collection
                 Dim Doc, DocModello As Word.Document
-                Doc = ISIStampe.ApriStampaConWord("FoglioPresenzeLezione.doc", Modo, ListaDoveStampare, DocModello, UserID)
+                Doc = ISIStampe.ApriStampaConWord("FoglioPresenzeLezioneMaster.doc", Modo, ListaDoveStampare, DocModello, UserID)
                 ISIStampe.InserisciFormField(Doc, DocModello, "DataLezione", "", ListaDoveStampare, True)
                 ISIStampe.InserisciFormField(Doc, DocModello, "TitoloEdizione", "", ListaDoveStampare, True)
                 ISIStampe.InserisciFormField(Doc, DocModello, "NumCreditiLezione", "", ListaDoveStampare, True)

@@ -241,7 +241,7 @@ Public Class FormazioneWordTests
     End Sub
 
     <Fact>
-    Public Sub FoglioPresenzeLezione_EditModeOpensThePersonalCopyUnprotectedWithItsFields()
+    Public Sub FoglioPresenzeLezione_EditModeOpensThePersonalCopyUnprotectedWithItsFields_TheMasterOneItsOwn()
         FormazioneWord.FoglioPresenzeLezione(1, TipoAperturaStampa.ModificaStampa, Nothing, "utente", 0)
         Dim doc = Application.Latest
         Assert.Equal(g.docPersPath & "FoglioPresenzeLezione.doc", Path.Combine(doc.Path, doc.Name))
@@ -249,5 +249,8 @@ Public Class FormazioneWordTests
         Assert.Equal(WdProtectionType.wdNoProtection, doc.ProtectionType)
         Assert.Equal("", doc.FormFields.Item("NumCreditiLezione").Result)
         Assert.Equal(4, doc.Tables.Item(1).Columns.Count)
+
+        FormazioneWord.FoglioPresenzeLezioneMaster(1, 1, TipoAperturaStampa.ModificaStampa, Nothing, "utente")
+        Assert.Equal(g.docPersPath & "FoglioPresenzeLezioneMaster.doc", Path.Combine(Application.Latest.Path, Application.Latest.Name))
     End Sub
 End Class
