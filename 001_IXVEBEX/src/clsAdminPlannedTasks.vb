@@ -106,7 +106,9 @@ Public Class clsAdminPlannedTasks
             Me.timeExecutionTask = Now.ToShortTimeString
             Me.ClassTypeForReminderAction = String.Empty
 
-            ' Two types share the FPC method. For a type not listed here, retValue stays False.
+            ' Two types share the portal-update method. For a type not listed here, retValue stays False.
+            ' A task method that fails before it records its run leaves the id at 0, which flags no run.
+            Me.idTaskPerformed = 0
             Select Case Me.p_TaskType
 
                 Case PlannedTasksType.AdmBLISIAggiornaDbEsitoPoiEsci
@@ -115,7 +117,7 @@ Public Class clsAdminPlannedTasks
 
                 Case PlannedTasksType.AdmBLISIAggiornaDBeSitoPoiEsciAncheInISI
 
-                    retValue = Me.ExecuteBackground_AggiornaFPCeDBeSitoPoiEsci(Me.executioLog)
+                    retValue = Me.ExecuteBackground_AggiornaDbEsitoPoiEsci(Me.executioLog)
 
                 Case PlannedTasksType.AdmBLISIAggiornaFPCeDBeSitoPoiEsci
 
@@ -150,7 +152,7 @@ Public Class clsAdminPlannedTasks
             ' Parts are not zero-padded and stop at seconds. A second run in the same second
             ' appends to the same file, because append mode is True.
             Me.logFileName = "AdmPlannedTask-" & Me.taskType.ToString & "-" & Now.Year.ToString & "-" & Now.Month.ToString & "-" & Now.Day.ToString & "-" & Now.Hour.ToString & "-" & Now.Minute.ToString & "-" & Now.Second.ToString
-            Me.logStreamWriter = New IO.StreamWriter(Me.logFileName, True)
+            Me.logStreamWriter = New IO.StreamWriter(IO.Path.Combine(completePathLogFiles, Me.logFileName), True)
 
             Me.LogTaskExecution("[" & Now.ToString & "] - " & Me.p_TaskType.ToString & " - Viene eseguito: LauncherPlus.exe FormazioneProfessionale.exe, 1, AggiornaDbEsitoPoiEsci")
 
@@ -185,7 +187,7 @@ Public Class clsAdminPlannedTasks
 
             Me.logFileName = String.Empty
             Me.logFileName = "AdmPlannedTask-" & Me.taskType.ToString & "-" & Now.Year.ToString & "-" & Now.Month.ToString & "-" & Now.Day.ToString & "-" & Now.Hour.ToString & "-" & Now.Minute.ToString & "-" & Now.Second.ToString
-            Me.logStreamWriter = New IO.StreamWriter(Me.logFileName, True)
+            Me.logStreamWriter = New IO.StreamWriter(IO.Path.Combine(completePathLogFiles, Me.logFileName), True)
 
             Me.LogTaskExecution("[" & Now.ToString & "] - " & Me.p_TaskType.ToString & " - Avvio StartGlobalAutoUpdate_OnCurrentThread")
 
@@ -224,7 +226,7 @@ Public Class clsAdminPlannedTasks
         Try
             Me.logFileName = String.Empty
             Me.logFileName = "AdmPlannedTask-" & Me.taskType.ToString & "-" & Now.Year.ToString & "-" & Now.Month.ToString & "-" & Now.Day.ToString & "-" & Now.Hour.ToString & "-" & Now.Minute.ToString & "-" & Now.Second.ToString
-            Me.logStreamWriter = New IO.StreamWriter(Me.logFileName, True)
+            Me.logStreamWriter = New IO.StreamWriter(IO.Path.Combine(completePathLogFiles, Me.logFileName), True)
 
             Me.LogTaskExecution("[" & Now.ToString & "] - " & Me.p_TaskType.ToString & " - Viene eseguito: LauncherPlus.exe FormazioneProfessionale.exe, 1, AggiornaDbEsitoPoiEsci")
 

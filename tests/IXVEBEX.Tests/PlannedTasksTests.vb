@@ -1,26 +1,25 @@
 ''' <summary>
 ''' The library's planned tasks on the training database (its PlannedTasks 1-3), with the stand-ins of Windows' task
 ''' scheduler (on PATH, see .ci/run), the launcher and the portal (beside the tests, g.exePath). clsAdminPlannedTasks is
-''' a singleton that keeps the first connection, so the tests of this class share one database; its runs write their
-''' logs in the working folder, a temporary one here.
+''' a singleton that keeps the first connection and the log folder under the first g.dbPath, so the tests of this class
+''' share one database and one temporary g.dbPath, emptied after each test.
 ''' </summary>
 Public Class PlannedTasksTests
     Implements IClassFixture(Of TrainingDatabase), IDisposable
 
     Private ReadOnly db As TrainingDatabase
-    Private ReadOnly folder As String = Environment.CurrentDirectory
+    Private Shared ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "tasks-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
+    Private ReadOnly logs As String = folder & "_AdmPlannedTasksLogs"
 
     Public Sub New(ByVal db As TrainingDatabase)
         Me.db = db
-        g.dbPath = Path.Combine(Path.GetTempPath(), "tasks-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(g.dbPath)
-        Environment.CurrentDirectory = g.dbPath
+        g.dbPath = folder
+        Directory.CreateDirectory(logs)
         g.exePath = Path.GetDirectoryName(GetType(TrainingDatabase).Assembly.Location) & Path.DirectorySeparatorChar
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.CurrentDirectory = folder
-        Directory.Delete(g.dbPath, True)
+        Directory.Delete(folder, True)
     End Sub
 
     ''' <summary>Whether the log file gets the text within 10 seconds (a program started is not waited for).</summary>
@@ -57,6 +56,7 @@ Public Class PlannedTasksTests
         Assert.Equal(1, run("IDPlannedTask"))
         Assert.Equal(Today, run("DateExecution"))
         Assert.False(CBool(run("FlgExecutionFailure")))
+        Assert.Contains("Viene eseguito", File.ReadAllText(Directory.GetFiles(logs).Single()))
         SQLUtils.ExecSqlCommand(failure, db.Connection)
         Assert.True(CBool(SQLUtils.ExecSqlScalar("SELECT FlgExecutionFailure FROM PlannedTaskPerformed WHERE IDPlannedTaskPerformed = " & run("IDPlannedTaskPerformed"), db.Connection)))
     End Sub
@@ -74,5 +74,6 @@ Public Class PlannedTasksTests
         Assert.True(Logged(g.exePath & "LauncherPlus.log", "NonAvviareNulla, 1, CompattaDbSilent"))
         Assert.True(Logged(g.exePath & "LauncherPlus.log", "FormazioneProfessionale.exe, 1, AggiornaDbEsitoPoiEsci"))
         Assert.Contains("Portale: aggiornamento globale richiesto, pAggiornaAncheInISI = True", File.ReadAllText(g.dbPath & "errors.log"))
+        Assert.Contains("Portale: aggiornamento globale richiesto, pAggiornaAncheInISI = False", File.ReadAllText(g.dbPath & "errors.log"))
     End Sub
 End Class
