@@ -45,8 +45,8 @@ Public Class Win32Util
         <DllImport("gdi32.dll", EntryPoint:="TextOutA", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> _
         Public Shared Function TextOut( _
         ByVal hdc As IntPtr, _
-        ByVal x As Long, _
-        ByVal y As Long, _
+        ByVal x As System.Int32, _
+        ByVal y As System.Int32, _
         <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpString As String, _
         ByVal nCount As Int32) As Int32
         End Function

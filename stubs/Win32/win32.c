@@ -125,7 +125,7 @@ int GetTextExtentPoint32A(void *hdc, const char *text, int len, SIZE *size) {
 
 int SetBkMode(void *hdc, int mode) { return 2; /* OPAQUE */ }
 int SetTextColor(void *hdc, int color) { return 0; /* black */ }
-int TextOutA(void *hdc, long x, long y, const char *text, int len) { return 1; }
+int TextOutA(void *hdc, int x, int y, const char *text, int len) { return 1; }
 int ExtTextOutA(void *hdc, int x, int y, int options, const void *rect, const char *text, int len, const int *dx) { return 1; }
 int DrawTextA(void *hdc, const char *text, int len, void *rect, int format) { return abs(selected(hdc)->Height); }
 
